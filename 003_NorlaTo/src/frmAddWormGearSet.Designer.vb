@@ -1,0 +1,48 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmAddWormGearSet
+    Inherits NorlaTo.frmAddBase
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+    Friend WithEvents btnAccept As System.Windows.Forms.Button
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    Private components As System.ComponentModel.IContainer
+
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmAddWormGearSet))
+        Me.btnAccept = New System.Windows.Forms.Button
+        Me.SuspendLayout()
+        '
+        'btnAccept
+        '
+        Me.btnAccept.Location = New System.Drawing.Point(168, 424)
+        Me.btnAccept.Name = "btnAccept"
+        Me.btnAccept.Size = New System.Drawing.Size(88, 32)
+        Me.btnAccept.TabIndex = 22
+        Me.btnAccept.Text = "Accept"
+        '
+        'frmAddWormGearSet
+        '
+        Me.ClientSize = New System.Drawing.Size(292, 473)
+        Me.Controls.Add(Me.btnAccept)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "frmAddWormGearSet"
+        Me.Text = "Add Worm Gear Set"
+        Me.Controls.SetChildIndex(Me.btnAccept, 0)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

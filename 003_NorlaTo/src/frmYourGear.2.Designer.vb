@@ -1,0 +1,55 @@
+Partial Class frmYourGear
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
+    Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAddProperty As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEdit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEditEnableDrag As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LabelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEditLabelText As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEditRemoveProperty As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAddBackgroundImage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEditLabelVisible As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpenYourGearInterface As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSaveYourGearInterface As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSaveYourGearInterfaceAs As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSamplesDiameters As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpOpenPDF As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ColaborateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DownloadPageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuHelpCollaborateSubmit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuToolsOptions As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEditProperty As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEditCommonProperty As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuFileNew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuFileSetasDefault As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuAddComponent As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuAddPropertyComponent As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAddPropertyAssemblyPosition As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents mnuEditRemoveBackgroundImage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuEditRemoveComponent As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuEditCommonPropertyTrue As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEditCommonPropertyFalse As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStrip1 As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents mnuContextEnableDrag As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuContextLabelEditText As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuContextLabelVisible As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuContextCommonProperty As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuContextAddComponent As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuContextAddProperty As System.Windows.Forms.ToolStripMenuItem
+End Class
