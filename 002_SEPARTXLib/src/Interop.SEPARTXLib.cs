@@ -49,6 +49,7 @@ public class SEpartXClass : _DSEpartX, SEpartX, _DSEpartXEvents_Event
         /// </summary>
         [DispId(-552), MethodImpl(MethodImplOptions.PreserveSig | MethodImplOptions.InternalCall)]
         public virtual extern void AboutBox();
+        public virtual extern event _DSEpartXEvents_ReadyStateChangeEventHandler ReadyStateChange;
     }
 
     [ComVisible(false)]

@@ -235,12 +235,12 @@ Partial Public Class AssyPosition
                         If TypeOf objComponentParent Is Spur Then
                             Dim objParentSpur As Spur = DirectCast(objComponentParent, Spur)
 
-                            objParentSpur(intPropertyIndex) = ""
+                            objParentSpur.Item(intPropertyIndex) = ""
                             If objParentSpur.External_Internal_Rack = Spur.ExternalInternalRack.Face Then
                                 If objSpur.intNumberOfTeeth <> objParentSpur.intFaceGearMateTeeth Then
-                                    objParentSpur(intPropertyIndex) = "The number of teeth for the face gear mate does not match the number of teeth in the mating gear."
+                                    objParentSpur.Item(intPropertyIndex) = "The number of teeth for the face gear mate does not match the number of teeth in the mating gear."
                                 Else
-                                    objParentSpur(intPropertyIndex) = ""
+                                    objParentSpur.Item(intPropertyIndex) = ""
                                 End If
                             End If
                         End If

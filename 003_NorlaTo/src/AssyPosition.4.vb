@@ -13,7 +13,7 @@ Partial Public Class AssyPosition
     ''' distance is split by tooth ratio, e.g. 20 and 40 external teeth at 3.0 give 2*3*20/60 = 2.0
     ''' and 4.0.
     ''' </summary>
-    <Browsable(False)> Public ReadOnly Property dblOperatingPitchDiameter(ByVal blnMe As Boolean) As Double
+    <Browsable(False)> Default Public ReadOnly Property dblOperatingPitchDiameter(ByVal blnMe As Boolean) As Double
         Get
             Dim objComponent As Object = Me.objComponent()
 

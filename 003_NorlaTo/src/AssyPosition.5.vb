@@ -672,7 +672,7 @@ Partial Public Class AssyPosition
     ''' diameters must be in the same unit. It returns 0 with no parent, a non-Spur, or a non-gear
     ''' mate.
     ''' </summary>
-    Public ReadOnly Property dblHPSTC(ByVal Index As Integer) As Double
+    Public ReadOnly Property dblHPSTC(Optional ByVal Index As Integer = 0) As Double
         Get
             Dim asParent As AssyPosition
             Dim dblPA As Double

@@ -300,7 +300,7 @@ Partial Public Class AssyPosition
             If TypeOf objComponent Is SplineExternal Then
                 'external so make target the next position
                 frme = objComponent
-                If Me.intMateType = AssyPosition.MateType.Shaft Then    'default
+                If Me.intMateType = MateType.Shaft Then    'default
                     tap = Formulas.GetAPbyName(strMate)
                     If tap Is Nothing Then
                         target = Nothing
@@ -316,7 +316,7 @@ Partial Public Class AssyPosition
             ElseIf TypeOf objComponent Is SplineInternal Then
                 'internal so make target the next position
                 target = objComponent
-                If Me.intMateType = AssyPosition.MateType.Shaft Then    'default
+                If Me.intMateType = MateType.Shaft Then    'default
                     tap = Formulas.GetAPbyName(strMate)
                     If tap Is Nothing Then
                         frme = Nothing

@@ -100,6 +100,14 @@ Partial Public Class AssyPosition
     End Property
 
 
+    ''' <summary>
+    ''' Values of intSpurSizingMethod; 1 is the alternative method of the sizing form.
+    ''' </summary>
+    Public Enum eSpurSizingMethod As Short
+        IterativeFileRadius = 0
+        SimplifiedPeterson = 1
+    End Enum
+
     <Browsable(False)>
     Public Property intSpurSizingMethod() As Short
         Get

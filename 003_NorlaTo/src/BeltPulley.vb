@@ -60,7 +60,7 @@ Imports System.ComponentModel
     <NonSerialized> Private Planet_Mode As Options.PlanetMode = Options.PlanetMode.None
     Public Annotation As New AnnotationBeltPulley
 
-    Private m_KeywayPosition As KeywayPos = KeywayPos.Undefined
+    Private m_KeywayPosition As KeywayPos = KeywayPos.On_Space_Center
     Private m_dblRPM() As Double = New Double(0) {}
     Private dblK() As Double = {0.0700787, 0.0194959, 0.0608298, 0.0259721, 0.0700787, 0.0293385, 0.0184979, _
         0.1422781, 0.0, 0.1552304, 0.0, 0.1355454}
@@ -1142,11 +1142,11 @@ Imports System.ComponentModel
 
             .dblHubDiameterSide(1) *= ConversionFactor
             .dblHubFilletSide(1) *= ConversionFactor
-            .dblWebThicknessSide(1) *= ConversionFactor
+            .dblHubProjectionSide(1) *= ConversionFactor
 
             .dblHubDiameterSide(2) *= ConversionFactor
             .dblHubFilletSide(2) *= ConversionFactor
-            .dblWebThicknessSide(2) *= ConversionFactor
+            .dblHubProjectionSide(2) *= ConversionFactor
 
         End With
     End Sub
@@ -1630,7 +1630,7 @@ Imports System.ComponentModel
     ''' Builds the whole CAD feature set from the current values on every read: the revolve profile,
     ''' the auxiliary pitch circle, both hubs, the bore cut and the keyway.
     ''' </summary>
-    <Browsable(False)> Public Default ReadOnly Property PartCAD(ByVal myAP As AssyPosition, _
+    <Browsable(False)> Public Overrides ReadOnly Property PartCAD(ByVal myAP As AssyPosition, _
                                                                 ByVal blnForDXF As Boolean) As PartFeaturesALL
         Get
 
@@ -1679,7 +1679,7 @@ Imports System.ComponentModel
 
             ' A hub side with zero or negative web thickness is exported as a cut instead of a
             ' boss.
-            If dblWebThicknessSide(1) > 0 Then
+            If dblHubProjectionSide(1) > 0 Then
                 PF.HubRevolve1.IsCut = False
             Else
                 PF.HubRevolve1.IsCut = True
@@ -1692,7 +1692,7 @@ Imports System.ComponentModel
             PF.HubRevolve2.Name = "HubRevolve2"
             PF.HubRevolve2.Degrees = dblAngle
             ' Same rule for side 2: a web thickness of zero or less makes the hub revolve a cut.
-            If dblWebThicknessSide(2) > 0 Then
+            If dblHubProjectionSide(2) > 0 Then
                 PF.HubRevolve2.IsCut = False
             Else
                 PF.HubRevolve2.IsCut = True

@@ -17,7 +17,7 @@ Imports NorlaTo.PartFeaturesALL
     ''' Assembles every CAD feature for this gear: base revolve, tooth-cut sweep, auxiliary sketch,
     ''' circular pattern, both hubs, bore, keyway and joined objects.
     ''' </summary>
-    Public ReadOnly Property PartCAD(ByVal myAP As AssyPosition, ByVal blnForDXF As Boolean) As PartFeaturesALL
+    Public Overrides ReadOnly Property PartCAD(ByVal myAP As AssyPosition, ByVal blnForDXF As Boolean) As PartFeaturesALL
         Get
             ' 360 degrees, so the base, hubs and bore are full revolves.
             Const sngANGLE As Single = 360
@@ -430,12 +430,12 @@ Imports NorlaTo.PartFeaturesALL
     <Category("a Standard"), OrderedPropertyGrid.PropertyOrder(203), Description("Addendum Coefficient is a constant that is divided by the diametral pitch to determine the length of the addendum before any modification.")> Public Property Coefficient_Addendum() As String
         Get
             Dim intIndex As Short = 38
-            Me(intIndex) = ""
+            Me.Item(intIndex) = ""
             If Me.Manufacturing_Method = ManuFacturingMethod.Non_standard Then
                 If Me.dblSpiralAngle < 0.01 Then
-                    If dblAddendumCoef <> 1 Then Me(intIndex) = "The Coefficient_Addendum for a straight bevel gear is normally 1.0"
+                    If dblAddendumCoef <> 1 Then Me.Item(intIndex) = "The Coefficient_Addendum for a straight bevel gear is normally 1.0"
                 Else
-                    If dblAddendumCoef <> 0.85 Then Me(intIndex) = "The Coefficient_Addendum for a spiral bevel gear is normally 0.85"
+                    If dblAddendumCoef <> 0.85 Then Me.Item(intIndex) = "The Coefficient_Addendum for a spiral bevel gear is normally 0.85"
                 End If
 
 
@@ -617,15 +617,15 @@ Imports NorlaTo.PartFeaturesALL
         Get
             Dim intIndex As Short = 13
             If Me.Bevel_Type = BevelType.Spiral And Math.Round(dblSpiralAngle, 4) <> 35 Then
-                Me(intIndex) = "The spiral angle of the bevel gear does not equal 0 or 35 degrees."
+                Me.Item(intIndex) = "The spiral angle of the bevel gear does not equal 0 or 35 degrees."
             Else
-                Me(intIndex) = ""
+                Me.Item(intIndex) = ""
             End If
             intIndex = 22
             If Me.Bevel_Type <> BevelType.Straight Then
-                Me(intIndex) = "Spiral bevel CAD models may be suitable for manufacturing.  Please inspect them carefully using clearance and interference checks at different rotations."
+                Me.Item(intIndex) = "Spiral bevel CAD models may be suitable for manufacturing.  Please inspect them carefully using clearance and interference checks at different rotations."
             Else
-                Me(intIndex) = ""
+                Me.Item(intIndex) = ""
             End If
             Return Format(dblSpiralAngle, "0.0000" & Angle_Units)
         End Get
@@ -1045,9 +1045,9 @@ Imports NorlaTo.PartFeaturesALL
         Get
             Dim intIndex As Short = 14
             If dblPitchDiameter - dblDedendum * 2 < dblBore(Me) Then
-                Me(intIndex) = "The bore diameter may be too large for this gear."
+                Me.Item(intIndex) = "The bore diameter may be too large for this gear."
             Else
-                Me(intIndex) = ""
+                Me.Item(intIndex) = ""
             End If
             Return Format(dblPitchDiameter, strDecimals & LengthUnits)
         End Get
@@ -1175,12 +1175,12 @@ Imports NorlaTo.PartFeaturesALL
         Get
             Dim intIndex As Short = 35
             If m_dblWeb = 0 Then
-                Me(intIndex) = ""
+                Me.Item(intIndex) = ""
             Else
                 If m_dblWeb < 0 Or m_dblWeb > dblApextoBack - dblApexToFace Then
-                    Me(intIndex) = "The web thickness is outside of the acceptable range: 0.000 to " & Format(dblApextoBack - dblApexToFace, strDecimals)
+                    Me.Item(intIndex) = "The web thickness is outside of the acceptable range: 0.000 to " & Format(dblApextoBack - dblApexToFace, strDecimals)
                 Else
-                    Me(intIndex) = ""
+                    Me.Item(intIndex) = ""
                 End If
             End If
             Return Format(dblWeb, strDecimals & LengthUnits)
@@ -1585,9 +1585,9 @@ Imports NorlaTo.PartFeaturesALL
         Get
             Dim intIndex As Short = 27
             If Me.dblHubDiameterSide(1) > 0 And Me.dblHubProjectionSide(1) = 0 Then
-                Me(intIndex) = "There is a hub diameter on side 1 but no projection."
+                Me.Item(intIndex) = "There is a hub diameter on side 1 but no projection."
             Else
-                Me(intIndex) = ""
+                Me.Item(intIndex) = ""
             End If
             Return Format(m_dblStream(1), strDecimals & LengthUnits)
 
@@ -1610,9 +1610,9 @@ Imports NorlaTo.PartFeaturesALL
         Get
             Dim intIndex As Short = 27
             If Me.dblHubDiameterSide(1) > 0 And Me.m_dblHubProjectionSide(1) = 0 Then
-                Me(intIndex) = "There is a hub diameter on side 1 but no projection."
+                Me.Item(intIndex) = "There is a hub diameter on side 1 but no projection."
             Else
-                Me(intIndex) = ""
+                Me.Item(intIndex) = ""
             End If
             Return Format(0, strDecimals & LengthUnits)
         End Get

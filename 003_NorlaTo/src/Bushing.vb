@@ -1244,7 +1244,7 @@ Public Class Bushing
     ''' intSide selects which face of the hub is drawn. The tapered bore is wide on the bushing side
     ''' and narrow on the other.
     ''' </summary>
-    Public ReadOnly Property dblHubBoreDiaShaded(intSide As Short, c) As Double
+    Public ReadOnly Property dblHubBoreDiaShaded(intSide As Short, c As Object) As Double
         Get
             ' 10 or above means a bushing is selected, since None is 0 and every bushing value is
             ' 11 or more. A style numbered below 10 would be drawn as a plain bore.

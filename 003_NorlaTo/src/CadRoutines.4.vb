@@ -22,8 +22,8 @@ Partial Module CadRoutines
     ''' reuses that end's sketch point instead of adding a new one.
     ''' </summary>
     Public Function DrawSketch(objPart As Object, Col As Microsoft.VisualBasic.Collection, ByVal mPlane As PartFeaturesALL.PlanesCI,
-                               objPlane As Object, ByRef objRevolveEntity As Object, strName As String, mAxis As LineCI, mUnits As Double, RotateRad As Single,
-                               blnInternal As Boolean) As Object
+                               objPlane As Object, Optional ByRef objRevolveEntity As Object = Nothing, Optional strName As String = "", Optional mAxis As LineCI = Nothing, Optional mUnits As Double = 1, Optional RotateRad As Single = 0,
+                               Optional blnInternal As Boolean = False) As Object
 
 
         If Col Is Nothing Then Return Nothing

@@ -4,7 +4,7 @@ Imports Inventor
 
 Partial Module CadRoutines
 
-    Private Function PatternCircularCI(objCAD, objPart, strFeature As String, colFeatures As Collection, strAxis As String, objAxis,
+    Private Function PatternCircularCI(objCAD As Object, objPart As Object, strFeature As String, colFeatures As Collection, strAxis As String, objAxis As Object,
                                        intTeeth As Short, dblSpacing As Double,
                                            strName As String, blnGeoPattern As Boolean, PDforSEinUnits As Double)
         'dblSpacing in degrees
@@ -36,8 +36,8 @@ Partial Module CadRoutines
         Return objPattern
     End Function
 
-    Private Function PatternLinearCI(objCAD, objPart, strFeature As String,
-                                     colFeatures As Collection, strAxis As String, objAxis, intTeeth As Short,
+    Private Function PatternLinearCI(objCAD As Object, objPart As Object, strFeature As String,
+                                     colFeatures As Collection, strAxis As String, objAxis As Object, intTeeth As Short,
                                      dblSpacing As Double, strName As String)
 
         Dim objPattern = Nothing
@@ -82,9 +82,9 @@ Partial Module CadRoutines
         Return objPattern
     End Function
 
-    Private Function CreateLineCI(ByVal Part, objBaseSketch,
-    Xs As Double, Ys As Double, Zs As Double, objStartPoint,
-    Xe As Double, Ye As Double, Ze As Double, objEndPoint, mUnits As Double, Construction As Boolean)
+    Private Function CreateLineCI(ByVal Part As Object, objBaseSketch As Object,
+    Xs As Double, Ys As Double, Zs As Double, objStartPoint As Object,
+    Xe As Double, Ye As Double, Ze As Double, objEndPoint As Object, mUnits As Double, Construction As Boolean)
 
         Dim objCAD As Inventor.Application = GetCAD()
         Dim objLine As Inventor.SketchLine = Nothing
@@ -250,7 +250,7 @@ Partial Module CadRoutines
         Return Nothing
     End Function
 
-    Function CreateDoubleEnvelopingToothCut(myCAD, objCadPart, colGuideCurves As GuideCurveSetCI, mUnits As Double, RotateRad As Single) As Collection
+    Function CreateDoubleEnvelopingToothCut(myCAD As Object, objCadPart As Object, colGuideCurves As GuideCurveSetCI, mUnits As Double, Optional RotateRad As Single = 0) As Collection
 
         Dim colGuideCollection As New Collection
         Dim oSplines(4) As SketchSpline3D
@@ -394,7 +394,7 @@ Partial Module CadRoutines
         Return colGuideCollection
     End Function
 
-    Function CreateGuideCurveCI(myCAD, objCadPart, objSketch3D As Sketch3D, colPoints As Collection, myName As String, mUnits As Double)
+    Function CreateGuideCurveCI(myCAD As Object, objCadPart As Object, objSketch3D As Sketch3D, colPoints As Collection, myName As String, mUnits As Double)
         Dim objCurve As SketchSpline3D = Nothing
         Dim objTG As TransientGeometry = objCAD.TransientGeometry
         Dim partCompDef As PartComponentDefinition = objCadPart.ComponentDefinition

@@ -34,7 +34,7 @@ Partial Module CadRoutines
         Dim LastX As Double
         Dim LastY As Double
         Dim objPoints As ObjectCollection
-        Dim objspline1 As SketchSpline
+        Dim objspline1 As Inventor.SketchSpline
         Dim MaxCount As Short
         Dim oPoint2d As Point2d
 
@@ -83,7 +83,7 @@ Partial Module CadRoutines
             Dim oPartDoc As Inventor.PartDocument = objCadPart
             Dim oSketch As Inventor.PlanarSketch
             Dim oPoint2d1 As Point2d = Nothing
-            Dim objSpline3d As SketchSpline
+            Dim objSpline3d As Inventor.SketchSpline
             Dim blnMatch As Boolean
 
             ' In 3D the array holds x, y, z triples. For example, 12 values give intPoints = 3,

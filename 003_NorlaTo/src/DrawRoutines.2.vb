@@ -49,7 +49,7 @@ Partial Module DrawRoutines
                     0, myWorm.dblCenterDistance, myWorm.dblMidPlane,
                     0, 0,
                     -dblNorth, dblWest, myAP.dblX,
-                    myWorm.dblHubDiameterSide(1), myWorm.dblWidthSide(1), myWorm.dblHubFilletSide(1),
+                    myWorm.dblHubDiameterSide(1), myWorm.dblHubProjectionSide(1), myWorm.dblHubFilletSide(1),
                     True,
                     myAP.sngMateAngle, sngEW, sngNS, dblScale)
             ElseIf TypeOf objCom Is Bevel Then
@@ -83,7 +83,7 @@ Partial Module DrawRoutines
                     0, myWorm.dblCenterDistance, myWorm.dblMidPlane,
                     0, 0,
                     -dblNorth, dblWest, myAP.dblX,
-                    myWorm.dblHubDiameterSide(2), myWorm.dblWidthSide(2), myWorm.dblHubFilletSide(2),
+                    myWorm.dblHubDiameterSide(2), myWorm.dblHubProjectionSide(2), myWorm.dblHubFilletSide(2),
                     False,
                     myAP.sngMateAngle, sngEW, sngNS, dblScale)
             ElseIf TypeOf objCom Is Bevel Then
@@ -362,6 +362,44 @@ Partial Module DrawRoutines
         ' The pen is created on every call, so it is disposed here once drawing is done.
         penPitchLine.Dispose()
 
+    End Sub
+
+    ''' <summary>
+    ''' Draws a hub on side 1 (toward -Z) or side 2 (toward +Z) of the gear face at Z, with a
+    ''' fillet at its base. X, Y, Z, sngZX, sngZY, Xc, Yc, Zc are taken as in DrawBoreRev2.
+    ''' </summary>
+    Public Sub DrawHubRevolveRev2(g As Graphics, myPen As Pen, objCom As Object, myAP As AssyPosition,
+                                  X As Double, Y As Double, Z As Double, sngZX As Single, sngZY As Single,
+                                  Xc As Double, Yc As Double, Zc As Double,
+                                  dblHubDia As Double, dblHubLength As Double, dblFillet As Double, blnSide1 As Boolean,
+                                  sngMateAngle As Single, sngEW As Single, sngNS As Single, Scale As Single)
+        If blnSide1 Then
+            DrawHubRevolveBevels(g, myPen, objCom, myAP, X, Y, -Z, sngZX, sngZY, Xc, Yc, Zc, dblHubDia, -dblHubLength, dblFillet,
+                                 blnSide1, sngZY, sngMateAngle, sngEW, sngNS, Scale)
+        Else
+            DrawHubRevolveBevels(g, myPen, objCom, myAP, X, Y, Z, sngZX, sngZY, Xc, Yc, Zc, dblHubDia, dblHubLength, dblFillet,
+                                 blnSide1, sngZY, sngMateAngle, sngEW, sngNS, Scale)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Draws a hub from its base at Z to Z + dblHubLength, tilted by the shaft angle (degrees).
+    ''' </summary>
+    Public Sub DrawHubRevolveBevels(g As Graphics, myPen As Pen, objCom As Object, myAP As AssyPosition,
+                                    X As Double, Y As Double, Z As Double, sngZX As Single, sngZY As Single,
+                                    Xc As Double, Yc As Double, Zc As Double,
+                                    dblHubDia As Double, dblHubLength As Double, dblFillet As Double, blnSide1 As Boolean,
+                                    sngShaftAngle As Single, sngMateAngle As Single, sngEW As Single, sngNS As Single, Scale As Single)
+        Dim points() As PointF = Nothing
+        Dim sngMateRad As Single = CSng(sngMateAngle * PI180)
+        Dim dblZFillet As Double = Z + dblFillet * Math.Sign(dblHubLength)
+        If dblFillet > 0 Then
+            DrawCircle3dRev2(g, myPen, dblHubDia + dblFillet * 2, X, Y, Z, sngZX, sngShaftAngle, Xc, Yc, Zc, sngMateRad, sngEW, sngNS, 60, Scale, 0.25, points)
+            DrawCylinderEdgesRev2(g, myPen, "X"c, dblHubDia + dblFillet * 2, X, Y, Z, dblHubDia, X, Y, dblZFillet, Xc, Yc, Zc, sngShaftAngle, sngMateRad, sngEW, sngNS, Scale)
+        End If
+        DrawCircle3dRev2(g, myPen, dblHubDia, X, Y, dblZFillet, sngZX, sngShaftAngle, Xc, Yc, Zc, sngMateRad, sngEW, sngNS, 60, Scale, 0.25, points)
+        DrawCircle3dRev2(g, myPen, dblHubDia, X, Y, Z + dblHubLength, sngZX, sngShaftAngle, Xc, Yc, Zc, sngMateRad, sngEW, sngNS, 60, Scale, 0.25, points)
+        DrawCylinderEdgesRev2(g, myPen, "X"c, dblHubDia, X, Y, dblZFillet, dblHubDia, X, Y, Z + dblHubLength, Xc, Yc, Zc, sngShaftAngle, sngMateRad, sngEW, sngNS, Scale)
     End Sub
 
 

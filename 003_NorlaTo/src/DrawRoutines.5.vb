@@ -99,7 +99,7 @@ Partial Module DrawRoutines
             End If
             ' Only bushing types from eBushing.A upward have a flange, so only those get flange,
             ' fillet and undercut rings.
-            If B.Mounting_Split_Taper_Bushing >= Bushing.eBushing.A Then
+            If B.Mounting_Split_Taper_Bushing >= Bushing.MountingStyle.B_Bushing_0_500_to_1_938_Bore Then
                 'Outer cylinder of the taper portion of bushing
                 DrawCircle3dRev2(g, penSL, dblOD - dblFillet * 2, dblXc, dblYc, ZTopPLane, 0, sngShaftAngle, _
                                  myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, 60, Scale, 0.25, shpMountingFace)
@@ -320,7 +320,7 @@ Partial Module DrawRoutines
             For j1 = 0 To intNumberOfHoles - 1
                 ' VB "/" is floating division, so j1 / intNumberOfHoles is not truncated even
                 ' though both are Short. With 3 holes the angles are 0, 120 and 240 degrees.
-                Ang = (j1 / intNumberOfHoles) * PI * 2
+                Ang = (j1 / intNumberOfHoles) * Math.PI * 2
                 ' The mate angle is added to the hole angle in radians, so the hole pattern turns
                 ' with the mated part.
                 sinx = Math.Sin(Ang + myAP.sngMateCompensateAngle) * sngBoltCircleRadius
@@ -330,7 +330,7 @@ Partial Module DrawRoutines
                     ' hole and the screw point opposite ways.
                     DrawTappedHoleRev2(g, penSL, -intSides, "Z", sngTapSize, sngTapDrill, sngTapDrillDepth, sngTapDepth, 2.059, sinx, cosx, B.dblMountingDistance, 0, _
                                        sngShaftAngle, dblXc, dblYc, 0, sngModifiedTurnedZ, 0, sngEW, sngNS, sngScale)
-                    If B.Mounting_Split_Taper_Bushing >= Bushing.eBushing.A Then
+                    If B.Mounting_Split_Taper_Bushing >= Bushing.MountingStyle.B_Bushing_0_500_to_1_938_Bore Then
                         ' The screw head sits at the mounting face plus the signed undercut and
                         ' flange thickness.
                         DrawHexScrew3dRev2(g, penSL, intSides, sngTapSize, dblFlangeThickness, dblFlangeThickness + dblUC, sinx, cosx, B.dblMountingDistance + dblUC + dblFlangeThickness, 0, _
@@ -339,7 +339,7 @@ Partial Module DrawRoutines
                 Else
                     DrawTappedHoleRev2(g, penSL, -intSides, "Z", sngTapSize, sngTapDrill, sngTapDrillDepth, sngTapDepth, 2.059, sinx, cosx, B.dblApexToFace, 0, _
                                       sngShaftAngle, dblXc, dblYc, 0, sngModifiedTurnedZ, 0, sngEW, sngNS, sngScale)
-                    If B.Mounting_Split_Taper_Bushing >= Bushing.eBushing.A Then
+                    If B.Mounting_Split_Taper_Bushing >= Bushing.MountingStyle.B_Bushing_0_500_to_1_938_Bore Then
                         DrawHexScrew3dRev2(g, penSL, intSides, sngTapSize, dblFlangeThickness, dblFlangeThickness + dblUC, sinx, cosx, B.dblApexToFace + dblUC + dblFlangeThickness, 0, _
                                        sngShaftAngle, dblXc, dblYc, 0, 0, myAP.sngMateCompensateAngle, sngEW, sngNS, B.Inch, sngScale)
                     End If

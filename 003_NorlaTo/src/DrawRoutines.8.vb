@@ -715,6 +715,22 @@ Partial Module DrawRoutines
             If Points.Length > 1 Then G.DrawCurve(myPen, Points, Tension)
         End If
     End Sub
+    Sub DrawLine3d(ByVal g As Graphics, ByVal myPen As Pen, ByVal x1 As Double, ByVal y1 As Double, ByVal z1 As Double, _
+                   ByVal x2 As Double, ByVal y2 As Double, ByVal z2 As Double, ByVal xc As Double, ByVal yc As Double, ByVal zc As Double, _
+                   ByVal sngMateAngle As Single, ByVal sngEW As Single, ByVal sngNS As Single, ByVal myRotationRadians As Single, _
+                   ByVal Scale As Single, ByVal Direction As Short)
+        'same projection as DrawCirclePoint3d: z plane reversed, only the z centre applied
+        Dim myX1, myY1, myZ1, myX2, myY2, myZ2 As Double
+        RotatePoint3dWithOrigin(x1, y1, -z1, myX1, myY1, myZ1, xc, yc, -zc, sngMateAngle, sngEW, sngNS, myRotationRadians, Scale, Direction)
+        RotatePoint3dWithOrigin(x2, y2, -z2, myX2, myY2, myZ2, xc, yc, -zc, sngMateAngle, sngEW, sngNS, myRotationRadians, Scale, Direction)
+        g.DrawLine(myPen, CSng(myX1 * Scale), CSng(myY1 * Scale), CSng(myX2 * Scale), CSng(myY2 * Scale))
+    End Sub
+    Sub DrawLine3dRev1(ByVal g As Graphics, ByVal myPen As Pen, ByVal x1 As Double, ByVal y1 As Double, ByVal z1 As Double, _
+                       ByVal x2 As Double, ByVal y2 As Double, ByVal z2 As Double, ByVal xc As Double, ByVal yc As Double, ByVal zc As Double, _
+                       ByVal sngEW As Single, ByVal sngNS As Single, ByVal myRotationRadians As Single, _
+                       ByVal Scale As Single, ByVal Direction As Short)
+        DrawLine3dRev2(g, myPen, x1, y1, z1, x2, y2, z2, 0, 0, xc, yc, zc, sngEW, sngNS, myRotationRadians, Scale, Direction)
+    End Sub
     Sub DrawLine3dRev2(ByVal g As Graphics, ByVal myPen As Pen, ByVal x1 As Double, ByVal y1 As Double, _
                        ByVal z1 As Double, ByVal x2 As Double, ByVal y2 As Double, ByVal z2 As Double, ByVal sngZX As Single, _
                        ByVal sngZY As Single, ByVal xc As Double, ByVal yc As Double, ByVal zc As Double, _

@@ -633,7 +633,7 @@ Partial Module DrawRoutines
                         Xc As Double, Yc As Double, Zod As Double, Zid As Double, PositiveSide As Boolean,
                         sngMateAngle As Single, sngEW As Single, sngNS As Single,
                         NumOfPnts As Integer,
-                        Scale As Single, Tension As Single, CenterMark As Boolean, Transperent As Integer)
+                        Scale As Single, Tension As Single, CenterMark As Boolean, Optional Transperent As Integer = 0)
 
         Dim iAng As Single
 
@@ -872,6 +872,31 @@ Partial Module DrawRoutines
         'now draw the circle
         DrawCircle(x * Scale, y * Scale, 0.03, 1, myPen, g)
 
+    End Sub
+
+    Public Sub DrawCircle(x As Single, y As Single, r As Single, w As Single, myPen As Pen, g As Graphics)
+        'circle of radius r about (x, y), line w pixels wide
+        Dim myCirclePen As New Pen(myPen.Color, w / g.DpiX)
+        g.DrawEllipse(myCirclePen, x - r, y - r, r * 2, r * 2)
+        myCirclePen.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Marks a centre with a small cross, projected as in DrawCirclePoint3d.
+    ''' </summary>
+    Public Sub DrawCenterPoint2DRev2(g As Graphics, x1 As Single, y1 As Single, z1 As Single, sngMateAngle As Single,
+           sngEW As Single, sngNS As Single, Scale As Single)
+        Dim x, y, z As Double
+        Dim myPen As New Pen(Color.FromArgb(objOptions.Color_Pitch_Line_Intensity.GetHashCode, objOptions.Color_Pitch_Line), 1 / g.DpiX)
+        RotatePoint3dWithOrigin(x1, y1, -z1, x, y, z, 0, 0, 0, sngMateAngle, sngEW, sngNS, 0, Scale, 1)
+        g.DrawLine(myPen, CSng(x * Scale - 0.1), CSng(y * Scale), CSng(x * Scale + 0.1), CSng(y * Scale))
+        g.DrawLine(myPen, CSng(x * Scale), CSng(y * Scale - 0.1), CSng(x * Scale), CSng(y * Scale + 0.1))
+        myPen.Dispose()
+    End Sub
+
+    Public Sub DrawCenterPoint3D(g As Graphics, x1 As Single, y1 As Single, z1 As Single, sngMateAngle As Single,
+           sngEW As Single, sngNS As Single, Scale As Single)
+        DrawCenterPoint2DRev2(g, x1, y1, z1, sngMateAngle, sngEW, sngNS, Scale)
     End Sub
 
 #End Region

@@ -55,6 +55,19 @@
         Pierce
         TwoLineAngle
     End Enum
+    ''' <summary>
+    ''' Arc direction as ArcByCSECI.Direction holds it: 1 clockwise, -1 counterclockwise.
+    ''' </summary>
+    Public Enum Direction
+        Clockwise = 1
+        Counterclockwise = -1
+    End Enum
+    ''' <summary>
+    ''' Index into Restraint().
+    ''' </summary>
+    Public Enum RestraintLocations
+        Start = 0
+    End Enum
 
     Private m_blnConst As Boolean
     Private m_ClosingMate As Restraints
@@ -76,6 +89,33 @@
     ''' Default property, so entity(i) reads DimensionType(i).
     ''' </summary>
     Default Public Property DimensionType(ByVal Index As Short) As DimensionOrient
+        Get
+            Return m_enmDimensionType(Index)
+        End Get
+        Set(ByVal Value As DimensionOrient)
+            m_enmDimensionType(Index) = Value
+        End Set
+    End Property
+    ''' <summary>
+    ''' Orient, Dimension and DimensionOrientation are other names of DimensionType.
+    ''' </summary>
+    Public Property Orient(ByVal Index As Short) As DimensionOrient
+        Get
+            Return m_enmDimensionType(Index)
+        End Get
+        Set(ByVal Value As DimensionOrient)
+            m_enmDimensionType(Index) = Value
+        End Set
+    End Property
+    Public Property Dimension(ByVal Index As Short) As DimensionOrient
+        Get
+            Return m_enmDimensionType(Index)
+        End Get
+        Set(ByVal Value As DimensionOrient)
+            m_enmDimensionType(Index) = Value
+        End Set
+    End Property
+    Public Property DimensionOrientation(ByVal Index As Short) As DimensionOrient
         Get
             Return m_enmDimensionType(Index)
         End Get
@@ -805,6 +845,11 @@ End Class
         End Set
     End Property
 
+    Public ReadOnly Property Item(ByVal Index As Integer) As Double
+        Get
+            Return dblPlaneDist(Index)
+        End Get
+    End Property
     Default Public Property dblPlaneDist(ByVal Index As Integer) As Double
         Get
             ' An Index at or past the end returns Nothing, which for Double is 0.0. A negative

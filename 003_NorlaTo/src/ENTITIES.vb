@@ -162,6 +162,14 @@ Public Class PartFeaturesALL
         ActiveSketch = 9
         HelicalRackPlane = 10
         WormGearToothByWormAxis = 11
+        kYZPlane = 3
+        RevolveBase_SidePlane = 3
+    End Enum
+    ''' <summary>
+    ''' Extrude sides, as ExtrudeCI.intSideSE holds them.
+    ''' </summary>
+    Public Enum SideSE
+        BothSide_dblDepth1_D2 = 2
     End Enum
     ''' <summary>
     ''' All fields here are NonSerialized too. After runtime deserialization every feature

@@ -450,7 +450,7 @@ ReSearch:
         Dim TempDiffZ As Double
         Dim ResultX As Double
         Dim ResultY As Double
-        Dim P1 As Point2D
+        Dim P1 As Inventor.Point2d
         Dim dblErr As Double
         Dim dblErrX As Double
         Dim dblErrY As Double

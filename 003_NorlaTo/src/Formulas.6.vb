@@ -38,7 +38,7 @@ Partial Module Formulas
                 ' Any profile modification sends an external spur to the tip-relief routine, so it
                 ' takes precedence over a tip radius set at the same time.
                 Select Case qd.Modification_Profile_APL_Type
-                    Case Spur.Modification_Profile_APL_Typex.None
+                    Case ToothProfileModification.None
                     Case Else
                         GetInvoluteArrayWithTipRelief(S, Involute, intStep, AddendumFactor, sngShrinkage, dblDrop, Pass)
                         Exit Sub

@@ -608,7 +608,7 @@ Partial Public Class GearBelt
     End Sub
 
     <System.ComponentModel.Browsable(False)>
-    Public Overloads Default ReadOnly Property PartCAD(ByVal myAP As AssyPosition, ByVal blnForDXF As Boolean) As PartFeaturesALL
+    Public Overloads Overrides ReadOnly Property PartCAD(ByVal myAP As AssyPosition, ByVal blnForDXF As Boolean) As PartFeaturesALL
         Get
             Const SngDegrees As Single = 360
 
@@ -713,7 +713,7 @@ Partial Public Class GearBelt
             thePartFeatures.HubRevolve1.Degrees = SngDegrees
             ' A hub side whose Me(n) value is not positive becomes a cut instead of added
             ' material.
-            If Me(1) > 0 Then
+            If dblHubProjectionSide(1) > 0 Then
                 thePartFeatures.HubRevolve1.IsCut = False
             Else
                 thePartFeatures.HubRevolve1.IsCut = True
@@ -724,7 +724,7 @@ Partial Public Class GearBelt
             thePartFeatures.HubRevolve2.SketchCI.SketchName = "HubSketchSide2"
             thePartFeatures.HubRevolve2.Name = "HubRevolve2"
             thePartFeatures.HubRevolve2.Degrees = SngDegrees
-            If Me(2) > 0 Then
+            If dblHubProjectionSide(2) > 0 Then
                 thePartFeatures.HubRevolve2.IsCut = False
             Else
                 thePartFeatures.HubRevolve2.IsCut = True

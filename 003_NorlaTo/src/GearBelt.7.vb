@@ -10,11 +10,11 @@ Partial Public Class GearBelt
     <NonSerialized()> Private m_colToothEntities As Collection
     <NonSerialized()> Private m_colAuxiliarySketch As Collection
 
-    Public WriteOnly Property colToothEntities(ByVal blnForDXF As Boolean) As Collection
-        Set(ByVal Value As Collection)
-            m_colToothEntities = Value
-        End Set
-    End Property
+    'Public WriteOnly Property colToothEntities(ByVal blnForDXF As Boolean) As Collection
+    '    Set(ByVal Value As Collection)
+    '        m_colToothEntities = Value
+    '    End Set
+    'End Property
 
     ''' <summary>
     ''' Hidden from the property grid. The getter builds a new collection on every call and does not

@@ -77,15 +77,15 @@ Partial Public Class GearBelt
         ' The factor is a Single. When Inch is 1, lengths are divided by 25.4, otherwise they are
         ' multiplied by 25.4, so a bore of 25.4 becomes 1.0.
         If Inch = 1.0F Then dblUnitConvert = 1.0F / 25.4F Else dblUnitConvert = 25.4F
-        dblBore *= dblUnitConvert
+        dblBore(Me) *= dblUnitConvert
         dblBoreChamfer *= dblUnitConvert
         ' Only hub sides 1 and 2 are scaled; index 0 is left as it is.
         dblHubDiameterSide(1) *= dblUnitConvert
         dblHubFilletSide(1) *= dblUnitConvert
-        HubThickness(1) *= dblUnitConvert
+        dblHubProjectionSide(1) *= dblUnitConvert
         dblHubDiameterSide(2) *= dblUnitConvert
         dblHubFilletSide(2) *= dblUnitConvert
-        HubThickness(2) *= dblUnitConvert
+        dblHubProjectionSide(2) *= dblUnitConvert
     End Sub
 
 #End Region
@@ -158,17 +158,17 @@ Partial Public Class GearBelt
             ' branches compare against the BeltPitch declaration order and the first match wins,
             ' so changing that order changes which pitches are flagged.
             With m_strBeltPitch
-                If .CompareTo(BeltPitch.Inch_Chain) <= 0 Then
-                    Me(Note) = ""
+                If .CompareTo(BeltPitch.XH_Pitch_0_875in) <= 0 Then
+                    Me.Item(Note) = ""
                 ElseIf .CompareTo(BeltPitch.HTD_8mm) = 0 Then
-                    Me(Note) = "Timing belt CAD models of the active component is not suitable for manufacturing.  Please use it for documentation purposes only."
+                    Me.Item(Note) = "Timing belt CAD models of the active component is not suitable for manufacturing.  Please use it for documentation purposes only."
                 ElseIf .CompareTo(BeltPitch.HTD_14mm) = 0 Then
-                    Me(Note) = "Timing belt CAD models of the active component is not suitable for manufacturing.  Please use it for documentation purposes only."
+                    Me.Item(Note) = "Timing belt CAD models of the active component is not suitable for manufacturing.  Please use it for documentation purposes only."
                 ElseIf .CompareTo(BeltPitch.L_Pitch_0_375in) < 0 Then
-                    Me(Note) = "Timing belt CAD models of the active component is not suitable for manufacturing.  Please use it for documentation purposes only."
+                    Me.Item(Note) = "Timing belt CAD models of the active component is not suitable for manufacturing.  Please use it for documentation purposes only."
                 ElseIf .CompareTo(BeltPitch.HTD_14mm) <= 0 Then
-                    Me(Note) = "Timing belt CAD models of the active component is not suitable for manufacturing.  Please use it for documentation purposes only."
-                Else : Me(Note) = ""
+                    Me.Item(Note) = "Timing belt CAD models of the active component is not suitable for manufacturing.  Please use it for documentation purposes only."
+                Else : Me.Item(Note) = ""
                 End If
             End With
             Return Format(dblPitchDiameter, strDecimals & LengthUnits)
@@ -407,7 +407,7 @@ Partial Public Class GearBelt
                     Return intNumberOfTeeth * sHTS_PitchRatio * Inch
                 ElseIf .CompareTo(BeltPitch.HTD_14mm) <= 0 Then
                     Return intNumberOfTeeth * sHTS_PitchRatio * Inch
-                ElseIf .CompareTo(BeltPitch.Potrero) <= 0 Then
+                ElseIf .CompareTo(BeltPitch.T_20_Form_N_DIN_7721) <= 0 Then
                     Return GetDIN7721PitchDiameter()
                 ElseIf .CompareTo(BeltPitch.Gates_PowerGrip_GT_14mm) <= 0 Then
                     Return dblPitch * intNumberOfTeeth / PI

@@ -550,6 +550,20 @@ Public Enum LoadingType
     Loading_at_HPSTC = 1
 End Enum
 
+''' <summary>
+''' Message slots (Mating.Item) of the component cautions.
+''' </summary>
+Public Class ciErrorsWarningsAndMessages
+    Public Enum ciMessage As Short
+        Caution_Rack_Addendum_Modification_Doesnt_Equal_Mating_Gear = 60
+        Caution_Tooth_Thickness_Doesnt_Comply_With_PGT_Standard = 61
+    End Enum
+End Class
+
+Public Enum ciProperty As Short
+    Caution_Using_Manual_Pin_Diameter = 62
+End Enum
+
 Public Enum ToothProfileModification
     ''' <summary>
     ''' None is 0, so an unset value means no profile modification.

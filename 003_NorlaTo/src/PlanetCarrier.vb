@@ -218,7 +218,7 @@ Option Explicit On
                 Line.Xe = dblXE
                 Line.Ye = dblYE
                 Line.Restraint(0) = EntitiesCI.Restraints.Horizontal
-                Line.DimensionOrient(0) = EntitiesCI.DimensionOrient.Vertical
+                Line.DimensionType(0) = EntitiesCI.DimensionOrient.Vertical
                 Line.DimensionPartner(0) = 0
 
 
@@ -231,8 +231,8 @@ Option Explicit On
                 Arc.Xc = 0.0#
                 Arc.Yc = 0.0#
                 Arc.Direction = 1
-                Arc.DimensionOrient(0) = EntitiesCI.DimensionOrient.Diameter
-                Arc.DimensionOrient(1) = EntitiesCI.DimensionOrient.Tangent
+                Arc.DimensionType(0) = EntitiesCI.DimensionOrient.Diameter
+                Arc.DimensionType(1) = EntitiesCI.DimensionOrient.Tangent
                 Arc.DimensionPartner(1) = 1
 
                 Call cCollection.Add(New LineCI)
@@ -242,7 +242,7 @@ Option Explicit On
                 Line.Xe = dblXS
                 Line.Ye = dblYS
                 Line.Restraint(0) = EntitiesCI.Restraints.Horizontal
-                Line.DimensionOrient(0) = EntitiesCI.DimensionOrient.Vertical
+                Line.DimensionType(0) = EntitiesCI.DimensionOrient.Vertical
                 Line.DimensionPartner(0) = 0
 
             ElseIf intPlanets = 2 Then
@@ -256,7 +256,7 @@ Option Explicit On
                 Line.Xe = dblXE
                 Line.Ye = dblYE
                 Line.Restraint(0) = EntitiesCI.Restraints.Horizontal
-                Line.DimensionOrient(0) = EntitiesCI.DimensionOrient.Vertical
+                Line.DimensionType(0) = EntitiesCI.DimensionOrient.Vertical
                 Line.DimensionPartner(0) = 0
 
                 Call cCollection.Add(New ArcByCSECI)
@@ -268,8 +268,8 @@ Option Explicit On
                 Arc.Xc = 0.0#
                 Arc.Yc = 0.0#
                 Arc.Direction = 1
-                Arc.DimensionOrient(0) = EntitiesCI.DimensionOrient.Diameter
-                Arc.DimensionOrient(1) = EntitiesCI.DimensionOrient.Tangent
+                Arc.DimensionType(0) = EntitiesCI.DimensionOrient.Diameter
+                Arc.DimensionType(1) = EntitiesCI.DimensionOrient.Tangent
                 Arc.DimensionPartner(1) = 1
 
                 Call cCollection.Add(New LineCI)
@@ -279,7 +279,7 @@ Option Explicit On
                 Line.Xe = -dblXS
                 Line.Ye = 0.0#
                 Line.Restraint(0) = EntitiesCI.Restraints.Horizontal
-                Line.DimensionOrient(0) = EntitiesCI.DimensionOrient.Vertical
+                Line.DimensionType(0) = EntitiesCI.DimensionOrient.Vertical
                 Line.DimensionPartner(0) = 0
 
                 Call cCollection.Add(New LineCI)
@@ -289,7 +289,7 @@ Option Explicit On
                 Line.Xe = -dblXE
                 Line.Ye = -dblYE
                 Line.Restraint(0) = EntitiesCI.Restraints.Horizontal
-                Line.DimensionOrient(0) = EntitiesCI.DimensionOrient.Vertical
+                Line.DimensionType(0) = EntitiesCI.DimensionOrient.Vertical
                 Line.DimensionPartner(0) = 0
 
                 Call cCollection.Add(New ArcByCSECI)
@@ -301,8 +301,8 @@ Option Explicit On
                 Arc.Xc = 0.0#
                 Arc.Yc = 0.0#
                 Arc.Direction = 1
-                Arc.DimensionOrient(0) = EntitiesCI.DimensionOrient.Diameter
-                Arc.DimensionOrient(1) = EntitiesCI.DimensionOrient.Tangent
+                Arc.DimensionType(0) = EntitiesCI.DimensionOrient.Diameter
+                Arc.DimensionType(1) = EntitiesCI.DimensionOrient.Tangent
                 Arc.DimensionPartner(1) = 1
 
                 Call cCollection.Add(New LineCI)
@@ -312,7 +312,7 @@ Option Explicit On
                 Line.Xe = dblXS
                 Line.Ye = 0.0#
                 Line.Restraint(0) = EntitiesCI.Restraints.Horizontal
-                Line.DimensionOrient(0) = EntitiesCI.DimensionOrient.Vertical
+                Line.DimensionType(0) = EntitiesCI.DimensionOrient.Vertical
                 Line.DimensionPartner(0) = 0
 
             ElseIf intPlanets > 2 Then
@@ -418,7 +418,7 @@ Option Explicit On
             myLine.Xe = 0.0#
             myLine.Ye = SKT_Radius
             myLine.Restraint(0) = EntitiesCI.Restraints.Vertical
-            myLine.DimensionOrient(0) = EntitiesCI.DimensionOrient.Horizontal
+            myLine.DimensionType(0) = EntitiesCI.DimensionOrient.Horizontal
             myLine.DimensionPartner(0) = 0
             myLine.DimensionName(0) = "Side1"
             myLine.DimX(0) = SKT_Radius / 2
@@ -431,7 +431,7 @@ Option Explicit On
             myLine.Xe = SKT_Thickness
             myLine.Ye = SKT_Radius
             myLine.Restraint(0) = EntitiesCI.Restraints.Horizontal
-            myLine.DimensionOrient(0) = EntitiesCI.DimensionOrient.Vertical
+            myLine.DimensionType(0) = EntitiesCI.DimensionOrient.Vertical
             myLine.DimensionPartner(0) = 0
             myLine.DimensionName(0) = "OutsideRadius"
             myLine.DimX(0) = SKT_Thickness * 2
@@ -444,7 +444,7 @@ Option Explicit On
             myLine.Xe = SKT_Thickness
             myLine.Ye = 0.0#
             myLine.Restraint(0) = EntitiesCI.Restraints.Vertical
-            myLine.DimensionOrient(0) = EntitiesCI.DimensionOrient.Horizontal
+            myLine.DimensionType(0) = EntitiesCI.DimensionOrient.Horizontal
             myLine.DimensionName(0) = "Side2"
             myLine.DimX(0) = SKT_Radius / 2
             myLine.DimY(0) = -SKT_Thickness / 2

@@ -169,7 +169,7 @@ Public Class SplineInternal
             If Not (m_strStandard = InternationalStandard.DIN_5480) And Value = InternationalStandard.DIN_5480 Then
                 ' When the current module and tooth count fail the DIN check, the part is reset to
                 ' diametral pitch 12.7 (module 25.4 / 12.7 = 2) with 16 teeth.
-                If Not Formulas.blnDINTeethCheck(dblModule, intNumberOfTeeth) Then
+                If Formulas.dblDINRefDiaByTeeth(dblModule, intNumberOfTeeth)(0) = 0 Then
                     dblDiametralPitch = 12.7
                     intNumberOfTeeth = 16
                     m_dblAddModCoef = -0.2
@@ -738,7 +738,7 @@ Public Class SplineInternal
             ElseIf Standard = InternationalStandard.DIN_5480 Then
                 ' DIN 5480 first checks the count against the module. Only an accepted count
                 ' triggers the reference-diameter choice and the new coefficient below.
-                If Not Formulas.blnDINTeethCheck(dblModule, Value) Then
+                If Formulas.dblDINRefDiaByTeeth(dblModule, Value)(0) = 0 Then
                     MessageBox.Show("Value is outside of the preferred series.", "NorlaTo")
                 Else
                     m_intNumberofTeeth = Value

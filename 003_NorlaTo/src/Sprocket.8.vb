@@ -390,7 +390,7 @@ Partial Public Class Sprocket : Inherits HubBore
     ''' Builds the revolve, tooth cut, pattern, hub, bore and keyway features. Units are taken from
     ''' Inch.
     ''' </summary>
-    Public ReadOnly Property PartCAD(ByVal myAP As AssyPosition, ByVal blnForDXF As Boolean) As PartFeaturesALL
+    Public Overrides ReadOnly Property PartCAD(ByVal myAP As AssyPosition, ByVal blnForDXF As Boolean) As PartFeaturesALL
         Get
             Dim sngDegrees As Single = 360
             Dim PF As New PartFeaturesALL
@@ -469,7 +469,7 @@ Partial Public Class Sprocket : Inherits HubBore
             PF.HubRevolve1.Name = "HubRevolve1"
             PF.HubRevolve1.Degrees = sngDegrees
             ' When Me(1) is not positive, the side-1 hub revolve becomes a cut.
-            If Me(1) > 0 Then
+            If dblHubProjectionSide(1) > 0 Then
                 PF.HubRevolve1.IsCut = False
             Else
                 PF.HubRevolve1.IsCut = True
@@ -479,7 +479,7 @@ Partial Public Class Sprocket : Inherits HubBore
             PF.HubRevolve2.SketchCI.SketchName = "HubSketchSide2"
             PF.HubRevolve2.Name = "HubRevolve2"
             PF.HubRevolve2.Degrees = sngDegrees
-            If Me(2) > 0 Then
+            If dblHubProjectionSide(2) > 0 Then
                 PF.HubRevolve2.IsCut = False
             Else
                 PF.HubRevolve2.IsCut = True

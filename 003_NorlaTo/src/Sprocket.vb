@@ -201,12 +201,12 @@ Partial Public Class Sprocket
                 ' Rounding to 5 places means any pitch whose magnitude is below 0.000005 counts as
                 ' zero.
                 If Math.Round(dblChainPitch, 5) = 0 Then
-                    Me(intRID) = "Special geometry ASA is specified but the chain pitch is set to 0.0000."
+                    Me.Item(intRID) = "Special geometry ASA is specified but the chain pitch is set to 0.0000."
                 Else
-                    Me(intRID) = ""
+                    Me.Item(intRID) = ""
                 End If
             Else
-                Me(intRID) = ""
+                Me.Item(intRID) = ""
             End If
             Chain_Pitch = Format(dblChainPitch, strDecimals & LengthUnits)
         End Get
@@ -248,12 +248,12 @@ Partial Public Class Sprocket
             ' This works like the pitch check but uses slot 48 for a zero roller diameter.
             If Chain_Number = ChainNumber.Special_geometry_ASA Then
                 If Math.Round(dblRollerDiameter, 5) = 0 Then
-                    Me(intRID) = "Special geometry ASA is specified but the roller diameter is set to 0.0000."
+                    Me.Item(intRID) = "Special geometry ASA is specified but the roller diameter is set to 0.0000."
                 Else
-                    Me(intRID) = ""
+                    Me.Item(intRID) = ""
                 End If
             Else
-                Me(intRID) = ""
+                Me.Item(intRID) = ""
             End If
             Roller_Diameter = Format(dblRollerDiameter, strDecimals & LengthUnits)
         End Get
@@ -280,12 +280,12 @@ Partial Public Class Sprocket
             If intNumberOfStrands > 1 Then
                 ' The check reads intNumberOfStrands, and the return uses the field directly.
                 If Me(m_intSeries) = 0 Then
-                    Me(intRID) = "Heavy duty series with multi-strand is not available with this chain number."
+                    Me.Item(intRID) = "Heavy duty series with multi-strand is not available with this chain number."
                 Else
-                    Me(intRID) = ""
+                    Me.Item(intRID) = ""
                 End If
             Else
-                Me(intRID) = ""
+                Me.Item(intRID) = ""
             End If
             Return m_intNumberOfStrands
         End Get
@@ -433,7 +433,7 @@ Partial Public Class Sprocket
                 Me.dblHubDiameterSide(intCount) *= sngFactor
                 Me.dblHubFilletSide(intCount) *= sngFactor
 
-                Me(intCount) *= sngFactor
+                Me.dblHubProjectionSide(intCount) *= sngFactor
             Next
         End If
     End Sub
@@ -492,12 +492,12 @@ Partial Public Class Sprocket
             ' Dimension slot 0 sizes the circle by its diameter. Slot 1 makes it concentric with
             ' partner 0.
             Circle0.DimensionName(0) = "PitchDiameter"
-            Circle0.DimensionOrient(0) = EntitiesCI.DimensionOrient.Diameter
+            Circle0.DimensionType(0) = EntitiesCI.DimensionOrient.Diameter
             Circle0.DimX(0) = dblPitchDiameter
             Circle0.DimY(0) = dblPitchDiameter
             Circle0.Construction = True
 
-            Circle0.DimensionOrient(1) = EntitiesCI.DimensionOrient.Concentric
+            Circle0.DimensionType(1) = EntitiesCI.DimensionOrient.Concentric
             Circle0.DimensionPartner(1) = 0
 
             colAuxiliarySketch = xrefColl

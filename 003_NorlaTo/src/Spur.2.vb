@@ -115,17 +115,17 @@ Partial Public Class Spur
             Dim intParameter As Short = 33
             Dim dblMaximum As Double
             If External_Internal_Rack = ExternalInternalRack.Internal Then
-                Me(intParameter) = ""
+                Me.Item(intParameter) = ""
             ElseIf External_Internal_Rack = ExternalInternalRack.Face Then
-                Me(intParameter) = ""
+                Me.Item(intParameter) = ""
             Else
                 ' The warning is raised when the specified major diameter exceeds the involute tip
                 ' diameter, since the actual tooth ends short of it.
                 dblMaximum = GetInvoluteTipDiameter(Me)
                 If dblMajorDiameter > dblMaximum Then
-                    Me(intParameter) = "The actual outside diameter is less than the specified diameter because of tooth shortening."
+                    Me.Item(intParameter) = "The actual outside diameter is less than the specified diameter because of tooth shortening."
                 Else
-                    Me(intParameter) = ""
+                    Me.Item(intParameter) = ""
                 End If
             End If
             ' For a face gear the displayed major diameter is derived, not stored: pitch diameter
@@ -205,24 +205,24 @@ Partial Public Class Spur
             Dim intParameter As Short = 19
             If External_Internal_Rack = ExternalInternalRack.Internal Then
                 If dblMinorDiameter < dblBaseDiameter Then
-                    Me(intParameter) = "The base diameter of the internal gear is larger than the minor diameter."
+                    Me.Item(intParameter) = "The base diameter of the internal gear is larger than the minor diameter."
                 Else
-                    Me(intParameter) = ""
+                    Me.Item(intParameter) = ""
                 End If
             Else
-                Me(intParameter) = ""
+                Me.Item(intParameter) = ""
             End If
             intParameter = 43
             If External_Internal_Rack = ExternalInternalRack.External Then
                 If dblMinorDiameter < dblBore(Me) Then
-                    Me(intParameter) = "The bore is larger than the minor diameter."
+                    Me.Item(intParameter) = "The bore is larger than the minor diameter."
                 Else
-                    Me(intParameter) = ""
+                    Me.Item(intParameter) = ""
                 End If
             ElseIf External_Internal_Rack = ExternalInternalRack.Face Then
-                Me(intParameter) = ""
+                Me.Item(intParameter) = ""
             Else
-                Me(intParameter) = ""
+                Me.Item(intParameter) = ""
             End If
             ' A face gear shows its pitch diameter as the minor diameter, so the pair of minor and
             ' major diameters spans the face width radially.
@@ -301,12 +301,12 @@ Partial Public Class Spur
             Dim intParameter As Short = 20
             If External_Internal_Rack = ExternalInternalRack.Rack Then
                 If dblPitchDepthRack <= dblDedendum Then
-                    Me(intParameter) = "Pitch depth of rack is less than or equal to the dedendum."
+                    Me.Item(intParameter) = "Pitch depth of rack is less than or equal to the dedendum."
                 Else
-                    Me(intParameter) = ""
+                    Me.Item(intParameter) = ""
                 End If
             Else
-                Me(intParameter) = ""
+                Me.Item(intParameter) = ""
             End If
             Return Format(dblPitchDepthRack, strDecimals & LengthUnits)
         End Get
@@ -329,12 +329,12 @@ Partial Public Class Spur
             Dim intParameter As Short = 21
             If External_Internal_Rack = ExternalInternalRack.Internal Then
                 If dblBlankOD <= dblMajorDiameter Then
-                    Me(intParameter) = "The blank diameter is less than or equal to the major diameter."
+                    Me.Item(intParameter) = "The blank diameter is less than or equal to the major diameter."
                 Else
-                    Me(intParameter) = ""
+                    Me.Item(intParameter) = ""
                 End If
             Else
-                Me(intParameter) = ""
+                Me.Item(intParameter) = ""
             End If
             ' Other gear types show n/a, but the setter still stores whatever is entered.
             If External_Internal_Rack = ExternalInternalRack.Internal Then
@@ -813,9 +813,9 @@ Partial Public Class Spur
             ' allows up to about 0.0982 without a warning. Slot 15 is rewritten on every read.
             Dim intParameter As Short = 15
             If dblBacklash > dblCirclePitch / 4 Then
-                Me(intParameter) = "The backlash is greater than 1/4 of the circular pitch."
+                Me.Item(intParameter) = "The backlash is greater than 1/4 of the circular pitch."
             Else
-                Me(intParameter) = ""
+                Me.Item(intParameter) = ""
             End If
             Return Format(dblBacklash, strDecimals & LengthUnits)
         End Get

@@ -451,11 +451,11 @@ Partial Public Class Spur
             ' setter writes, is used only for the other standards.
             Select Case Gear_Standard.GetHashCode
 
-                Case Standards.CUSTOM_1
+                Case Standards.Company_Standard_1
                     Return objDraleLor.objCS1.dblClearanceAdditional
-                Case Standards.CUSTOM_2
+                Case Standards.Company_Standard_2
                     Return objDraleLor.objCS2.dblClearanceAdditional
-                Case Standards.CUSTOM_3
+                Case Standards.Company_Standard_3
                     Return objDraleLor.objCS3.dblClearanceAdditional
                 Case Else
                     Return Me.m_dblClearanceAdditional
@@ -601,13 +601,13 @@ Partial Public Class Spur
 
                     Return 0.375
 
-                Case Standards.CUSTOM_1
+                Case Standards.Company_Standard_1
                     Return objDraleLor.objCS1.dblFilletCoefficient
 
-                Case Standards.CUSTOM_2
+                Case Standards.Company_Standard_2
                     Return objDraleLor.objCS2.dblFilletCoefficient
 
-                Case Standards.CUSTOM_3
+                Case Standards.Company_Standard_3
                     Return objDraleLor.objCS3.dblFilletCoefficient
 
                 Case Else

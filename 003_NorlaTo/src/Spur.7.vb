@@ -335,13 +335,13 @@ Partial Public Class Spur
                 Case Standards.U_of_M_Rack, Standards.TMPP_Tandem_PCD_20deg, Standards.Fine_Pitch_Involute_25deg,
                  Standards.Coarse_Pitch_Involute_25deg
                     Return 1
-                Case Standards.User_Enhanced_1
+                Case Standards.Company_Standard_1
                     ' User-enhanced standards take the coefficient from the custom standard
                     ' objects on objDraleLor.
                     Return objDraleLor.objCS1.dblAddendumCoefficient
-                Case Standards.User_Enhanced_2
+                Case Standards.Company_Standard_2
                     Return objDraleLor.objCS2.dblAddendumCoefficient
-                Case Standards.User_Enhanced_3
+                Case Standards.Company_Standard_3
                     Return objDraleLor.objCS3.dblAddendumCoefficient
                 Case Else
                     Return m_dblAddendumCoef
@@ -415,11 +415,11 @@ Partial Public Class Spur
                     Return 0.439818
                 Case Standards.Fine_Pitch_Involute_25deg, Standards.Coarse_Pitch_Involute_25deg
                     Return 0.25
-                Case Standards.User_Enhanced_1
+                Case Standards.Company_Standard_1
                     Return objDraleLor.objCS1.dblClearanceCoefficient
-                Case Standards.User_Enhanced_2
+                Case Standards.Company_Standard_2
                     Return objDraleLor.objCS2.dblClearanceCoefficient
-                Case Standards.User_Enhanced_3
+                Case Standards.Company_Standard_3
                     Return objDraleLor.objCS3.dblClearanceCoefficient
                 Case Else
                     Return m_dblClearanceCoef

@@ -10,7 +10,7 @@ Partial Public Class Spur
     ''' gears get a full 360 degree revolve about the sketch X axis. Tooth cuts, patterns, hubs and
     ''' bores are then added according to helix angle, crowning and gear type.
     ''' </summary>
-    Public ReadOnly Property PartCAD(ByVal myAP As AssyPosition, ByVal blnForDXF As Boolean) As PartFeaturesALL
+    Public Overrides ReadOnly Property PartCAD(ByVal myAP As AssyPosition, ByVal blnForDXF As Boolean) As PartFeaturesALL
         Get
             Dim sngDegrees As Single = 360
             Dim myPart As New PartFeaturesALL
@@ -336,7 +336,7 @@ Partial Public Class Spur
                 myPart.HubRevolve1.Degrees = sngDegrees
                 ' A positive value for side 1 makes the hub a boss. Otherwise the same sketch is
                 ' used as a cut.
-                If Me(1) > 0 Then
+                If dblHubProjectionSide(1) > 0 Then
                     myPart.HubRevolve1.IsCut = False
                 Else
                     myPart.HubRevolve1.IsCut = True
@@ -347,7 +347,7 @@ Partial Public Class Spur
                 myPart.HubRevolve2.Name = "HubRevolve2"
                 myPart.HubRevolve2.Degrees = sngDegrees
                 ' Same rule as side 1, for side 2.
-                If Me(2) > 0 Then
+                If dblHubProjectionSide(2) > 0 Then
                     myPart.HubRevolve2.IsCut = False
                 Else
                     myPart.HubRevolve2.IsCut = True
@@ -376,7 +376,7 @@ Partial Public Class Spur
                 myPart.HubRevolve1.SketchCI.SketchName = "HubSketchSide1"
                 myPart.HubRevolve1.Name = "HubRevolve1"
                 myPart.HubRevolve1.Degrees = sngDegrees
-                If Me(1) > 0 Then
+                If dblHubProjectionSide(1) > 0 Then
                     myPart.HubRevolve1.IsCut = False
                 Else
                     myPart.HubRevolve1.IsCut = True
@@ -386,7 +386,7 @@ Partial Public Class Spur
                 myPart.HubRevolve2.SketchCI.SketchName = "HubSketchSide2"
                 myPart.HubRevolve2.Name = "HubRevolve2"
                 myPart.HubRevolve2.Degrees = sngDegrees
-                If Me(2) > 0 Then
+                If dblHubProjectionSide(2) > 0 Then
                     myPart.HubRevolve2.IsCut = False
                 Else
                     myPart.HubRevolve2.IsCut = True
@@ -484,6 +484,203 @@ Partial Public Class Spur
             m_colRackBaseEntities = value
         End Set
     End Property
+
+    ''' <summary>
+    ''' Tooth-space cut sketch from the tooth array: a rack closes its outline with lines, a gear
+    ''' with the involute spline closed by an arc about the origin (as the splines and bevels).
+    ''' </summary>
+    <Browsable(False)>
+    Public ReadOnly Property colToothEntities(ByVal Index As Short) As Collection
+        Get
+            Return colToothFromDB(myDB(False, False))
+        End Get
+    End Property
+
+    Private Function colToothFromDB(ByVal dblDB() As Double) As Collection
+        Dim colEntities As New Collection
+        If External_Internal_Rack = ExternalInternalRack.Rack Then
+            Dim myLine As LineCI
+            Dim n As Integer = dblDB.Length
+            For i As Integer = 0 To n - 2 Step 2
+                colEntities.Add(New LineCI)
+                myLine = colEntities(colEntities.Count)
+                myLine.Xs = dblDB(i)
+                myLine.Ys = dblDB(i + 1)
+                myLine.Xe = dblDB((i + 2) Mod n)
+                myLine.Ye = dblDB((i + 3) Mod n)
+            Next
+            Return colEntities
+        End If
+        colEntities.Add(New SplineCI)
+        Dim objSpline As SplineCI = colEntities(colEntities.Count)
+        objSpline.DB = dblDB
+        objSpline.Construction = False
+        objSpline.Is2d = True
+        If objOptions.Constrain_Involute_Sketch Then
+            objSpline.Restraint(0) = EntitiesCI.Restraints.Fixed
+        Else
+            objSpline.Restraint(0) = EntitiesCI.Restraints.None
+        End If
+        colEntities.Add(New ArcByCSECI)
+        Dim objArc As ArcByCSECI = colEntities(colEntities.Count)
+        objArc.Xs = dblDB(0)
+        objArc.Ys = -dblDB(1)
+        objArc.Xe = dblDB(0)
+        objArc.Ye = dblDB(1)
+        objArc.Xc = 0
+        objArc.Yc = 0
+        objArc.Direction = 1
+        objArc(0) = EntitiesCI.DimensionOrient.Concentric
+        objArc.DimensionPartner(0) = 0
+        Return colEntities
+    End Function
+
+    ''' <summary>
+    ''' Revolve outline about the X axis, x across the face, y radial: an external gear from the
+    ''' axis to the major diameter, an internal gear from its minor diameter to the blank OD. A
+    ''' joined part sits beside its parent, as its tooth cut does in PartCAD.
+    ''' </summary>
+    <Browsable(False)>
+    Public ReadOnly Property colRevolveEntities(ByVal myAP As AssyPosition) As Collection
+        Get
+            Dim dblIn As Double = 0
+            Dim dblOut As Double = dblMajorDiameter / 2
+            If External_Internal_Rack = ExternalInternalRack.Internal Then
+                dblIn = dblMinorDiameter / 2
+                dblOut = dblBlankOD / 2
+            End If
+            Dim dblOffset As Double = 0
+            If myAP IsNot Nothing AndAlso myAP.objComponentParent IsNot Nothing Then
+                If myAP.intMateType = MateType.Joined_Part_Side_1 Or myAP.intMateType = MateType.Joined_Part_Side_2 Then
+                    With myAP.objComponentParent
+                        dblOffset = dblMidPlane + .dblMidPlane / .Inch * Inch
+                        If myAP.intMateType = MateType.Joined_Part_Side_1 Then dblOffset = -dblOffset
+                    End With
+                End If
+            End If
+            Return colRectangle(dblOffset - dblMidPlane, dblIn, dblOffset + dblMidPlane, dblOut)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Face gear body: x from the pitch-depth side to the addendum above the pitch plane, y from
+    ''' the axis to the outer end of the teeth (pitch radius plus face width).
+    ''' </summary>
+    <Browsable(False)>
+    Public ReadOnly Property colFaceRevolveEntities(ByVal myAP As AssyPosition) As Collection
+        Get
+            Return colRectangle(-dblPitchDepthRack, 0, dblAddendum, dblPitchDiameter / 2 + dblFaceWidth)
+        End Get
+    End Property
+
+    Private Function colRectangle(ByVal dblX1 As Double, ByVal dblY1 As Double, ByVal dblX2 As Double, ByVal dblY2 As Double) As Collection
+        Dim colEntities As New Collection
+        Dim dblX() As Double = {dblX1, dblX1, dblX2, dblX2}
+        Dim dblY() As Double = {dblY1, dblY2, dblY2, dblY1}
+        Dim myLine As LineCI
+        For i As Integer = 0 To 3
+            colEntities.Add(New LineCI)
+            myLine = colEntities(colEntities.Count)
+            myLine.Xs = dblX(i)
+            myLine.Ys = dblY(i)
+            myLine.Xe = dblX((i + 1) Mod 4)
+            myLine.Ye = dblY((i + 1) Mod 4)
+            If i Mod 2 = 0 Then
+                myLine.Restraint(0) = EntitiesCI.Restraints.Vertical
+            Else
+                myLine.Restraint(0) = EntitiesCI.Restraints.Horizontal
+            End If
+        Next
+        Return colEntities
+    End Function
+
+    ''' <summary>
+    ''' Reference sketch: the pitch circle as construction (a rack: its pitch line).
+    ''' </summary>
+    <Browsable(False)>
+    Public Property colAuxiliarySketch As Collection
+        Get
+            Dim colEntities As New Collection
+            If External_Internal_Rack = ExternalInternalRack.Rack Then
+                colEntities.Add(New LineCI)
+                Dim myLine As LineCI = colEntities(colEntities.Count)
+                myLine.Xs = 0
+                myLine.Ys = dblCirclePitch / 2
+                myLine.Xe = 0
+                myLine.Ye = -dblCirclePitch * (intNumberOfTeeth - 0.5)
+                myLine.Construction = True
+            Else
+                colEntities.Add(New CircleCI)
+                Dim objCircle As CircleCI = colEntities(colEntities.Count)
+                objCircle.Xc = 0
+                objCircle.Yc = 0
+                objCircle.Diameter = dblPitchDiameter
+                objCircle.DimensionName(0) = "PitchDiameter"
+                objCircle(0) = EntitiesCI.DimensionOrient.Diameter
+                objCircle.Construction = True
+                objCircle.DimX(0) = dblPitchDiameter
+                objCircle.DimY(0) = dblPitchDiameter
+            End If
+            Return colEntities
+        End Get
+        Set(ByVal value As Collection)
+            m_colAuxiliarySketch = value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Face gear tooth space at dblPosition along the face (radius = pitch radius + dblPosition):
+    ''' x axial from the root (dedendum below the pitch plane) to dblHeight above it, y across the
+    ''' space, whose width follows the pressure angle working at that radius.
+    ''' </summary>
+    Public ReadOnly Property colFaceGearSketchEntities(ByVal dblPosition As Double, ByVal dblHeight As Double, ByVal blnRestrain As Boolean) As Collection
+        Get
+            Dim dblRadius As Double = dblPitchDiameter / 2 + dblPosition
+            Dim dblCos As Double = Math.Min(1, dblPitchDiameter / 2 * Math.Cos(dblPressureAngle * PI180) / dblRadius)
+            Dim dblWorkingPA As Double = Math.Acos(dblCos) / PI180
+            Dim dblHalf As Double = dblFaceSpaceWidth(dblPosition, dblWorkingPA, intFaceGearMateTeeth) / 2
+            Dim dblTan As Double = Math.Tan(dblWorkingPA * PI180)
+            Dim dblX() As Double = {-dblDedendum, dblHeight, dblHeight, -dblDedendum}
+            Dim dblY() As Double = {-(dblHalf - dblDedendum * dblTan), -(dblHalf + dblHeight * dblTan), dblHalf + dblHeight * dblTan, dblHalf - dblDedendum * dblTan}
+            Dim colEntities As New Collection
+            Dim myLine As LineCI
+            For i As Integer = 0 To 3
+                colEntities.Add(New LineCI)
+                myLine = colEntities(colEntities.Count)
+                myLine.Xs = dblX(i)
+                myLine.Ys = dblY(i)
+                myLine.Xe = dblX((i + 1) Mod 4)
+                myLine.Ye = dblY((i + 1) Mod 4)
+                If blnRestrain And i Mod 2 = 1 Then myLine.Restraint(0) = EntitiesCI.Restraints.Vertical
+            Next
+            Return colEntities
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Section intSketch of the crowned tooth loft. The sections are spread evenly across the
+    ''' face; dblLoftOffset is the distance from the mid (Front) plane, and the tooth space of
+    ''' m_dblDB is widened on both flanks by the crowning drop at that section.
+    ''' </summary>
+    Public Sub LoftSketchesCrowned(ByVal intSketch As Short, ByRef dblLoftOffset As Double, ByRef mySketch As SketchCI)
+        Dim dblZ As Double = Math.Abs(-dblMidPlane + intSketch * dblFaceWidth / Math.Max(1, intNumOfSketches - 1))
+        Dim dblL As Double = dblCrowningFactor * dblMidPlane
+        Dim dblU As Double = Math.Max(0, dblZ - (dblMidPlane - dblL))
+        Dim dblDrop As Double
+        If Crowning_Type = Crowning.Half_Tapered Then
+            dblDrop = dblCrowningDrop * dblU / dblL
+        Else
+            dblDrop = dblCrowningRadius - Math.Sqrt(dblCrowningRadius ^ 2 - dblU ^ 2)
+        End If
+        Dim dblDB() As Double = CType(m_dblDB.Clone, Double())
+        For i As Integer = 1 To dblDB.Length - 1 Step 2
+            dblDB(i) += Math.Sign(dblDB(i)) * dblDrop
+        Next
+        dblLoftOffset = dblZ
+        mySketch.Entities = colToothFromDB(dblDB)
+        mySketch.Plane = PartFeaturesALL.PlanesCI.Front
+        mySketch.SketchName = "CrownedToothSketch" & intSketch.ToString & strName
+    End Sub
 #End Region
 
 End Class

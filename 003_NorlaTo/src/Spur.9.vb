@@ -127,6 +127,24 @@ Partial Public Class Spur
     Public Enum ManufacturingMethod As Integer
         Hobbing = 0
         Full_Fillet_Radius = 1
+        Shaper = 2
+        Ground = 3
+    End Enum
+
+    ''' <summary>
+    ''' Yes/no flags stored as numbers (e.g. AssyPosition.intUseHobTipAsMinRadius).
+    ''' </summary>
+    Public Enum eBooleanTrueFalse As Integer
+        [False] = 0
+        [True] = 1
+    End Enum
+
+    ''' <summary>
+    ''' Index of AssyPosition.dblHPSTC: the position's own gear (0) or its parent, the pinion (1).
+    ''' </summary>
+    Public Enum eGearPosition As Integer
+        Gear = 0
+        Pinion = 1
     End Enum
 
     Public Enum Pitches As Integer
@@ -161,6 +179,32 @@ Partial Public Class Spur
         Company_Standard_1 = 18
         Company_Standard_2 = 19
         Company_Standard_3 = 20
+        DIN_3972A = 21
+        DIN_780 = 22
+        MIL_G_17484 = 23
+        DIN_3960 = 24
+        SAE_AS_27242 = 25
+        Old_Prod_FPI_25deg = 26
+        ISO_53_1974 = 27
+        Old_VDI_2204_02 = 28
+        VDI_2737 = 29
+        U_of_M_Rack = 30
+        TMPP_Tandem_PCD_20deg = 31
+        BHRA = 32
+        BS_2519_127 = 33
+        BS_2519_21 = 34
+        BS_3692 = 35
+        ISO_67_168 = 36
+        ANSI_B6_7_ABMA_std_113 = 37
+        ANSI_B6_48 = 38
+        Metric = 39
+        BSW_etc = 40
+        Standard_Inch = 41
+        JIS_B9813 = 42
+        DIN_868_3_8 = 43
+        DIN_868_8_9 = 44
+        CSN_0240032 = 45
+        ANSI_B92_15 = 46
     End Enum
 
     Public Enum TeethToPattern As Integer

@@ -480,9 +480,9 @@ Partial Public Class Spur
             ' Slot 46 is cleared on every read and refilled only for a rack whose standard value
             ' lies from 9 to 12. The message therefore never outlives those conditions.
             Dim intIndex As Short = 46
-            Me(intIndex) = ""
+            Me.Item(intIndex) = ""
             If m_intInternalGear = ExternalInternalRack.Rack Then
-                If Gear_Standard >= 9 And Gear_Standard <= 12 Then Me(intIndex) = "The rack will not created with the basic PGT rack radius ('sled runner' effect) added to the outer half of the addendum."
+                If Gear_Standard >= 9 And Gear_Standard <= 12 Then Me.Item(intIndex) = "The rack will not created with the basic PGT rack radius ('sled runner' effect) added to the outer half of the addendum."
             End If
             Return m_intInternalGear
         End Get
@@ -608,10 +608,10 @@ Partial Public Class Spur
             dblBoreChamfer *= sngFactor
             dblHubDiameterSide(1) = dblHubDiameterSide(1) * sngFactor
             dblHubFilletSide(1) = dblHubFilletSide(1) * sngFactor
-            Me(1) = Me(1) * sngFactor
+            dblHubProjectionSide(1) = dblHubProjectionSide(1) * sngFactor
             dblHubDiameterSide(2) = dblHubDiameterSide(2) * sngFactor
             dblHubFilletSide(2) = dblHubFilletSide(2) * sngFactor
-            Me(2) = Me(2) * sngFactor
+            dblHubProjectionSide(2) = dblHubProjectionSide(2) * sngFactor
         End If
     End Sub
 

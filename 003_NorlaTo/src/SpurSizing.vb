@@ -65,7 +65,7 @@ Imports System.Runtime.Serialization.Formatters
         Dim junkthree As Double
         Dim junlFormat As Double
         Dim RadCurv As Double
-        If frmSizing.objAPSpurGear.intSpurSizingMethod = AP_SpurGear.eSpurSizingMethod.IterativeFileRadius Then
+        If frmSizing.objAPSpurGear.intSpurSizingMethod = AssyPosition.eSpurSizingMethod.IterativeFileRadius Then
             ' junlFormat is never assigned, so this extra pass runs with sizing method code 0 and
             ' rebuilds m_DB and the cached statics. The call below then overwrites every output it
             ' uses.
@@ -75,7 +75,7 @@ Imports System.Runtime.Serialization.Formatters
         GetToothThicknessAtCriticalPoint(True, t, h, LoadPA, filletradius, junktwo, junkone, frmSizing.objAPSpurGear.intSpurSizingMethod)
         ' Simplified Peterson uses the fillet radius measured from the outline. Every other method
         ' uses the radius stored on the Spur.
-        If frmSizing.objAPSpurGear.intSpurSizingMethod = AP_SpurGear.eSpurSizingMethod.SimplifiedPeterson Then
+        If frmSizing.objAPSpurGear.intSpurSizingMethod = AssyPosition.eSpurSizingMethod.SimplifiedPeterson Then
             RadCurv = filletradius
         Else
             RadCurv = myS.dblFilletRadius
@@ -578,17 +578,17 @@ Imports System.Runtime.Serialization.Formatters
         ''*************************Object Spur Gear
         If myS.External_Internal_Rack = Spur.ExternalInternalRack.External Then
             Select Case myS.intLoadingType
-                Case Is = Spur.eLoadingType.CenterLoad
+                Case Is = LoadingType.Loading_at_Tip
                     ToothThicknessAtMajorDiameter = myS.dblToothThicknessAtMajorDiameter
                     majorDiameter = myS.dblMajorDiameter
 
-                Case Is = Spur.eLoadingType.HPSTC 'Highest Point of Single Tooth Contact
+                Case Is = LoadingType.Loading_at_HPSTC 'Highest Point of Single Tooth Contact
                     ToothThicknessAtMajorDiameter = myS.dblToothThicknessAtHPSTC(frmSizing.objSpurPinion, frmSizing.objAPSpurGear)
 
                     If blnPinion Then
-                        majorDiameter = frmSizing.objAPSpurGear.dblHPSTC(SpurGear.eGearPosition.Pinion)
+                        majorDiameter = frmSizing.objAPSpurGear.dblHPSTC(Spur.eGearPosition.Pinion)
                     Else
-                        majorDiameter = frmSizing.objAPSpurGear.dblHPSTC(SpurGear.eGearPosition.Gear)
+                        majorDiameter = frmSizing.objAPSpurGear.dblHPSTC(Spur.eGearPosition.Gear)
                     End If
             End Select
 
@@ -610,19 +610,19 @@ Imports System.Runtime.Serialization.Formatters
             Return lengthBD
         Else
             Select Case myS.intLoadingType
-                Case Is = Spur.eLoadingType.CenterLoad
+                Case Is = LoadingType.Loading_at_Tip
                     ToothThicknessAtMajorDiameter = myS.dblToothThicknessAtMajorDiameter
                     ' Internal teeth carry their tips at the minor diameter, so that diameter
                     ' takes the place of the major one here.
                     majorDiameter = myS.dblMinorDiameter
 
-                Case Is = Spur.eLoadingType.HPSTC 'Highest Point of Single Tooth Contact
+                Case Is = LoadingType.Loading_at_HPSTC 'Highest Point of Single Tooth Contact
                     ToothThicknessAtMajorDiameter = myS.dblToothThicknessAtHPSTC(frmSizing.objSpurPinion, frmSizing.objAPSpurGear)
 
                     If blnPinion Then
-                        majorDiameter = frmSizing.objAPSpurGear.dblHPSTC(SpurGear.eGearPosition.Pinion)
+                        majorDiameter = frmSizing.objAPSpurGear.dblHPSTC(Spur.eGearPosition.Pinion)
                     Else
-                        majorDiameter = frmSizing.objAPSpurGear.dblHPSTC(SpurGear.eGearPosition.Gear)
+                        majorDiameter = frmSizing.objAPSpurGear.dblHPSTC(Spur.eGearPosition.Gear)
                     End If
             End Select
 
@@ -690,7 +690,7 @@ Imports System.Runtime.Serialization.Formatters
             ''hF = working height of the Lewis Parabola
             ''sF = tooth thickness of the Lewis Parabola at the left
             ''Also build the Lewis Parabola's to be used in the Stress Correction Factor
-            If intSpurSizingMethod = AP_SpurGear.eSpurSizingMethod.SimplifiedPeterson Then
+            If intSpurSizingMethod = AssyPosition.eSpurSizingMethod.SimplifiedPeterson Then
                 ''Work with top part of teeth
                 Formulas.CreateToothArray(myS, m_DB, True, 0, 0, frmSizing.chbMinimumToothThickness.Checked)
 
@@ -723,7 +723,7 @@ Imports System.Runtime.Serialization.Formatters
             'https://en.wikipedia.org/wiki/Lewis_Form_Factor
 
 
-            If intSpurSizingMethod = AP_SpurGear.eSpurSizingMethod.SimplifiedPeterson Then
+            If intSpurSizingMethod = AssyPosition.eSpurSizingMethod.SimplifiedPeterson Then
                 'Using Mathematical Peterson
                 For i = m_DB.Length / 2 To m_DB.Length - 1 Step 2
                     ''Create an angle for f and C of the triangle (a) (b) (c)

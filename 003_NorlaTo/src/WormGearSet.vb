@@ -727,9 +727,9 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
             ' Reading this property also refreshes warning 24 in MyError, which depends on whether
             ' a drop of at least 0.0005 is set.
             If dblCrowningDrop < 0.0005 Then
-                MyError(shtIndex) = "A crowning drop has not been specified.  A crowning drop should be specified if the models will be used for manufacturing."
+                strError(shtIndex) = "A crowning drop has not been specified.  A crowning drop should be specified if the models will be used for manufacturing."
             Else
-                MyError(shtIndex) = ""
+                strError(shtIndex) = ""
             End If
             Return Format(dblCrowningDrop, strDecimals & LengthUnits)
         End Get
@@ -1021,8 +1021,8 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
     Public Property Pin_Diameter() As String
         Get
             Dim shtIndex As Short = 39
-            MyError(shtIndex) = ""
-            If blnUseAutoPin = False Then MyError(shtIndex) = "The pin diameter is using a manually specified value."
+            strError(shtIndex) = ""
+            If blnUseAutoPin = False Then strError(shtIndex) = "The pin diameter is using a manually specified value."
             Return Format(dblPinDiameter, "0.00000" & LengthUnits)
         End Get
         Set(ByVal value As String)
@@ -2184,10 +2184,10 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
         dblBoreChamfer *= dblMultiplier
         dblHubDiameterSide(1) *= dblMultiplier
         dblHubFilletSide(1) *= dblMultiplier
-        dblHubWidthSide(1) *= dblMultiplier
+        dblHubProjectionSide(1) *= dblMultiplier
         dblHubDiameterSide(2) *= dblMultiplier
         dblHubFilletSide(2) *= dblMultiplier
-        dblHubWidthSide(2) *= dblMultiplier
+        dblHubProjectionSide(2) *= dblMultiplier
 
     End Sub
 
@@ -2677,7 +2677,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
                 .HubRevolve1.Name = "HubRevolve1"
                 .HubRevolve1.Degrees = dblDegrees
                 ' A hub side with zero or negative width is built as a cut rather than a boss.
-                If dblHubWidthSide(1) > 0 Then
+                If dblHubProjectionSide(1) > 0 Then
                     .HubRevolve1.IsCut = False
                 Else
                     .HubRevolve1.IsCut = True
@@ -2689,7 +2689,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
                 .HubRevolve2.SketchCI.SketchName = "HubSketchSide2"
                 .HubRevolve2.Name = "HubRevolve2"
                 .HubRevolve2.Degrees = dblDegrees
-                If dblHubWidthSide(2) > 0 Then
+                If dblHubProjectionSide(2) > 0 Then
                     .HubRevolve2.IsCut = False
                 Else
                     .HubRevolve2.IsCut = True

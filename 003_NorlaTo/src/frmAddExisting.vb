@@ -66,5 +66,13 @@ Public Class frmAddExisting
 
     End Sub
 
+    ''' <summary>
+    ''' Puts the opened master, as edited in the grid, into the active position as a new component.
+    ''' </summary>
+    Private Sub btnClone_Click(sender As Object, e As EventArgs)
+        Default1.objActivePosition.strComponentName = objCom.strName
+        objDraleLor.AddNewObjectToCollection(Default1.objActivePosition, objCom, True)
+        Me.Close()
+    End Sub
 
 End Class

@@ -1005,7 +1005,7 @@ Public Class frmAddPlanet
             Next i
         End If
         txtAngleList.Text = ""
-        txtAngleList.Lines = Apositions
+        txtAngleList.Lines = Apositions.Where(Function(str) str IsNot Nothing).ToArray()
         txtRatio.Text = SetRatio(m_intFigure)
     End Sub
 

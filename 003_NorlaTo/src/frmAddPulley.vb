@@ -31,10 +31,10 @@ Public Class frmAddPulley
             ' Starting centre distance is 1.5 times the pitch diameter copied above, e.g. 4.0
             ' gives 6.0.
             myAP.dblCenterDistanceVeeBelt = objNew.dblPitchDiameter * 1.5
-            myAP.intMateType = enmMateType.Belt_or_Chain
+            myAP.intMateType = MateType.Belt_or_Chain
             myAP.Mating_Assembly_Position = objActivePosition.strName
         Else
-            myAP.intMateType = enmMateType.None
+            myAP.intMateType = MateType.None
             myAP.dblZ = 0
 
         End If

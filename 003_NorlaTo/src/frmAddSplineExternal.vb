@@ -35,10 +35,10 @@ Public Class frmAddSplineExternal
             ' modification coefficient, e.g. 0.2 becomes -0.2.
             objNew.dblAddModCoef = -ssType.dblAddModcoef
             objNew.dblFaceWidth = ssType.dblfacewidth
-            myAP.intMateType = enmMateType.Shaft
+            myAP.intMateType = MateType.Shaft
             myAP.Mating_Assembly_Position = objActivePosition.strName
         Else
-            myAP.intMateType = enmMateType.None
+            myAP.intMateType = MateType.None
         End If
 
     End Sub

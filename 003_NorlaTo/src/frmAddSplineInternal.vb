@@ -32,12 +32,12 @@ Public Class frmAddSplineInternal
             ' Face width is half the external spline's, e.g. 1.0 gives 0.5.
             objNew.dblFaceWidth = ssType.dblfacewidth / 2
 
-            myAP.intMateType = enmMateType.Shaft
+            myAP.intMateType = MateType.Shaft
             myAP.Mating_Assembly_Position = objActivePosition.strName
         Else
             ' Without a selected external spline the mate type is Bore, not None as in the other
             ' dialogs.
-            myAP.intMateType = enmMateType.Bore
+            myAP.intMateType = MateType.Bore
 
         End If
 

@@ -35,10 +35,10 @@ Public Class frmAddSprocket
             ' Centre distance is 1.5 times the new sprocket's pitch diameter, read only after the
             ' teeth and chain sizes are copied.
             myAP.dblCenterDistanceChain = objNew.dblPitchDiameter * 1.5
-            myAP.intMateType = enmMateType.Belt_or_Chain
+            myAP.intMateType = MateType.Belt_or_Chain
             myAP.Mating_Assembly_Position = objActivePosition.strName
         Else
-            myAP.intMateType = enmMateType.None
+            myAP.intMateType = MateType.None
             ' With no sprocket selected there is no mate and the part starts at Z = 0.
             myAP.dblZ = 0
 

@@ -51,7 +51,7 @@ Partial Public Class frmCadEditModels
     ''' <summary>
     ''' An empty string means success. Each later step runs only while strReturn is still empty.
     ''' </summary>
-    Public Function UpdateSpur(objCad, strName As String, objCadPart, myAP As AssyPosition) As String
+    Public Function UpdateSpur(objCad As Object, strName As String, objCadPart As Object, myAP As AssyPosition) As String
         Dim strReturn As String = ""
 
         'Update base feature
@@ -79,7 +79,7 @@ Partial Public Class frmCadEditModels
         Return strReturn
     End Function
 
-    Public Function UpdateSpurBase(objCad, objCadPart, objPartCI, strSketchName As String) As String
+    Public Function UpdateSpurBase(objCad As Object, objCadPart As Object, objPartCI As Object, strSketchName As String) As String
         Dim dblLengthUnits As Double = 2.54
         Dim intX As Short
 
@@ -121,7 +121,7 @@ Partial Public Class frmCadEditModels
         Return ""
     End Function
 
-    Public Function UpdateSpurHelicalSketch(objCad, objCadPart, objPartCI, strSketchName As String) As String
+    Public Function UpdateSpurHelicalSketch(objCad As Object, objCadPart As Object, objPartCI As Object, strSketchName As String) As String
         ' Helix angles of 0.001° or less count as a straight spur gear.
         If objPartCI.dblHelicalAngle > 0.001 Then
             Dim dblConvert As Double = 0.0254 / objPartCI.inch
@@ -130,7 +130,7 @@ Partial Public Class frmCadEditModels
         Return ""
     End Function
 
-    Public Function UpdateSpurHelix(objCad, objCadPart, myAP As AssyPosition, objPartCI, strCutName As String) As String
+    Public Function UpdateSpurHelix(objCad As Object, objCadPart As Object, myAP As AssyPosition, objPartCI As Object, strCutName As String) As String
         ' Helix angles of 0.001° or less count as a straight spur gear, so the coil is left
         ' untouched.
         If objPartCI.dblHelicalAngle > 0.001 Then
@@ -184,7 +184,7 @@ Partial Public Class frmCadEditModels
         Return ""
     End Function
 
-    Public Function UpdateSpurToothExtrusion(objCad, objCadPart, objPartCI As Spur, myAP As AssyPosition) As String
+    Public Function UpdateSpurToothExtrusion(objCad As Object, objCadPart As Object, objPartCI As Spur, myAP As AssyPosition) As String
         Dim strExtrude As String = objPartCI.PartCAD(myAP, False).SketchExtrudeTooth.Name
         ' Half the face width is doubled again below. For example, a 1.5 in face becomes a
         ' symmetric extent of 3.81 cm.
@@ -222,7 +222,7 @@ Partial Public Class frmCadEditModels
         Return ""
     End Function
 
-    Public Function UpdateSpurToothSketch(objCad, objCadPart, objPartCI As Spur, myAP As AssyPosition, strSketchName As String) As String
+    Public Function UpdateSpurToothSketch(objCad As Object, objCadPart As Object, objPartCI As Spur, myAP As AssyPosition, strSketchName As String) As String
         Dim myPartCI As Spur
 
         myPartCI = objPartCI
@@ -232,7 +232,7 @@ Partial Public Class frmCadEditModels
         Return UpdateSketchWithSpline(objCadPart, objPartCI, strSketchName, 0, 1)
     End Function
 
-    Private Function UpdateSketchWithSpline(objCadPart, objPartCI, _
+    Private Function UpdateSketchWithSpline(objCadPart As Object, objPartCI As Object, _
                                             strSketchName As String, _
                                             intLineCheck As Short, _
                                             intArcCheck As Short) As String
@@ -244,7 +244,7 @@ Partial Public Class frmCadEditModels
         Dim objSplines As SketchSplines
         Dim objArcs As SketchArcs
         Dim objLines As SketchLines
-        Dim objSpline As SketchSpline
+        Dim objSpline As Inventor.SketchSpline
         Dim blnVisible As Boolean
         Dim dblVectorX As Double
         Dim dblVectorY As Double
@@ -502,7 +502,7 @@ Partial Public Class frmCadEditModels
     ''' <summary>
     ''' An empty string means success, and each step runs only after the previous one succeeds.
     ''' </summary>
-    Public Function UpdateSprocket(objCad, strName As String, objCadPart, myAP As AssyPosition) As String
+    Public Function UpdateSprocket(objCad As Object, strName As String, objCadPart As Object, myAP As AssyPosition) As String
 
         'Update base feature
         Dim strReturn As String = ""
@@ -521,7 +521,7 @@ Partial Public Class frmCadEditModels
         Return strReturn
     End Function
 
-    Public Function UpdateSprocketToothExtrusion(objCad, objCadPart, objPartCI As Sprocket, myAP As AssyPosition) As String
+    Public Function UpdateSprocketToothExtrusion(objCad As Object, objCadPart As Object, objPartCI As Sprocket, myAP As AssyPosition) As String
         ' The thickness is not halved, so the symmetric extent is twice the sprocket thickness.
         ' For example, 0.3 in gives 1.524 cm.
         Dim dblFaceWidth As Double = objPartCI.dblSprocketThickness
@@ -565,7 +565,7 @@ Partial Public Class frmCadEditModels
     ''' <summary>
     ''' Belt pulleys have no assembly position, so Nothing is passed on.
     ''' </summary>
-    Public Function UpdateBeltPulley(objCad, strName As String, objCadPart) As String
+    Public Function UpdateBeltPulley(objCad As Object, strName As String, objCadPart As Object) As String
         'Update base feature
         Dim myAP As AssyPosition = Nothing
 

@@ -185,7 +185,7 @@ Partial Public Class frmCadEditModels
         ' about the sketch plane.
         Dim dblToothWidth As Double = objPartCI.dblToothWidth / 2
         Dim lngConversion As Double = 2.54
-        Dim objLine As LineCI = CType(objPartCI.PartCAD(, False).SketchRevolveBase.SketchCI.Entities(2), LineCI)
+        Dim objLine As LineCI = CType(objPartCI.PartCAD(Nothing, False).SketchRevolveBase.SketchCI.Entities(2), LineCI)
         Dim objExtrusion As Inventor.ExtrudeFeature = Nothing
         Dim objDrawing As Inventor.PartDocument = CType(objCadPart, Inventor.PartDocument)
 

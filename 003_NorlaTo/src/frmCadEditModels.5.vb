@@ -53,7 +53,7 @@ Partial Public Class frmCadEditModels
         Next
 
         Dim oSplines As SketchSplines = objSk.SketchSplines
-        Dim oSpline As SketchSpline
+        Dim oSpline As Inventor.SketchSpline
         For Each oSpline In oSplines
             oSpline.Delete()
         Next

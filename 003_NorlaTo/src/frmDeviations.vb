@@ -190,7 +190,7 @@ Public Class frmDeviations
                 lblAseE.Text = "T+λ"
                 lblAse.Text = "n/a"
                 ' Only the last digit of each class number is shown, so 15 displays as 5.
-                txtShaftFit.Text = " " & Right(objExternal.intClassFitANSI.ToString, 1) & " " & Right(objExternal.intClassANSI.ToString, 1)
+                txtShaftFit.Text = " " & Strings.Right(objExternal.intClassFitANSI.ToString, 1) & " " & Strings.Right(objExternal.intClassANSI.ToString, 1)
 
                 'Setup proper vertical scaling
                 If intAee + intAeiE > 100 Or intAsi + intAseE > 100 Then
@@ -264,7 +264,7 @@ Public Class frmDeviations
                 lblAee.Text = "Cv"
                 lblAeiE.Text = "T+λ"
                 lblAei.Text = "n/a"
-                txtHubFit.Text = " " & "H " & Right(objInternal.intClass.ToString, 1)
+                txtHubFit.Text = " " & "H " & Strings.Right(objInternal.intClass.ToString, 1)
                 txtModule.Text = Format(objInternal.dblModule, objInternal.strDecimals)
                 txtReferenceDiameter.Text = "n/a"
 

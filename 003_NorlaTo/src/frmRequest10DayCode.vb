@@ -51,7 +51,7 @@ Public Class frmRequest10DayCode
         ' "&BODY=" works only because it is appended after the "?SUBJECT=" part built below, so
         ' the body must stay last in the mailto URI.
         strData = "&BODY="
-        strData &= FileVersionInfo.GetVersionInfo(Assembly.GetExecutingAssembly.Location).ProductName & "- v" & FileVersionInfo.GetVersionInfo(Assembly.GetExecutingAssembly.Location).ProductVersion() & CarriageReturn
+        strData &= FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).ProductName & "- v" & FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly.Location).ProductVersion() & CarriageReturn
         strData &= "Type: " & Tab & txtTypeOfReg.Text & CarriageReturn
         strData &= "Name: " & Tab & txtYourName.Text & CarriageReturn
         strData &= "Company Name: " & Tab & txtCompanyName.Text & CarriageReturn

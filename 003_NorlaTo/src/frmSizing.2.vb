@@ -104,7 +104,7 @@ Partial Public Class frmSizing
     End Sub
 
 
-    Private Sub frmSizing_Load(sender As Object, e As EventArgs)
+    Private Sub frmSizing_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' blnIsLoading stays True until every control below has been filled and set.
         blnIsLoading = True
 

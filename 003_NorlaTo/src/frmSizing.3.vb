@@ -207,7 +207,7 @@ Partial Public Class frmSizing
         Get
             ' K = Wt / (C·F) / CG, scaled by the square of objSpurPinion.Inch. F is the narrower
             ' face width from dblF.
-            Dim t1 As Double = mySpurSizingp.dblToothLoad / (objAPSpurGear.CenterDistanceActual * dblF) * (1 / dblCG)
+            Dim t1 As Double = mySpurSizingp.dblToothLoad / (objAPSpurGear.dblCenterDistanceActual * dblF) * (1 / dblCG)
             Return t1 * (objSpurPinion.Inch ^ 2)
         End Get
     End Property
@@ -263,7 +263,7 @@ Partial Public Class frmSizing
 
                 Dim t0, t1 As Double
 
-                t0 = .dblKo * .dblKv * .dblKs * (.dblKm / (objAPSpurGear.CenterDistanceActual * dblF) * (.dblCf / mySpurSizingp.dblI))
+                t0 = .dblKo * .dblKv * .dblKs * (.dblKm / (objAPSpurGear.dblCenterDistanceActual * dblF) * (.dblCf / mySpurSizingp.dblI))
                 t1 = dblCp * Sqrt(mySpurSizingp.dblToothLoad * t0)
 
                 Return t1 * .Inch

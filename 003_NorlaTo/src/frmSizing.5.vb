@@ -367,8 +367,8 @@ Partial Public Class frmSizing
         If FileType = DataFileType.Excel Then
 
             'Create Excel Workbook
-            strCellRange2 = "a2:d" & (arrData.Length / 4)
-            strCellRange1 = "a1:d" & (arrData.Length / 4)
+            strCellRange2 = "a2:d" & (arrData.Length / 4 + 1)
+            strCellRange1 = "a1:d" & (arrData.Length / 4 + 1)
 
             ' True only when the array holds no more than its first row. The culture is restored
             ' and nothing is written.
@@ -604,7 +604,7 @@ Partial Public Class frmSizing
             ColArray(2) += 2
             ColArray(3) += 2
 
-            Dim strFileName As String = ("c:\")
+            Dim strFileName As String = ("c:\" & strActiveCell & ".txt")
 
             Dim intFN As Short = FreeFile()
             FileOpen(intFN, strFileName, OpenMode.Output)
@@ -699,7 +699,7 @@ Partial Public Class frmSizing
             'Write to .CSV file
             Dim strCSVFilePath As String
             Dim strCSVTemp As String = ""
-            strCSVFilePath = ""
+            strCSVFilePath = objSpurPinion.strPath & "\" & strActiveCell & ".csv"
 
             FileOpen(1, strCSVFilePath, OpenMode.Output)
             PrintLine(1, "BENDING STRENGTH AND PITTING RESISTANCE")
@@ -730,7 +730,7 @@ Partial Public Class frmSizing
 
                     strCSVTemp = Replace(strCSVTemp, "~", "")
 
-                    Print(1, strCSVDQ & strCSVTemp & strCSVDQ)
+                    Print(1, strCSVDQ & strCSVTemp & strCSVDQ & ",")
                     PrintLine(1, strCSVDQ & strCSVTemp & strCSVDQ)
 
                 Else

@@ -89,7 +89,7 @@ Partial Public Class frmSizing
 #Region " Form Sizing Events "
 
 
-    Private Sub frmSizing_FormClosing(sender As Object, e As FormClosingEventArgs)
+    Private Sub frmSizing_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Records on close that the sizing window is gone.
         objDraleLor.blnSizingIsHandleCreated = False
     End Sub

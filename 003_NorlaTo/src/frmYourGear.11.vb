@@ -1,8 +1,6 @@
 Partial Public Class frmYourGear
     Inherits System.Windows.Forms.Form
 
-    Public Property IsDirty As Boolean
-
 
     ''' <summary>
     ''' Fills every box of one column from the component named in that column's selector combo box

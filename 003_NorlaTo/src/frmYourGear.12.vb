@@ -1,6 +1,6 @@
 Imports CIMTrackerLib
 Imports System.IO
-Imports YourGearInterface
+Imports NorlaTo.YourGearInterface
 
 Partial Public Class frmYourGear
     Inherits System.Windows.Forms.Form

@@ -83,13 +83,13 @@ Partial Public Class frmYourGear
             ' Stored locations must hold an entry for every index from 1 to NumberComponents.
             If blnFromFile = True Then
                 'the object points have all been loaded at ygi load
-                If myYGI.DraleLorLayout.enmLayOutStyle = enmLayoutStyle.Horizontal Then
-                    NewComponent.Location = myYGI.DraleLorLayout.LocationComponent(i)
+                If myYGI.LayOutStyle = YourGearInterface.enmLayoutStyle.Horizontal Then
+                    NewComponent.Location = myYGI.LocationComponentHorz(i)
                 Else
-                    NewComponent.Location = myYGI.DraleLorLayout.LocationComponentFree(i)
+                    NewComponent.Location = myYGI.LocationComponentFree(i)
                 End If
             Else
-                If myYGI.DraleLorLayout.enmLayOutStyle = enmLayoutStyle.Horizontal Then
+                If myYGI.LayOutStyle = YourGearInterface.enmLayoutStyle.Horizontal Then
                     ' Horizontal layout steps right by width plus margin. For example, with width
                     ' 100 and margin 10, box 3 sits at X = 150 + 110 * 2 = 370.
                     NewComponent.Location = New Point(myPoint.X + (myYGI.TextBoxWidth + myYGI.TextboxMargin) * (i - 1), myPoint.Y)
@@ -101,13 +101,13 @@ Partial Public Class frmYourGear
             End If
 
             AddCBOHandles(NewComponent)
-            ToolTip1.SetToolTip(NewComponent, "Component Selector-" & i.ToString)
+            ToolTipYGI.SetToolTip(NewComponent, "Component Selector-" & i.ToString)
         Next
 
     End Sub
     Private Sub AddAssemblyComboBoxes(ByVal myPoint As Point, ByVal blnFromFile As Boolean)
         '5-4-16.  use blnIncludeAssemblyPositions
-        If myYGI.NumberComponents > 0 And myYGI.DraleLorLayout.blnIncludeAssemblyPositions Then
+        If myYGI.NumberComponents > 0 And myYGI.blnIncludeAssemblyPositions Then
             Dim loopTo1 As Integer = myYGI.NumberComponents
             For i As Integer = 1 To loopTo1
                 Dim NewAssemblyPosition As New ComboBox
@@ -121,14 +121,14 @@ Partial Public Class frmYourGear
                 NewAssemblyPosition.Text = "AP " & i.ToString
                 If blnFromFile = True Then
                     'the object points have all been loaded at application load
-                    If myYGI.DraleLorLayout.enmLayOutStyle = enmLayoutStyle.Horizontal Then
-                        NewAssemblyPosition.Location = myYGI.DraleLorLayout.LocationAssemblyHorz(i)
+                    If myYGI.LayOutStyle = YourGearInterface.enmLayoutStyle.Horizontal Then
+                        NewAssemblyPosition.Location = myYGI.LocationAssemblyHorz(i)
                     Else
-                        NewAssemblyPosition.Location = myYGI.DraleLorLayout.LocationAssemblyFree(i)
+                        NewAssemblyPosition.Location = myYGI.LocationAssemblyFree(i)
                     End If
 
                 Else
-                    If myYGI.DraleLorLayout.enmLayOutStyle = enmLayoutStyle.Horizontal Then
+                    If myYGI.LayOutStyle = YourGearInterface.enmLayoutStyle.Horizontal Then
                         NewAssemblyPosition.Location = New Point(myPoint.X + (myYGI.TextBoxWidth + myYGI.TextboxMargin) * (i - 1), myPoint.Y)
                     Else
                         NewAssemblyPosition.Location = New Point(myPoint.X, myPoint.Y + (NewAssemblyPosition.Height + myYGI.TextboxMargin) * (i - 1))
@@ -138,7 +138,7 @@ Partial Public Class frmYourGear
 
 
                 AddCBOHandles(NewAssemblyPosition)
-                ToolTip1.SetToolTip(NewAssemblyPosition, "Assembly Position Selector-" & i.ToString)
+                ToolTipYGI.SetToolTip(NewAssemblyPosition, "Assembly Position Selector-" & i.ToString)
             Next
         End If
     End Sub

@@ -11,10 +11,10 @@ Partial Public Class frmYourGear
         Dim cCombobox As ComboBox
         Dim r As PropertyCI_YGI
         Dim i, p As Int16
-        If My.Forms.Default1.myYGI.LayOutStyle = YourGearInterface.enmLayoutStyle.Horizontal Then
+        If Default1.myYGI.LayOutStyle = YourGearInterface.enmLayoutStyle.Horizontal Then
             For Each cControl In Me.Controls
                 If TypeOf cControl Is TextBox Then
-                    For Each r In My.Forms.Default1.myYGI.colProperties
+                    For Each r In Default1.myYGI.colProperties
                         ' Control names are one prefix character, the property name, then a
                         ' one-character index, so "cPressure1" gives property "Pressure" and index
                         ' "1". Indexes of two or more digits are not read.
@@ -23,31 +23,31 @@ Partial Public Class frmYourGear
                         End If
                     Next r
                     ' Every TextBox gets the shared width, even one that matched no property.
-                    cControl.width = My.Forms.Default1.myYGI.TextBoxWidth
+                    cControl.width = Default1.myYGI.TextBoxWidth
                 ElseIf TypeOf cControl Is ComboBox Then
                     ' Component and assembly combos are numbered from 1 to NumberComponents. When
                     ' that is zero, none are moved, but the width is still applied.
-                    p = My.Forms.Default1.myYGI.NumberComponents
+                    p = Default1.myYGI.NumberComponents
                     For i = 1 To p Step 1
                         If cControl.Name = ("CComponent" & i.ToString) Then
-                            cControl.Location = My.Forms.Default1.myYGI.LocationComponentHorz(i)
+                            cControl.Location = Default1.myYGI.LocationComponentHorz(i)
                         ElseIf cControl.Name = ("AAssemblyPosition" & i.ToString) Then
-                            cControl.Location = My.Forms.Default1.myYGI.LocationAssemblyHorz(i)
+                            cControl.Location = Default1.myYGI.LocationAssemblyHorz(i)
                         End If
                     Next i
-                    cControl.width = My.Forms.Default1.myYGI.TextBoxWidth
+                    cControl.width = Default1.myYGI.TextBoxWidth
                 End If
             Next cControl
-        ElseIf My.Forms.Default1.myYGI.LayOutStyle = YourGearInterface.enmLayoutStyle.FreeForm Then
+        ElseIf Default1.myYGI.LayOutStyle = YourGearInterface.enmLayoutStyle.FreeForm Then
             For Each cControl In Me.Controls
                 If TypeOf cControl Is TextBox Then
                     cTextbox = cControl
-                    For Each r In My.Forms.Default1.myYGI.colProperties
+                    For Each r In Default1.myYGI.colProperties
                         If r.PropertyName = Mid(cTextbox.Name, 2, cTextbox.Name.Length - 2) Then
                             ' In free form, each box has its own location, width and font, looked
                             ' up by the same index character.
                             cTextbox.Location = r.LocationFree(Strings.Right(cTextbox.Name, +1))
-                            cTextbox.Width = r.PropertyTextBoxWidthIndexed(Strings.Right(cTextbox.Name, +1))
+                            cTextbox.Width = r.BoxWidth(Strings.Right(cTextbox.Name, +1))
                             cTextbox.Font = r.BoxFont
                         End If
                     Next r
@@ -56,21 +56,21 @@ Partial Public Class frmYourGear
                     ' Combos whose names start with C or A are component or assembly lists. Any
                     ' other combo is placed like a property box.
                     If Strings.Left(cControl.Name, 1) = "C" Or Strings.Left(cControl.Name, 1) = "A" Then
-                        p = My.Forms.Default1.myYGI.NumberComponents
+                        p = Default1.myYGI.NumberComponents
                         For i = 1 To p Step 1
                             If cControl.Name = ("CComponent" & i.ToString) Then
-                                cCombobox.Location = My.Forms.Default1.myYGI.LocationComponentfree(i)
+                                cCombobox.Location = Default1.myYGI.LocationComponentfree(i)
                             ElseIf cControl.Name = ("AAssemblyPosition" & i.ToString) Then
-                                cCombobox.Location = My.Forms.Default1.myYGI.LocationAssemblyFree(i)
+                                cCombobox.Location = Default1.myYGI.LocationAssemblyFree(i)
                             End If
                         Next i
-                        cCombobox.width = My.Forms.Default1.myYGI.TextBoxWidth
+                        cCombobox.width = Default1.myYGI.TextBoxWidth
 
                     Else
-                        For Each r In My.Forms.Default1.myYGI.colProperties
+                        For Each r In Default1.myYGI.colProperties
                             If r.PropertyName = Mid(cCombobox.name, 2, cCombobox.name.length - 2) Then
                                 cCombobox.Location = r.LocationFree(Strings.Right(cCombobox.name, +1))
-                                cCombobox.width = r.PropertyTextBoxWidthIndexed(Strings.Right(cCombobox.name, +1))
+                                cCombobox.width = r.BoxWidth(Strings.Right(cCombobox.name, +1))
                                 cCombobox.Font = r.BoxFont
                             End If
                         Next r
@@ -78,6 +78,47 @@ Partial Public Class frmYourGear
                 End If
             Next
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Stores each box's place (and, in free form, its width) into myYGI for the current layout
+    ''' style: the inverse of UpdateBoxPositionsByRecordedPositions.
+    ''' </summary>
+    Public Sub RecordAllControlLocations()
+        Dim cControl As Object
+        Dim r As PropertyCI_YGI
+        Dim i As Int16
+        Dim blnHorz As Boolean = (myYGI.LayOutStyle = YourGearInterface.enmLayoutStyle.Horizontal)
+        For Each cControl In Me.Controls
+            If TypeOf cControl Is TextBox Or TypeOf cControl Is ComboBox Then
+                For i = 1 To myYGI.NumberComponents
+                    If cControl.Name = ("CComponent" & i.ToString) Then
+                        If blnHorz Then myYGI.LocationComponentHorz(i) = cControl.Location Else myYGI.LocationComponentFree(i) = cControl.Location
+                    ElseIf cControl.Name = ("AAssemblyPosition" & i.ToString) Then
+                        If blnHorz Then myYGI.LocationAssemblyHorz(i) = cControl.Location Else myYGI.LocationAssemblyFree(i) = cControl.Location
+                    End If
+                Next i
+                If cControl.Name.length > 2 Then
+                    For Each r In myYGI.colProperties
+                        If r.PropertyName = Mid(cControl.Name, 2, cControl.Name.length - 2) Then
+                            If blnHorz Then
+                                r.LocationHorz(Val(Strings.Right(cControl.Name, 1))) = cControl.Location
+                            Else
+                                r.LocationFree(Val(Strings.Right(cControl.Name, 1))) = cControl.Location
+                                r.BoxWidth(Val(Strings.Right(cControl.Name, 1))) = cControl.Width
+                            End If
+                        End If
+                    Next r
+                End If
+            ElseIf TypeOf cControl Is Label And Not blnHorz Then
+                For Each r In myYGI.colProperties
+                    If cControl.Name = ("c" & r.PropertyName) Or cControl.Name = ("a" & r.PropertyName) Then
+                        r.LocationFree(0) = cControl.Location
+                        r.BoxWidth(0) = cControl.Width
+                    End If
+                Next r
+            End If
+        Next cControl
     End Sub
 
     ''' <summary>
@@ -100,7 +141,7 @@ Partial Public Class frmYourGear
             LoadFirstTime()
             For Each cControl In Me.Controls
                 If TypeOf cControl Is Label Then
-                    For Each r As PropertyCI_YGI In My.Forms.Default1.myYGI.colProperties
+                    For Each r As PropertyCI_YGI In Default1.myYGI.colProperties
                         ' A label name is one prefix character followed by the property name, so
                         ' "cPressure" matches "Pressure".
                         If r.PropertyName = Strings.Right(cControl.Name, cControl.Name.Length - 1) Then
@@ -114,10 +155,10 @@ Partial Public Class frmYourGear
     Public Sub UpdateLabelPositions()
         Dim cControl As Object
         Dim r As PropertyCI_YGI
-        If My.Forms.Default1.myYGI.LayOutStyle = YourGearInterface.enmLayoutStyle.FreeForm Then
+        If Default1.myYGI.LayOutStyle = YourGearInterface.enmLayoutStyle.FreeForm Then
             For Each cControl In Me.Controls
                 If TypeOf cControl Is Label Then
-                    For Each r In My.Forms.Default1.myYGI.colProperties
+                    For Each r In Default1.myYGI.colProperties
                         Dim MyLabel As Label
                         MyLabel = cControl
                         ' Right with the full length is the whole name, so only labels named "c"
@@ -129,7 +170,7 @@ Partial Public Class frmYourGear
                                 r.LocationFree(0) = New Point(50, 100)
                             End If
                             MyLabel.Location = r.LocationFree(0)
-                            MyLabel.Width = r.PropertyTextBoxWidthIndexed(0)
+                            MyLabel.Width = r.BoxWidth(0)
                             MyLabel.Visible = r.LabelVisible
                         End If
                     Next
@@ -139,7 +180,7 @@ Partial Public Class frmYourGear
             Dim i As Integer
             Dim cboControlSwitchedToDoubleComponent As Object
             Dim blnComponentControlFound As Boolean
-            For Each r In My.Forms.Default1.myYGI.colProperties
+            For Each r In Default1.myYGI.colProperties
                 i = 1
                 cboControlSwitchedToDoubleComponent = New Object
                 For Each cControl In Me.Controls
@@ -161,10 +202,10 @@ Partial Public Class frmYourGear
                                 Dim MyLabel As Label = cControl
                                 ' Every label gets the shared width and font on each pass, not
                                 ' only the label that matches.
-                                MyLabel.Width = My.Forms.Default1.myYGI.LabelWidth
-                                MyLabel.Font = My.Forms.Default1.myYGI.myFontLabel
+                                MyLabel.Width = Default1.myYGI.LabelWidth
+                                MyLabel.Font = Default1.myYGI.myFontLabel
                                 If MyLabel.Name = ("a" & r.PropertyName) Or MyLabel.Name = ("c" & r.PropertyName) Or MyLabel.Name = r.PropertyName Then
-                                    Select Case My.Forms.Default1.myYGI.LayOutStyle
+                                    Select Case Default1.myYGI.LayOutStyle
                                         Case YourGearInterface.enmLayoutStyle.Horizontal
                                             ' In the horizontal layout the label ends 10 px left
                                             ' of the box and sits 3 px lower. For a box at Left
@@ -204,8 +245,8 @@ Partial Public Class frmYourGear
 
     Private Sub frmYourGear_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         LoadFirstTime()
-        If My.Forms.Default1.objOptions.strDefaultYGI <> "" Then
-            OpenYGI(My.Forms.Default1.objOptions.strDefaultYGI)
+        If Default1.objOptions.strDefaultYGI <> "" Then
+            OpenYGI(Default1.objOptions.strDefaultYGI)
         End If
         If mnuToolsKeepOnTop.Checked Then
             TopMost = True

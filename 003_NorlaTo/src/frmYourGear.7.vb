@@ -15,7 +15,7 @@ Partial Public Class frmYourGear
                 ' Fields match "c" or "a" plus the property name plus one more character. For
                 ' "Module" (6 chars), "cModule1" (8 chars) matches, but "cModuleX2" fails the
                 ' length check below.
-                If "c" & myActiveROW.PropertyName = Left(obj.Name, Len(myActiveROW.PropertyName) + 1) Or "a" & myActiveROW.PropertyName = Left(obj.Name, Len(myActiveROW.PropertyName) + 1) Then
+                If "c" & myActiveROW.PropertyName = Strings.Left(obj.Name, Len(myActiveROW.PropertyName) + 1) Or "a" & myActiveROW.PropertyName = Strings.Left(obj.Name, Len(myActiveROW.PropertyName) + 1) Then
                     If myActiveROW.PropertyName.Length + 2 = obj.Name.length Then
                         blnFound = True
                         oldcolor = obj.BackColor
@@ -46,7 +46,7 @@ Partial Public Class frmYourGear
                 For i As Integer = 1 To 10
                     For Each obj In Me.Controls
                         If TypeOf obj Is ComboBox Or TypeOf obj Is TextBox Then
-                            If "c" & myActiveROW.PropertyName = Left(obj.Name, Len(myActiveROW.PropertyName) + 1) Or "a" & myActiveROW.PropertyName = Left(obj.Name, Len(myActiveROW.PropertyName) + 1) Then
+                            If "c" & myActiveROW.PropertyName = Strings.Left(obj.Name, Len(myActiveROW.PropertyName) + 1) Or "a" & myActiveROW.PropertyName = Strings.Left(obj.Name, Len(myActiveROW.PropertyName) + 1) Then
                                 If myActiveROW.PropertyName.Length + 2 = obj.Name.length Then
                                     obj.dispose()
                                 End If
@@ -81,7 +81,7 @@ Partial Public Class frmYourGear
             Else
                 For Each obj In Me.Controls
                     If TypeOf obj Is TextBox Or TypeOf obj Is ComboBox Then
-                        If "c" & myActiveROW.PropertyName = Left(obj.Name, Len(myActiveROW.PropertyName) + 1) Or "a" & myActiveROW.PropertyName = Left(obj.Name, Len(myActiveROW.PropertyName) + 1) Then
+                        If "c" & myActiveROW.PropertyName = Strings.Left(obj.Name, Len(myActiveROW.PropertyName) + 1) Or "a" & myActiveROW.PropertyName = Strings.Left(obj.Name, Len(myActiveROW.PropertyName) + 1) Then
                             obj.BackColor = oldcolor
                         End If
                     End If

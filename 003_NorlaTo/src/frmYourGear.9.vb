@@ -17,7 +17,6 @@ Partial Public Class frmYourGear
     ''' Is there a need to save 
     ''' </summary>
     ''' <remarks></remarks>
-    Public Property IsDirty As Boolean
 
 #End Region
 
@@ -118,6 +117,7 @@ Partial Public Class frmYourGear
 
 
     Private Sub OpenYGI(Optional strFile As String = "")
+        Dim obj As Object
 
         ''' <summary>
         ''' If passed a file then the file is opened in the background to import and save to the current YGI file/project
@@ -311,6 +311,7 @@ Partial Public Class frmYourGear
 #Region "GetLastLocation"
 
     Public Function GetLastComboLocationComponent(ByVal eType As myType, ByVal intNum As Integer) As Point
+        Dim obj As Object
         ''' <summary>
         ''' Component
         ''' </summary>
@@ -337,6 +338,7 @@ Partial Public Class frmYourGear
     Public Function GetLastPropertyBoxLocation(ByVal eType As myType, ByVal strPropName As String, ByVal intNum As Integer) As Point
 
         Dim pntLocation As New Point(50, 250)
+        Dim obj As Object
 
         ''' <summary>
         ''' Finds the text or combo box with the given property name and number
@@ -369,6 +371,7 @@ Partial Public Class frmYourGear
     Public Function GetLowestTextOrComboBox(ByVal eType As myType) As Point
 
         Dim pntLastLocation As New Point(0, 0)
+        Dim obj As Object
 
         For Each obj In Me.Controls
             If TypeOf (obj) Is ComboBox Or TypeOf (obj) Is TextBox Then
@@ -412,6 +415,7 @@ Partial Public Class frmYourGear
     Public Function GetRightMostTextOrComboBox(ByVal eType As myType) As Point
 
         Dim pntLastLocation As New Point(0, 0)
+        Dim obj As Object
 
         For Each obj In Me.Controls
             If TypeOf (obj) Is ComboBox Or TypeOf (obj) Is TextBox Then

@@ -1,0 +1,140 @@
+Public Class GearFamilyTests
+
+    Private Shared Function AddPosition(objCom As Object, Optional strMate As String = "") As AssyPosition
+        colGears.Add(objCom)
+        Dim ap As New AssyPosition("Pos") With {.strComponentName = objCom.strName, .strMate = strMate}
+        objAssemblyDraleLor.colAssyPositions.Add(ap)
+        Return ap
+    End Function
+
+    <Fact>
+    Public Sub BevelPairSharesPitchAndSplitsTheShaftAngle()
+        Dim b1 As New Bevel("BevelPinion"), b2 As New Bevel("BevelGear")
+        Dim ap1 As AssyPosition = AddPosition(b1)
+        Dim ap2 As AssyPosition = AddPosition(b2, ap1.strName)
+        b2.Number_of_teeth = 40
+        b1.Diametral_Pitch = "8"
+        b1.Diametral_Pitch = "abc"
+        Assert.Equal("8.0000", b2.Diametral_Pitch)
+        Assert.Equal("2.5000in", b1.Diameter_Pitch)
+        Assert.Equal(90.0, ap2.dblSumofPitchAngles, 4)
+        Assert.Equal(63.4349, b2.dblPitchAngle, 4)
+        b1.Units = ciUnits.Metric
+        Assert.Equal("63.500mm", b1.Diameter_Pitch)
+        b1.Bevel_Type = Bevel.BevelType.Spiral
+        b1.Spiral_Angle = "20"
+        b1.Spiral_Angle = "70"
+        Assert.StartsWith("20.0000", b1.Spiral_Angle)
+        Assert.Equal("The spiral angle of the bevel gear does not equal 0 or 35 degrees.", b1.Item(13))
+    End Sub
+
+    <Fact>
+    Public Sub WormCenterDistanceSetsTheWormDiameter()
+        Dim w As New WormGearSet("Worm")
+        Assert.Equal("6.0000in", w.Diameter_Pitch_Gear)
+        w.Center_Distance = "4"
+        w.Center_Distance = "abc"
+        w.Center_Distance = "3.01"
+        Assert.Equal("2.0000in", w.Diameter_Pitch_Worm)
+        w.Units = ciUnits.Metric
+        Assert.Equal("101.600mm", w.Center_Distance)
+        w.dblCrowningDrop = 0
+        w.Crowning_Drop.ToString()
+        Assert.StartsWith("A crowning drop has not been specified.", w.strError(24))
+    End Sub
+
+    <Fact>
+    Public Sub SprocketPitchDiameterFollowsChainAndTeeth()
+        Dim s As New Sprocket("Sprocket") With {.Chain_Number = Sprocket.ChainNumber.ANSI_40__ISO_08A_Chain, .Number_of_Teeth = 20}
+        Assert.Equal("3.1962in", s.Diameter_Pitch)
+        s.Number_of_Strands = 11
+        Assert.Equal(1, s.Number_of_Strands)
+        s.Chain_Number = Sprocket.ChainNumber.Special_geometry_ASA
+        s.dblChainPitch = 0
+        s.Chain_Pitch.ToString()
+        Assert.Equal("Special geometry ASA is specified but the chain pitch is set to 0.0000.", s.Item(47))
+    End Sub
+
+    <Fact>
+    Public Sub GearBeltPulleyPitchDiameterAndUnits()
+        Dim gb As New GearBelt("Timing")
+        Assert.Equal("3.3423in", gb.Diameter_Pitch)
+        gb.Number_of_Teeth = 1000
+        gb.Hub_1st_Side_Projection = "0.5"
+        gb.Units = ciUnits.Metric
+        Assert.Equal("84.893mm", gb.Diameter_Pitch)
+        Assert.Equal("12.700mm", gb.Hub_1st_Side_Projection)
+        gb.Belt_Pitch = GearBelt.BeltPitch.HTD_8mm
+        gb.Diameter_Pitch.ToString()
+        Assert.StartsWith("Timing belt CAD models", gb(44))
+    End Sub
+
+    <Fact>
+    Public Sub HubRevolveIsCutOnlyOnASideWithoutProjection()
+        Dim ap As New AssyPosition("CadPos")
+        For Each c As HubBore In New HubBore() {New GearBelt("CadBelt"), New Sprocket("CadSprocket")}
+            c.Hub_1st_Side_Diameter = "3"
+            c.Hub_1st_Side_Projection = "0.5"
+            Dim p As PartFeaturesALL = c.PartCAD(ap, False)
+            Assert.False(p.HubRevolve1.IsCut)
+            Assert.True(p.HubRevolve2.IsCut)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub VBeltPulleyOutsideDiameterGivesPitchDiameter()
+        Dim p As New BeltPulley("Pulley")
+        p.Pulley_OD = "5.25"
+        p.Pulley_OD = "abc"
+        Assert.Equal("5.0000in", p.Diameter_Pitch)
+        p.Units = ciUnits.Metric
+        Assert.Equal("127.0000mm", p.Diameter_Pitch)
+    End Sub
+
+    <Fact>
+    Public Sub AcmeScrewPitchDiameterAndLeadStayInInches()
+        Dim a As New ACMEScrewThreadSet("Acme")
+        a.Pitch = "0.2"
+        a.Pitch = "abc"
+        a.Screw_Outside_Diameter = "1"
+        a.Number_of_Starts = "2"
+        Assert.Equal("0.9000in", a.Pitch_Diameter)
+        Assert.Equal("0.4000in", a.Lead)
+        a.Units = ciUnits.Metric
+        Assert.Equal("0.9000in", a.Pitch_Diameter)
+    End Sub
+
+    <Fact>
+    Public Sub PlanetCarrierOutsideDiameterTakesUnitsAndIgnoresEmptyText()
+        Dim pc As New PlanetCarrier("Carrier")
+        pc.Outside_Diameter = "101.6 mm"
+        pc.Outside_Diameter = ""
+        Assert.Equal("4.0000in", pc.Outside_Diameter)
+    End Sub
+
+    <Fact>
+    Public Sub DrawRoutinesDrawEachFamilyOntoABitmap()
+        Dim gb As New GearBelt("DrawBelt") With {.Hub_1st_Side_Diameter = "1", .Hub_1st_Side_Projection = "0.5"}
+        Dim w As New WormGearSet("DrawWorm") With {.Hub_1st_Side_Diameter = "2", .Hub_1st_Side_Projection = "0.5"}
+        Dim pc As New PlanetCarrier("DrawCarrier")
+        Dim ap As New AssyPosition("DrawPos")
+        Using bmp As New Drawing.Bitmap(400, 400), g As Drawing.Graphics = Drawing.Graphics.FromImage(bmp), myPen As New Drawing.Pen(Drawing.Color.Black, 2 / g.DpiX)
+            g.TranslateTransform(200, 200)
+            g.ScaleTransform(g.DpiX, g.DpiY)
+            GearBelt.DrawGearBelt(gb, ap, g, myPen, 30, 20, 0, 0.5)
+            w.DrawWormGearSet(w, ap, g, myPen, 30, 20, 0, 0.25)
+            PlanetCarrier.RevolveCarrier(objAssemblyDraleLor, ap, pc, 0, g, myPen, 30, 20, 0, 0.5)
+            Bevel.DrawBevel(New Bevel("DrawBevel"), ap, g, myPen, 30, 20, 0, 0.5)
+            BeltPulley.DrawPulley(New BeltPulley("DrawPulley"), ap, g, myPen, 30, 20, 0, 0.5)
+            ACMEScrewThreadSet.DrawACMESet(New ACMEScrewThreadSet("DrawAcme"), ap, g, myPen, 30, 20, 0, 0.5)
+            Sprocket.RevolveSprocketANSI(New Sprocket("DrawSprocket"), ap, 0, g, myPen, 30, 20, 0, 0.5)
+            Dim intDrawn As Integer = 0
+            For x As Integer = 0 To 399 Step 2
+                For y As Integer = 0 To 399 Step 2
+                    If bmp.GetPixel(x, y).A > 0 Then intDrawn += 1
+                Next
+            Next
+            Assert.True(intDrawn > 500, intDrawn.ToString)
+        End Using
+    End Sub
+End Class

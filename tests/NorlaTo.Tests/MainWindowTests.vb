@@ -1,0 +1,184 @@
+Imports System.Reflection
+Imports System.Drawing
+Imports System.ComponentModel
+
+''' <summary>
+''' The main window and its add dialogs, behind the licence: each test enables the window itself.
+''' </summary>
+Public Class MainWindowTests
+    Private ReadOnly f As frmDraleLor = Startup.objDraleLor
+
+    Public Sub New()
+        Dim hTree As IntPtr = f.PartTree.Handle
+        f.EnableDraleLor(True)
+        f.DraleLorNew(False)
+    End Sub
+
+    Private Shared Function Run(obj As Object, strMethod As String, ParamArray args() As Object) As Object
+        Dim t As Type = obj.GetType()
+        Do
+            Dim m As MethodInfo = t.GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
+            If m IsNot Nothing Then Return m.Invoke(obj, args)
+            t = t.BaseType
+        Loop
+    End Function
+
+    Private Shared Function Ctl(frm As Object, strName As String) As Object
+        Return frm.GetType().GetProperty(strName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(frm)
+    End Function
+
+    ''' <summary>Runs an add dialog as the Insert menu does: its Load, then its OK handler.</summary>
+    Private Shared Function Add(frm As Form, strOK As String) As List(Of String)
+        Using answerer As New DialogAnswerer
+            Run(frm, "OnLoad", EventArgs.Empty)
+            Run(frm, strOK, frm, EventArgs.Empty)
+            Return answerer.Texts
+        End Using
+    End Function
+
+    Private Function AddSpurPair() As Spur()
+        Dim s1 As New Spur("Spur01"), s2 As New Spur("Spur02")
+        Dim ap1 As New AssyPosition("ap") With {.strName = "apSpur01"}
+        f.AddNewObjectToCollection(ap1, s1, True)
+        Dim ap2 As New AssyPosition("ap") With {.strName = "apSpur02", .intMateType = MateType.Gear}
+        ap2.Mating_Assembly_Position = "apSpur01"
+        f.AddNewObjectToCollection(ap2, s2, True)
+        Return {s1, s2}
+    End Function
+
+    Private Function Picture() As Byte()
+        Using bmp As New Bitmap(f.picScreen.ClientSize.Width, f.picScreen.ClientSize.Height), ms As New IO.MemoryStream
+            Using g As Graphics = Graphics.FromImage(bmp)
+                Run(f, "picScreen_Paint", f.picScreen, New PaintEventArgs(g, New Rectangle(Point.Empty, bmp.Size)))
+            End Using
+            bmp.Save(ms, Imaging.ImageFormat.Png)
+            Return ms.ToArray()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub AddedSpurPairShowsInTheListTreeAndGrid()
+        Dim s() As Spur = AddSpurPair()
+        Assert.Equal({"Spur01", "Spur02"}, f.cboActivePart.Items.Cast(Of String).Skip(1))
+        Assert.Same(s(1), f.grdData.SelectedObject)
+        Dim nodAP1 As TreeNode = f.PartTree.Nodes(0).Nodes(0)
+        Assert.Equal({"Spur01", "apSpur02"}, nodAP1.Nodes.Cast(Of TreeNode).Select(Function(n) n.Text))
+        f.PartTree.SelectedNode = nodAP1.Nodes(0)
+        Assert.Same(s(0), objActiveComponent)
+        Assert.Equal("apSpur01", objActivePosition.strName)
+    End Sub
+
+    <Fact>
+    Public Sub ChangingTheTeethInTheGridRedrawsThePicture()
+        Dim s() As Spur = AddSpurPair()
+        f.subZoomToFit()
+        Dim before() As Byte = Picture()
+        TypeDescriptor.GetProperties(s(0))("Number_of_teeth").SetValue(s(0), 60)
+        Run(f, "grdData_PropertyValueChanged", f.grdData, Nothing)
+        Assert.NotEqual(before, Picture())
+    End Sub
+
+    <Fact>
+    Public Sub EmptyGridValueKeepsTheOldValue()
+        Dim s() As Spur = AddSpurPair()
+        Dim dblOld As Double = s(0).dblFaceWidth
+        TypeDescriptor.GetProperties(s(0))("Face_Width").SetValue(s(0), "")
+        Assert.Equal(dblOld, s(0).dblFaceWidth)
+    End Sub
+
+    <Fact>
+    Public Sub SavedComponentAndAssemblyReopenWithTheirValues()
+        Dim s() As Spur = AddSpurPair()
+        s(0).Number_of_teeth = 31
+        Dim strGtc As String = IO.Path.Combine(IO.Path.GetTempPath(), "Spur01.gtc")
+        Dim strAsm As String = IO.Path.Combine(IO.Path.GetTempPath(), "Pair.gtqasm")
+        f.PartTree.SelectedNode = f.PartTree.Nodes(0).Nodes(0).Nodes(0)
+        Run(f, "SaveComponent", strGtc)
+        Run(f, "SaveAssembly", strAsm)
+
+        f.DraleLorNew(False)
+        f.OpenComponent(strGtc)
+        Assert.Equal(31, colGears(1).intNumberOfTeeth)
+
+        f.DraleLorNew(False)
+        f.OpenAssembly(strAsm)
+        Assert.Equal(2, colGears.Count)
+        Assert.Equal(31, GetComponentByName("Spur01").intNumberOfTeeth)
+        Assert.Equal("apSpur01", GetAPbyName("apSpur02").Mating_Assembly_Position)
+        Assert.Equal(strAsm, objAssemblyDraleLor.strFullAssyName)
+    End Sub
+
+    <Fact>
+    Public Sub LockColoursTheGrid()
+        AddSpurPair()
+        Dim frm As New frmLockUnlock
+        CType(Ctl(frm, "udPasscode"), NumericUpDown).Value = 150
+        Run(frm, "btnLock_Click", frm, EventArgs.Empty)
+        Assert.Equal(150, objActiveComponent.intLock)
+        Assert.NotEqual(SystemColors.Window, f.grdData.ViewBackColor)
+    End Sub
+
+    <Fact>
+    Public Sub SpurDialogAddsASecondSpurMatedAsTheLoadSets()
+        Add(New frmAddSpur, "btnAccept_Click")
+        Dim s1 As Spur = colGears(1)
+        Add(New frmAddSpur, "btnAccept_Click")
+        Dim s2 As Spur = colGears(2)
+        Assert.Equal({"Spur01", "Spur02"}, {s1.strName, s2.strName})
+        Assert.Equal(s1.intNumberOfTeeth + 2, s2.intNumberOfTeeth)
+        Assert.NotEqual(s1.Helix_Direction, s2.Helix_Direction)
+        Assert.Equal(MateType.Gear, GetAPbyName("apSpur02").Mate_Type)
+        Assert.Equal("apSpur01", GetAPbyName("apSpur02").Mating_Assembly_Position)
+    End Sub
+
+    <Fact>
+    Public Sub BevelDialogAddsTheBevelAndItsMate()
+        Add(New frmAddBevel, "btnAccept_Click")
+        Assert.Equal({"Bevel01", "Bevel02"}, colGears.Cast(Of Object).Select(Function(o) CStr(o.strName)))
+        Assert.Equal("apBevel01", GetAPbyName("apBevel02").Mating_Assembly_Position)
+    End Sub
+
+    <Theory>
+    <InlineData(GetType(frmAddSprocket), "btnAdccept_Click", "Sprocket")>
+    <InlineData(GetType(frmAddGearBelt), "btnAddNewGearBelt_Click", "GearBelt")>
+    <InlineData(GetType(frmAddPulley), "btnAddNewBeltPulley_Click", "BeltPulley")>
+    Public Sub BeltAndChainDialogsMateTheSecondByBeltOrChain(tDialog As Type, strOK As String, strType As String)
+        Add(Activator.CreateInstance(tDialog), strOK)
+        Add(Activator.CreateInstance(tDialog), strOK)
+        Assert.Equal({strType & "01", strType & "02"}, colGears.Cast(Of Object).Select(Function(o) CStr(o.strName)))
+        Assert.Equal(MateType.Belt_or_Chain, GetAPbyName("ap" & strType & "02").Mate_Type)
+    End Sub
+
+    <Theory>
+    <InlineData(GetType(frmAddWormGearSet), "btnAccept_Click", "WormGearSet01")>
+    <InlineData(GetType(frmAddAcmeScrew), "btnAddNewAcmeScrew_Click", "AcmeScrew01")>
+    Public Sub SetDialogsAddTheirSet(tDialog As Type, strOK As String, strName As String)
+        Add(Activator.CreateInstance(tDialog), strOK)
+        Assert.Equal(strName, colGears(1).strName)
+        Assert.Same(colGears(1), GetAPbyName("ap" & strName).objComponent)
+    End Sub
+
+    <Fact>
+    Public Sub PlanetDialogRefusesHalfTeethAndBuildsTheSetOtherwise()
+        Dim frm As New frmAddPlanet
+        CType(Ctl(frm, "upSun"), NumericUpDown).DecimalPlaces = 1
+        CType(Ctl(frm, "upSun"), NumericUpDown).Value = 20.5D
+        Assert.Contains("One or more of the components has a half tooth specified.", Add(frm, "btnAccept_Click"))
+        Assert.Equal(0, colGears.Count)
+        CType(Ctl(frm, "upSun"), NumericUpDown).Value = 20
+        Run(frm, "btnAccept_Click", frm, EventArgs.Empty)
+        Assert.True(colGears.Count >= 3)
+        Assert.Equal(colGears.Count, objAssemblyDraleLor.colAssyPositions.Count)
+    End Sub
+
+    <Fact>
+    Public Sub ExistingDialogClonesTheShownComponentIntoTheActivePosition()
+        AddSpurPair()
+        f.PartTree.SelectedNode = f.PartTree.Nodes(0).Nodes(0)
+        Dim frm As New frmAddExisting, objMaster As New Spur("Master") With {.Number_of_teeth = 33}
+        frm.GetType().GetField("objCom", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, objMaster)
+        Run(frm, "btnClone_Click", frm, EventArgs.Empty)
+        Assert.Same(objMaster, GetAPbyName("apSpur01").objComponent)
+        Assert.Same(objMaster, colGears(3))
+    End Sub
+End Class

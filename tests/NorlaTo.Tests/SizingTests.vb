@@ -1,0 +1,101 @@
+Imports System.Reflection
+
+''' <summary>
+''' Issue 11: spur strength sizing for a gear-mated pair, opened by the main window's Tools command.
+''' </summary>
+Public Class SizingTests
+    ''' <summary>A 20/40-tooth 10 DP 20° pair, 1 in face, mated as the program mates them, and frmSizing opened on it.</summary>
+    Private Shared Function OpenSizing() As frmSizing
+        objDraleLor.EnableDraleLor(True)
+        objDraleLor.DraleLorNew(False)
+        Dim apP As New AssyPosition("apSpur01")
+        objDraleLor.AddNewObjectToCollection(apP, New Spur("Spur01") With {.intNumberOfTeeth = 20, .dblFaceWidth = 1}, False)
+        Dim apG As New AssyPosition("apSpur02") With {.intMateType = MateType.Gear, .Mating_Assembly_Position = apP.strName}
+        objDraleLor.AddNewObjectToCollection(apG, New Spur("Spur02") With {.intNumberOfTeeth = 40, .dblFaceWidth = 1}, True)
+        CType(objDraleLor.MainMenuStrip.Items("mnuTools"), ToolStripMenuItem).DropDownItems("mnuToolsSizing").PerformClick()
+        Return Application.OpenForms.OfType(Of frmSizing).Single()
+    End Function
+
+    Private Shared Sub Click(f As frmSizing, ParamArray strPath() As String)
+        Dim items = f.MainMenuStrip.Items
+        For Each strItem In strPath.Take(strPath.Length - 1)
+            items = CType(items(strItem), ToolStripMenuItem).DropDownItems
+        Next
+        items(strPath.Last()).PerformClick()
+    End Sub
+
+    ''' <summary>Types a value into a sizing box and leaves it (the box's LostFocus handler).</summary>
+    Private Shared Sub Enter(f As frmSizing, strBox As String, strValue As String)
+        Dim box = f.Controls.Find(strBox, True).Single()
+        box.Text = strValue
+        f.GetType().GetMethod(strBox & "_LostFocus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {box, EventArgs.Empty})
+    End Sub
+
+    Private Shared Function Box(f As frmSizing, strBox As String) As String
+        Return f.Controls.Find(strBox, True).Single().Text
+    End Function
+
+    <Fact>
+    Public Sub PowerGivesTorqueAndToothLoad()
+        Dim f = OpenSizing()
+        Try
+            Assert.True(objDraleLor.blnSizingIsHandleCreated)
+            Enter(f, "txtRPMp", "1800")
+            Enter(f, "txtHPp", "1")
+            Assert.Equal("35.0", Box(f, "txtTorquep"))
+            Assert.Equal("35.0", Box(f, "txtW"))
+            Dim dblStress = CDbl(Box(f, "txtPSIActualp"))
+            Enter(f, "txtHPp", "2")
+            Assert.Equal("70.0", Box(f, "txtTorquep"))
+            Assert.Equal("70.0", Box(f, "txtW"))
+            Assert.InRange(CDbl(Box(f, "txtPSIActualp")), 2 * dblStress - 0.2, 2 * dblStress + 0.2)
+        Finally
+            f.Close()
+        End Try
+        Assert.False(objDraleLor.blnSizingIsHandleCreated)
+    End Sub
+
+    <Fact>
+    Public Sub DataSheetsHoldTheValues()
+        Dim f = OpenSizing()
+        Dim strDir = IO.Path.Combine(IO.Path.GetTempPath(), "SizingSheets")
+        IO.Directory.CreateDirectory(strDir)
+        IO.Directory.CreateDirectory("c:/") ' the text sheet goes to c:\ (under Mono a folder "c:" in the working folder)
+        Try
+            f.objSpurPinion.strFullPathName = IO.Path.Combine(strDir, "Spur01.ipt")
+            Enter(f, "txtRPMp", "1800")
+            Enter(f, "txtHPp", "1")
+            Click(f, "ToolsToolStripMenuItem", "mnuToolsCreateDataSheet", "mnuToolsDataTextFile")
+            Dim strText = IO.File.ReadAllText("c:/temp01.txt")
+            Assert.Matches("\|Torque IN LBS +\|T +\|35\.0 +\|70\.0 +\|", strText)
+            Assert.Matches("\|Tooth Load, LBS \(along pitch line\) +\|REQ WP +\| +35\.0 +\|", strText)
+            Click(f, "ToolsToolStripMenuItem", "mnuToolsCreateDataSheet", "mnuToolsDataCSV")
+            Dim strCSV = IO.File.ReadAllText(IO.Path.Combine(strDir, "temp01.csv"))
+            Assert.Contains("""Torque IN LBS"",T,""35.0"",""70.0""", strCSV)
+            Assert.Contains("""Tooth Load, LBS (along pitch line)"",REQ WP,""35.0"",""35.0""", strCSV)
+            Using New DialogAnswerer(DialogResult.Yes)
+                Click(f, "ToolsToolStripMenuItem", "mnuToolsCreateDataSheet", "mnuToolsDataExcellFile")
+            End Using
+            Dim sheet = ExcelStandIn.Application.Running.Last().ActiveSheet
+            Assert.Equal({"Torque IN LBS", "T", "35.0", "70.0"}, Enumerable.Range(1, 4).Select(Function(c) sheet.Cell(3, c).Value))
+            Assert.Equal({"Tooth Load, LBS (along pitch line)", "REQ WP", "35.0", "35.0"}, Enumerable.Range(1, 4).Select(Function(c) sheet.Cell(5, c).Value))
+            Assert.Equal("Allowable Contact Stress, PSI", sheet.Cell(54, 1).Value) ' the last row, as in the text and CSV sheets
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub EmptyValueIsRefused()
+        Dim f = OpenSizing()
+        Try
+            Enter(f, "txtRPMp", "1800")
+            Enter(f, "txtHPp", "1")
+            Enter(f, "txtHPp", "")
+            Assert.Equal("1.0000", Box(f, "txtHPp"))
+            Assert.Equal("35.0", Box(f, "txtTorquep"))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+End Class

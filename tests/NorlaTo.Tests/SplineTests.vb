@@ -1,0 +1,113 @@
+Imports System.Reflection
+
+''' <summary>
+''' The external/internal spline pair jobs: the ANSI B92.1 and DIN 5480 values, the deviations
+''' chart, frmCPISpline refusing a value, adding a shaft through frmAddSplineExternal's OK handler.
+''' </summary>
+Public Class SplineTests
+    Private Const Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    Private Shared Function Pair16DP(ByRef hub As SplineInternal) As SplineExternal
+        hub = New SplineInternal("Hub")
+        Dim shaft As New SplineExternal("Shaft")
+        For Each s As Object In New Object() {hub, shaft}
+            s.Units = ciUnits.Inches
+            s.Standard = SplineInherit.InternationalStandard.ANSI_Diametral_B92_1_1996
+            s.Root_and_Fit = SplineInherit.RootAndFit.Flat_Root_Side_Fit
+            s.dblDiametralPitch = 16
+            s.dblPressureAngle = 30
+            s.intNumberOfTeeth = 20
+        Next
+        Return shaft
+    End Function
+
+    ''' <summary>
+    ''' Adds a hub, then a shaft through frmAddSplineExternal's OK handler, and mates the shaft to
+    ''' the hub as the dialog's Load does.
+    ''' </summary>
+    Private Shared Function AddPair(ByVal hub As SplineInternal) As SplineExternal
+        objAssemblyDraleLor.colAssyPositions.Clear()
+        colGears.Clear()
+        Dim apHub As New AssyPosition("apHub")
+        Startup.objDraleLor.AddNewObjectToCollection(apHub, hub, True)
+        Using frm As New frmAddSplineExternal
+            Dim objNew As SplineExternal = CType(GetType(frmAddSplineExternal).GetField("objNew", Flags).GetValue(frm), SplineExternal)
+            objNew.strName = "Shaft"
+            GetType(frmAddSplineExternal).GetMethod("btnAddNewBeltPulley_Click", Flags).Invoke(frm, New Object() {frm, EventArgs.Empty})
+        End Using
+        objActivePosition.Mating_Assembly_Position = apHub.strName
+        Return CType(objActiveComponent, SplineExternal)
+    End Function
+
+    <Fact>
+    Public Sub AnsiB921PairGivesMajorDiameterThicknessLimitsAndClearance()
+        Dim hub As SplineInternal = Nothing
+        Dim shaft As SplineExternal = Pair16DP(hub)
+        ' (N + 1) / P with the 16 DP side-fit tolerance 0.022.
+        Assert.Equal(1.3125, shaft.dblMajorDiameterMax, 4)
+        Assert.Equal(1.2905, shaft.dblMajorDiameterMin, 4)
+        ' pi / (2P), with every limit at or below it.
+        Dim dblBasic As Double = shaft.dblBasicToothThickness
+        Assert.Equal(0.0982, dblBasic, 4)
+        Assert.True(shaft.dblMaxEffectiveToothThickness <= dblBasic)
+        Assert.True(shaft.dblMaxActualToothThickness < shaft.dblMaxEffectiveToothThickness)
+        Assert.True(shaft.dblMinEffectiveToothThickness < shaft.dblMaxEffectiveToothThickness)
+        Assert.True(shaft.dblMinActualToothThickness < shaft.dblMinEffectiveToothThickness)
+        Assert.True(shaft.dblMinActualToothThickness < shaft.dblMaxActualToothThickness)
+        ' Minimum effective clearance against the hub, and the root below the hub's tip.
+        Assert.True(hub.dblMinEffectiveSpaceWidth - shaft.dblMaxEffectiveToothThickness >= 0)
+        Assert.True(shaft.dblMinorDiameterMax < hub.dblMinorDiameterMin)
+    End Sub
+
+    <Fact>
+    Public Sub Din5480ShaftGivesReferenceDiameterAndTheChartDrawsItsDeviations()
+        Dim hub As New SplineInternal("Hub")
+        Dim shaft As SplineExternal = AddPair(hub)
+        ' Module 1.25 with 18 teeth offers reference diameters 24 and 25; No picks 25 (N/W 25x1.25x18).
+        For Each s As Object In New Object() {hub, shaft}
+            s.Standard = SplineInherit.InternationalStandard.DIN_5480
+            s.Modular = "1.25"
+            Using answerer As New DialogAnswerer(DialogResult.No)
+                s.Number_of_teeth = 18
+            End Using
+        Next
+        Assert.Equal(25.0, shaft.dblDINReferenceDiameter)
+        Assert.Equal(0.45, shaft.dblAddModCoef, 3)
+        shaft.Deviation = SplineExternal.enmTolerance_Position.f
+        Assert.Equal(-0.018, shaft.dblDINAse, 6)
+        Assert.Equal(shaft.dblDINAse - shaft.dblDINT, shaft.dblDinAsi, 6)
+        Using frm As New frmDeviations
+            frm.UpdatePic()
+            Assert.Equal("-18", frm.Controls.Find("txtAse", True)(0).Text)
+            Assert.StartsWith("25", frm.Controls.Find("txtReferenceDiameter", True)(0).Text)
+            Assert.Equal(Math.Round(shaft.dblDINTE * 1000, 0).ToString, frm.Controls.Find("txtAsi", True)(0).Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CPISplineRefusesAPressureAngleOutsideTheRangeAndLeavesThePair()
+        Dim hub As New SplineInternal("Hub")
+        Dim shaft As SplineExternal = AddPair(hub)
+        Using frm As New frmCPISpline
+            frm.Show()
+            Dim txtPA As Control = frm.Controls.Find("txtPA", True)(0)
+            txtPA.Text = "60"
+            GetType(frmCPISpline).GetMethod("txtPA_LostFocus", Flags).Invoke(frm, New Object() {txtPA, EventArgs.Empty})
+            ' The reload after the refusal shows the pair's own angle again.
+            Assert.StartsWith("30", txtPA.Text)
+            frm.Close()
+        End Using
+        Assert.Equal(30.0, shaft.dblPressureAngle)
+        Assert.Equal(30.0, hub.dblPressureAngle)
+    End Sub
+
+    <Fact>
+    Public Sub AddingAShaftThroughTheOkHandlerPutsItInTheAssembly()
+        Dim hub As New SplineInternal("Hub")
+        Dim shaft As SplineExternal = AddPair(hub)
+        Assert.NotNull(shaft)
+        Assert.Equal("apShaft", objActivePosition.strName)
+        Assert.Same(shaft, objActivePosition.objComponent)
+        Assert.Same(hub, objActivePosition.objComponentParent)
+    End Sub
+End Class

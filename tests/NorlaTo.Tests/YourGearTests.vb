@@ -1,0 +1,117 @@
+Imports System.Reflection
+
+''' <summary>
+''' The YourGear Interface designer (frmYourGear), opened from the main window behind the licence,
+''' driven through its own menu handlers.
+''' </summary>
+Public Class YourGearTests
+    Private ReadOnly f As frmDraleLor = Startup.objDraleLor
+    Private ReadOnly s() As Spur
+    Private ReadOnly yg As frmYourGear
+
+    Public Sub New()
+        f.EnableDraleLor(True)
+        f.DraleLorNew(False)
+        s = {New Spur("Spur01"), New Spur("Spur02")}
+        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apSpur01"}, s(0), True)
+        Dim ap2 As New AssyPosition("ap") With {.strName = "apSpur02", .intMateType = MateType.Gear}
+        ap2.Mating_Assembly_Position = "apSpur01"
+        f.AddNewObjectToCollection(ap2, s(1), True)
+        Run(f, "mnuToolsYourGear_Click", f, EventArgs.Empty)
+        yg = Application.OpenForms.OfType(Of frmYourGear).First()
+    End Sub
+
+    Private Shared Function Run(obj As Object, strMethod As String, ParamArray args() As Object) As Object
+        Dim t As Type = obj.GetType()
+        Do
+            Dim m As MethodInfo = t.GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
+            If m IsNot Nothing Then Return m.Invoke(obj, args)
+            t = t.BaseType
+        Loop
+    End Function
+
+    Private Sub Menu(strHandler As String)
+        Run(yg, strHandler, yg, EventArgs.Empty)
+    End Sub
+
+    Private Function Box(strName As String) As Control
+        Return yg.Controls.Find(strName, False).Single()
+    End Function
+
+    ''' <summary>Enters a value in a box as the user does: the text, then Enter.</summary>
+    Private Sub Type(strName As String, strText As String)
+        Box(strName).Text = strText
+        Run(yg, "Control_KeyPress", Box(strName), New KeyPressEventArgs(ChrW(13)))
+    End Sub
+
+    ''' <summary>Adds component properties as the Add > Property > For Component dialog does when they are ticked.</summary>
+    Private Sub AddProperties(ParamArray strNames() As String)
+        Using tmr As New Timer With {.Interval = 50}
+            AddHandler tmr.Tick,
+                Sub()
+                    For Each dlg As frmYGiAddProperty In Application.OpenForms.OfType(Of frmYGiAddProperty).ToList()
+                        Dim lst As CheckedListBox = dlg.Controls.Find("CheckedListBox1", True).Single()
+                        For i As Integer = 0 To lst.Items.Count - 1
+                            If strNames.Contains(CStr(lst.Items(i))) Then lst.SetItemChecked(i, True)
+                        Next
+                        CType(dlg.Controls.Find("btnADD", True).Single(), Button).PerformClick()
+                    Next
+                End Sub
+            tmr.Start()
+            Menu("mnuAddPropertyComponent_Click")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SavedInterfaceReopensAndWritesTheTeethIntoThePinion()
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "Pair.ygi")
+        IO.File.WriteAllText(strFile, "")
+        Menu("mnuFileNew_Click")
+        Menu("mnuAddComponent_Click")
+        AddProperties("Number_of_teeth", "Diameter_Pitch")
+        myYGI.strFullPathName = strFile
+        Using answerer As New DialogAnswerer
+            Menu("mnuSaveYourGearInterface_Click")
+            yg.Close()
+            Menu("mnuFileNew_Click")
+            Run(yg, "OpenYGI", strFile)
+        End Using
+        Assert.Equal(2, myYGI.NumberComponents)
+
+        Dim strOldDiameter As String = s(0).Diameter_Pitch
+        CType(Box("CComponent1"), ComboBox).SelectedItem = s(0).strName
+        Type("cNumber_of_teeth1", "24")
+        Assert.Equal(24, s(0).Number_of_teeth)
+        Assert.Equal(s(0).Diameter_Pitch, Box("cDiameter_Pitch1").Text)
+        Assert.NotEqual(strOldDiameter, Box("cDiameter_Pitch1").Text)
+    End Sub
+
+    ''' <summary>
+    ''' Opens a shipped sample as the Samples menu does (OpenYGI on Documents\YGI\name.ygi); the
+    ''' menu looks under Application.StartupPath, which under the test host is not the output folder.
+    ''' </summary>
+    Private Sub OpenSample(strName As String)
+        Run(yg, "OpenYGI", IO.Path.GetDirectoryName(GetType(frmYourGear).Assembly.Location) & "\Documents\YGI\" & strName & ".ygi")
+    End Sub
+
+    <Theory>
+    <InlineData("DiameterSample01", "cDiameter_Major2")>
+    <InlineData("InspectionSample01", "cPin_Diameter2")>
+    <InlineData("ModificationSample01", "cModification_Profile_APL_Type2")>
+    <InlineData("SchematicSample01", "aX_Absolute2")>
+    Public Sub EachSampleOpens(strName As String, strBox As String)
+        OpenSample(strName)
+        Assert.Equal(strName, myYGI.Get_YGI_Name)
+        Assert.Equal(s(1).strName, Box("CComponent2").Text)
+        Assert.True(Box(strBox).Visible)
+    End Sub
+
+    <Fact>
+    Public Sub TextInANumericBoxLeavesTheComponentUnchanged()
+        OpenSample("DiameterSample01")
+        Dim strOld As String = s(0).Diameter_Pitch
+        Type("cDiameter_Pitch1", "abc")
+        Assert.Equal(strOld, s(0).Diameter_Pitch)
+        Assert.Equal(strOld, Box("cDiameter_Pitch1").Text)
+    End Sub
+End Class
