@@ -37,7 +37,7 @@ Partial Public Class AssyPosition
                     arrResult(10) = CadCase("LPSTC:".PadRight(intNum)) & LPSTC
                     arrResult(11) = CadCase("Working Depth:".PadRight(intNum)) & Working_Depth
 
-                    arrResult(12) = CadCase("Mating Gear:".PadRight(intNum)) + objMatingGear.Name_Component
+                    arrResult(12) = CadCase("Mating Gear:".PadRight(intNum)) + objMatingGear.strName
 
                     Return arrResult
                 Else

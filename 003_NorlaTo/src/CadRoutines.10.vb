@@ -233,10 +233,11 @@ Partial Module CadRoutines
     End Function
 
     ''' <summary>
-    ''' Generates the wheel's tooth spaces with the cutter: the cutter, at the centre distance, is fed
-    ''' dblDepth along its axis in intPrecision steps while the wheel rolls with it (the cutter's
-    ''' orbit about the wheel axis is the feed over the cutting radius), so each step is one cutting
-    ''' position of the cutter occurrence. Returns the number of positions, 0 when a part is missing.
+    ''' Moves the cutter through its cutting positions about the wheel: at the centre distance it is
+    ''' fed dblDepth along its axis in intPrecision steps while the wheel rolls with it (the cutter's
+    ''' orbit about the wheel axis is the feed over the cutting radius). Each step places the cutter
+    ''' occurrence where its solid is to be taken from the wheel; no Boolean cut is made here.
+    ''' Returns the number of positions, 0 when a part is missing.
     ''' </summary>
     Public Function CavityCutTheWheelRev1(ByVal objAssy As Object, ByVal dblCenterDistance As Double, ByVal dblDiameter As Double, ByVal intPrecision As Short, ByVal dblDepth As Double,
                                           ByVal strWheel As String, ByVal strCutter As String, ByVal intTeeth As Integer, ByVal intThreads As Integer, ByVal dblTweak As Double,

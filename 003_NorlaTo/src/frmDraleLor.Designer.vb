@@ -122,7 +122,7 @@ Partial Class frmDraleLor
         Me.cboActivePart = New System.Windows.Forms.ToolStripComboBox()
         Me.tsbIndexBack = New System.Windows.Forms.ToolStripButton()
         Me.btnStepNext = New System.Windows.Forms.ToolStripButton()
-        Me.tsbIndexNext = New System.Windows.Forms.ToolStripButton()
+        Me.tsbAnimate = New System.Windows.Forms.ToolStripButton()
         Me.SplitContainer1 = New System.Windows.Forms.SplitContainer()
         Me.SplitContainer2 = New System.Windows.Forms.SplitContainer()
         Me.PartTree = New System.Windows.Forms.TreeView()
@@ -570,7 +570,7 @@ Partial Class frmDraleLor
         '
         'tsSimulation
         '
-        Me.tsSimulation.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.cboActivePart, Me.tsbIndexBack, Me.btnStepNext, Me.tsbIndexNext})
+        Me.tsSimulation.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.cboActivePart, Me.tsbIndexBack, Me.btnStepNext, Me.tsbAnimate})
         Me.tsSimulation.Name = "tsSimulation"
         '
         'cboActivePart
@@ -588,14 +588,15 @@ Partial Class frmDraleLor
         'btnStepNext
         '
         Me.btnStepNext.Name = "btnStepNext"
-        Me.btnStepNext.Text = "Step"
+        Me.btnStepNext.Text = "Step >"
         Me.btnStepNext.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         '
-        'tsbIndexNext
+        'tsbAnimate
         '
-        Me.tsbIndexNext.Name = "tsbIndexNext"
-        Me.tsbIndexNext.Text = ">"
-        Me.tsbIndexNext.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.tsbAnimate.Name = "tsbAnimate"
+        Me.tsbAnimate.Text = "Animate"
+        Me.tsbAnimate.CheckOnClick = True
+        Me.tsbAnimate.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
         '
         'tsInsert
         '
@@ -858,7 +859,7 @@ Partial Class frmDraleLor
     Friend WithEvents cboActivePart As System.Windows.Forms.ToolStripComboBox
     Friend WithEvents tsbIndexBack As System.Windows.Forms.ToolStripButton
     Friend WithEvents btnStepNext As System.Windows.Forms.ToolStripButton
-    Friend WithEvents tsbIndexNext As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsbAnimate As System.Windows.Forms.ToolStripButton
     Friend WithEvents SplitContainer1 As System.Windows.Forms.SplitContainer
     Friend WithEvents SplitContainer2 As System.Windows.Forms.SplitContainer
     Friend WithEvents PartTree As System.Windows.Forms.TreeView

@@ -27,6 +27,7 @@ Public Class frmDraleLor
         InitializeComponent()
         My.Forms.m_frmDraleLor = Me
         objCS1.intIndex = 1 : objCS2.intIndex = 2 : objCS3.intIndex = 3
+        objCS1.ReadCoefficients() : objCS2.ReadCoefficients() : objCS3.ReadCoefficients()
     End Sub
 
     Private Sub frmDraleLor_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -70,10 +71,9 @@ Public Class frmDraleLor
     ''' <summary>
     ''' Refills cboActivePart with the assembly and each position's component, and selects by
     ''' strMode: "LAST" the last position, "ACTIVECOMPONENT" and "ACTIVEASSEMBLYPOSITION" the active
-    ''' objects, "Assembly" the assembly, "CURRENT" what was selected.
+    ''' objects, "Assembly" the assembly, "CURRENT" what the grid shows.
     ''' </summary>
     Public Sub UpdateActivePartLists(ByVal strMode As String)
-        Dim strCurrent As String = cboActivePart.Text
         blnFilling = True
         cboActivePart.Items.Clear()
         cboActivePart.Items.Add(AssemblyEntry)
@@ -95,11 +95,7 @@ Public Class frmDraleLor
             Case "ASSEMBLY"
                 ShowActive(objAssemblyDraleLor)
             Case Else
-                If cboActivePart.Items.Contains(strCurrent) Then
-                    SelectEntry(strCurrent)
-                Else
-                    ShowActive(grdData.SelectedObject)
-                End If
+                ShowActive(grdData.SelectedObject)
         End Select
         UpdatePartTreeView(PartTree)
         PartTree.ExpandAll()
@@ -416,20 +412,21 @@ Public Class frmDraleLor
     End Sub
 
     Private Sub btnStepNext_Click(sender As Object, e As EventArgs) Handles btnStepNext.Click
-        tmrStep.Interval = objOptions.Animation_Speed
-        tmrStep.Enabled = Not tmrStep.Enabled
-    End Sub
-
-    Private Sub tmrStep_Tick(sender As Object, e As EventArgs) Handles tmrStep.Tick
-        StepMesh(1)
-    End Sub
-
-    Private Sub tsbIndexNext_Click(sender As Object, e As EventArgs) Handles tsbIndexNext.Click
         StepMesh(1)
     End Sub
 
     Private Sub tsbIndexBack_Click(sender As Object, e As EventArgs) Handles tsbIndexBack.Click
         StepMesh(-1)
+    End Sub
+
+    ' Animate keeps stepping at the options' animation speed until it is clicked again.
+    Private Sub tsbAnimate_Click(sender As Object, e As EventArgs) Handles tsbAnimate.Click
+        tmrStep.Interval = objOptions.Animation_Speed
+        tmrStep.Enabled = tsbAnimate.Checked
+    End Sub
+
+    Private Sub tmrStep_Tick(sender As Object, e As EventArgs) Handles tmrStep.Tick
+        StepMesh(1)
     End Sub
 
 #End Region

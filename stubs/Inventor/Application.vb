@@ -224,8 +224,8 @@ Namespace Inventor
         Friend Sub New(internalName As String, name As String)
             Me.InternalName = internalName : Me.Name = name
         End Sub
-        Public ReadOnly Property InternalName As String
-        Public ReadOnly Property Name As String
+        Friend ReadOnly InternalName As String
+        Friend ReadOnly Name As String
         ''' <summary>Adds a property; throws when the name is already there.</summary>
         Public Function Add(PropValue As Object, Optional Name As Object = Nothing, Optional PropId As Object = Nothing) As [Property]
             Dim n As String = CStr(Name)

@@ -333,7 +333,7 @@ Namespace Inventor
     Public Class ExtrudeFeature
         Inherits PartFeature
         Public Property Profile As Profile
-        Public Property ExtentDirection As PartFeatureExtentDirectionEnum
+        Friend Property ExtentDirection As PartFeatureExtentDirectionEnum
         ''' <summary>False for a through-all extent.</summary>
         Friend HasDistance As Boolean
         ''' <summary>Distance extent (cm) is parameter 1.</summary>
@@ -346,14 +346,14 @@ Namespace Inventor
 
     Public Class RevolveFeature
         Inherits PartFeature
-        Public Property Profile As Profile
-        Public Property AxisEntity As Object
+        Friend Property Profile As Profile
+        Friend Property AxisEntity As Object
     End Class
 
     Public Class CoilFeature
         Inherits PartFeature
-        Public Property Profile As Profile
-        Public Property AxisEntity As Object
+        Friend Property Profile As Profile
+        Friend Property AxisEntity As Object
         Public Property ClockwiseRotation As Boolean
         ''' <summary>Pitch is parameter 1, height parameter 2 (cm).</summary>
         Public Sub SetPitchAndHeightExtent(Pitch As Object, Height As Object, Optional Taper As Object = Nothing)
@@ -365,18 +365,18 @@ Namespace Inventor
     Public Class CircularPatternFeature
         Inherits PartFeature
         Public Property ParentFeatures As ObjectCollection
-        Public Property AxisEntity As Object
+        Friend Property AxisEntity As Object
     End Class
 
     Public Class RectangularPatternFeature
         Inherits PartFeature
-        Public Property ParentFeatures As ObjectCollection
-        Public Property XDirectionEntity As Object
+        Friend Property ParentFeatures As ObjectCollection
+        Friend Property XDirectionEntity As Object
     End Class
 
     Public Class LoftFeature
         Inherits PartFeature
-        Public Property Definition As LoftDefinition
+        Friend Property Definition As LoftDefinition
     End Class
 
     Public Class LoftDefinition
@@ -384,8 +384,8 @@ Namespace Inventor
         Friend Sub New(sections As ObjectCollection, op As PartFeatureOperationEnum)
             Me.Sections = sections : Operation = op
         End Sub
-        Public ReadOnly Property Sections As ObjectCollection
-        Public Property Operation As PartFeatureOperationEnum
+        Friend ReadOnly Sections As ObjectCollection
+        Friend ReadOnly Operation As PartFeatureOperationEnum
         Public ReadOnly Property LoftRails As LoftRails
             Get
                 Return m_Rails

@@ -602,7 +602,7 @@ Namespace Inventor
             Parameter = p : Entities.AddRange(ents)
         End Sub
         Public ReadOnly Property Parameter As Parameter
-        Public Property Driven As Boolean
+        Friend Property Driven As Boolean
     End Class
 
     ''' <summary>Dimensions measure the geometry when placed; each gets a model parameter (cm or radians).</summary>
@@ -870,10 +870,10 @@ Namespace Inventor
     End Class
 
     Public Class Profile3D
+        Friend ReadOnly Parent As Sketch3D
         Friend Sub New(sk As Sketch3D)
             Parent = sk
         End Sub
-        Public ReadOnly Property Parent As Object
     End Class
 #End Region
 

@@ -1,20 +1,27 @@
+Imports System.Reflection
 Imports Inventor
 
 ''' <summary>
-''' The CAD jobs on the Inventor stand-in: parts built and updated by the program's own routines, read back.
+''' The CAD jobs, run by the program's own routines on the Inventor stand-in and read back from it.
 ''' </summary>
 Public Class CadTests
+    Private Const CustomSet As String = "{D5CDD505-2E9C-101B-9397-08002B2CF9AE}"
     Private ReadOnly f As frmDraleLor = Startup.objDraleLor
+    Private ReadOnly cad As Inventor.Application = GetCAD()
 
     Public Sub New()
-        IO.File.WriteAllText("/tmp/cad-explore.txt", "ctor" & vbLf)
-        Using a As New DialogAnswerer
-            f.EnableDraleLor(True)
-            IO.File.AppendAllText("/tmp/cad-explore.txt", "enabled" & vbLf)
-            f.DraleLorNew(False)
-            IO.File.AppendAllText("/tmp/cad-explore.txt", "ctor texts: " & String.Join(" | ", a.Texts) & vbLf)
-        End Using
+        f.EnableDraleLor(True)
+        f.DraleLorNew(False)
     End Sub
+
+    Private Shared Function Run(obj As Object, strMethod As String, ParamArray args() As Object) As Object
+        Dim t As Type = obj.GetType()
+        Do
+            Dim m As MethodInfo = t.GetMethod(strMethod, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.DeclaredOnly)
+            If m IsNot Nothing Then Return m.Invoke(obj, args)
+            t = t.BaseType
+        Loop
+    End Function
 
     Private Function AddSpur(intTeeth As Short) As Spur
         Dim s As New Spur("Spur01") With {.Units = ciUnits.Inches, .Number_of_teeth = intTeeth, .Pitch_Diametral = "10"}
@@ -22,38 +29,153 @@ Public Class CadTests
         Return s
     End Function
 
-    <Fact>
-    Public Sub Explore()
-        IO.File.AppendAllText("/tmp/cad-explore.txt", "new done" & vbLf)
-        Dim s As Spur = AddSpur(24)
-        IO.File.AppendAllText("/tmp/cad-explore.txt", "spur added" & vbLf)
-        Dim tmr As New System.Threading.Timer(Sub() IO.File.AppendAllText("/tmp/cad-explore.txt", "forms: " & String.Join(" | ", System.Windows.Forms.Application.OpenForms.Cast(Of Form).Select(Function(x) x.GetType().Name & ":" & x.Text & ":" & x.Modal)) & vbLf), Nothing, 20000, 20000)
-        Dim texts As List(Of String)
+    ''' <summary>Builds the active component's part as the CAD menu does; no message may appear.</summary>
+    Private Function CreatePart(s As Object) As PartDocument
         Using answerer As New DialogAnswerer
             Assert.True(CreatePartInCad(s, objActivePosition, "", enumPartType.let_PartType_External_Splined_Shaft))
-            texts = answerer.Texts
+            Assert.Empty(answerer.Texts)
         End Using
-        Dim doc As PartDocument = CType(GetCAD(), Inventor.Application).ActiveDocument
-        Dim sb As New System.Text.StringBuilder
-        sb.AppendLine("texts: " & String.Join(" | ", texts))
-        For Each sk As PlanarSketch In doc.ComponentDefinition.Sketches
-            sb.AppendLine("sketch " & sk.Name & " lines=" & sk.SketchLines.Count & " arcs=" & sk.SketchArcs.Count & " splines=" & sk.SketchSplines.Count & " circles=" & sk.SketchCircles.Count & " dims=" & sk.DimensionConstraints.Count)
-            For Each d As DimensionConstraint In sk.DimensionConstraints
-                sb.AppendLine("   dim " & d.Parameter.Name & "=" & d.Parameter.Value)
-            Next
-        Next
-        For Each fe As ExtrudeFeature In doc.ComponentDefinition.Features.ExtrudeFeatures
-            sb.AppendLine("extrude " & fe.Name & " " & fe.Operation.ToString & " " & fe.Profile.Parent.Name)
-        Next
-        For Each fe As RevolveFeature In doc.ComponentDefinition.Features.RevolveFeatures
-            sb.AppendLine("revolve " & fe.Name & " " & fe.Operation.ToString)
-        Next
-        For Each fe As CircularPatternFeature In doc.ComponentDefinition.Features.CircularPatternFeatures
-            sb.AppendLine("pattern " & fe.Name & " " & fe.Parameters(1).Value & " " & fe.Parameters(2).Value)
-        Next
-        For Each p As [Property] In doc.PropertySets.Item("{D5CDD505-2E9C-101B-9397-08002B2CF9AE}")
-            sb.AppendLine("prop " & p.Name & "=" & CStr(p.Value))
-        Next
-        IO.File.AppendAllText("/tmp/cad-explore.txt", sb.ToString())
+        Return cad.ActiveDocument
+    End Function
+
+    Private Shared Function Prop(doc As PartDocument, strName As String) As Object
+        Return doc.PropertySets.Item(CustomSet).Item(strName).Value
+    End Function
+
+    <Fact>
+    Public Sub SpurPartHasItsSketchesToothCutPatternOf24AndGearData()
+        Dim s As Spur = AddSpur(24)
+        Dim def As PartComponentDefinition = CreatePart(s).ComponentDefinition
+        Dim tooth As PlanarSketch = def.Sketches.Item("SketchToothSpur01")
+        Assert.Equal({1, 1}, {tooth.SketchSplines.Count, tooth.SketchArcs.Count})
+        Assert.Equal(5, def.Sketches.Item("SketchRevolveSpur01").SketchLines.Count)
+        Dim cut As ExtrudeFeature = def.Features.ExtrudeFeatures.Item("ToothExtrudeCutSpur01")
+        Assert.Equal(PartFeatureOperationEnum.kCutOperation, cut.Operation)
+        Assert.Same(tooth, cut.Profile.Parent)
+        Dim pattern As CircularPatternFeature = def.Features.CircularPatternFeatures.Item("PatternSpur01")
+        Assert.Same(cut, pattern.ParentFeatures(1))
+        Assert.Equal(24.0, CDbl(pattern.Parameters(2).Value))
+        Dim doc As PartDocument = cad.ActiveDocument
+        Assert.Equal(GetType(Spur).Assembly.GetName().Version.ToString, Prop(doc, "DraleLor Version"))
+        Assert.Equal({"24", "10.00000", "2.4000in", s.strInternalID}, {Prop(doc, "Number of Teeth"), Prop(doc, "Diametral Pitch"), Prop(doc, "Pitch Diameter"), Prop(doc, "InternalID")})
+    End Sub
+
+    <Fact>
+    Public Sub EditedTeethUpdateThePartsPatternAndToothSketch()
+        Dim s As Spur = AddSpur(24)
+        Dim doc As PartDocument = CreatePart(s)
+        Dim spline As Inventor.SketchSpline = doc.ComponentDefinition.Sketches.Item("SketchToothSpur01").SketchSplines(1)
+        Dim dblStartY As Double = spline.StartSketchPoint.Geometry.Y
+        s.Number_of_teeth = 30
+        f.grdData.SelectedObject = s
+        Using answerer As New DialogAnswerer
+            Dim frm As New frmCadEditModels
+            Run(frm, "OnLoad", EventArgs.Empty)
+            Run(frm, "btnUpdate_Click", frm, EventArgs.Empty)
+            ' The spur has no keyway sketch, which the update reports.
+            Assert.Equal({vbCrLf & "Could not locate KeywaySketch sketch.  The CAD part will not be updated."}, answerer.Texts)
+        End Using
+        Dim pattern As CircularPatternFeature = doc.ComponentDefinition.Features.CircularPatternFeatures.Item("PatternSpur01")
+        Assert.Equal({30.0, 2 * Math.PI / 30}, {CDbl(pattern.Parameters(2).Value), CDbl(pattern.Parameters(1).Value)})
+        Assert.NotEqual(dblStartY, spline.StartSketchPoint.Geometry.Y)
+        Assert.Equal("30", Prop(doc, "Number of Teeth"))
+        Assert.False(f.blnCreatingModel)
+    End Sub
+
+    <Fact>
+    Public Sub WormWheelIsCutByTheCutterInTheInterimAssembly()
+        Dim w As New WormGearSet("Worm01")
+        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apWorm01"}, w, True)
+        Dim strTemplate As String = objOptions.strTemplateFileAssembly
+        objOptions.strTemplateFileAssembly = "Standard.iam"
+        Using answerer As New DialogAnswerer
+            CreateAdvanceWormGear(w, objActivePosition, "WormWheel", "C:\parts")
+            Assert.Empty(answerer.Texts)
+        End Using
+        objOptions.strTemplateFileAssembly = strTemplate
+        Dim cutter As PartDocument = cad.Documents(cad.Documents.Count - 1)
+        Assert.Equal("C:\temp\Cutter.ipt", cutter.FullFileName)
+        Assert.Equal(1, cutter.ComponentDefinition.Features.CoilFeatures.Count)
+        Dim asm As AssemblyDocument = cad.ActiveDocument
+        Assert.Equal("C:\temp\InterimAssy.iam", asm.FullFileName)
+        Dim wheel As ComponentOccurrence = asm.ComponentDefinition.Occurrences(1), hob As ComponentOccurrence = asm.ComponentDefinition.Occurrences(2)
+        Assert.Equal({"WormWheel:1", "C:\parts\WormWheel.ipt", "Cutter:1"}, {wheel.Name, wheel.ReferencedFileName, hob.Name})
+        Assert.True(wheel.Grounded)
+        ' The cutter ends its feed half a lead along its axis, at the centre distance (cm).
+        Dim v As Vector = hob.Transformation.Translation
+        Assert.Equal(Math.Sqrt((w.dblCenterDistance * 2.54) ^ 2 + (w.dblGearLead * 2.54 / 2) ^ 2), Math.Sqrt(v.X ^ 2 + v.Z ^ 2), 6)
+    End Sub
+
+    <Fact>
+    Public Sub ToothProfileGoesIntoTheSketchOpenForEditing()
+        AddSpur(24)
+        Dim doc As PartDocument = cad.Documents.Add(DocumentTypeEnum.kPartDocumentObject, "", True)
+        Assert.Equal(1, CreateToothEntitiesOnly(objActivePosition, 0))
+        Dim sk As PlanarSketch = doc.ComponentDefinition.Sketches.Add(doc.ComponentDefinition.WorkPlanes(3))
+        cad.ActiveEditObject = sk
+        doc.ActivatedObject = sk
+        Assert.Equal(0, CreateToothEntitiesOnly(objActivePosition, 0))
+        Assert.Equal({1, 1, 1}, {doc.ComponentDefinition.Sketches.Count, sk.SketchSplines.Count, sk.SketchArcs.Count})
+    End Sub
+
+    <Fact>
+    Public Sub DxfOfTheSpurTeethHoldsOneArcPerTooth()
+        Dim s As Spur = AddSpur(24)
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "CadTestsSpur.dxf")
+        IO.File.Delete(strFile)
+        Dim texts As New List(Of String)
+        ' The save dialog gets the file name, the closing question is answered No.
+        Using tmr As New Timer With {.Interval = 20}
+            AddHandler tmr.Tick, Sub()
+                                     For Each frm As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList()
+                                         If Not frm.Modal Then Continue For
+                                         If frm.GetType().FullName.Contains("CommonDialog") Then
+                                             ' Mono's save dialog: type the name into its file name box and press Save.
+                                             Dim all As New List(Of Control)
+                                             Dim walk As Action(Of Control) = Sub(c)
+                                                                                  all.Add(c)
+                                                                                  For Each k As Control In c.Controls : walk(k) : Next
+                                                                              End Sub
+                                             walk(frm)
+                                             all.OfType(Of ComboBox).First(Function(c) c.Text = "").Text = strFile
+                                             all.OfType(Of Button).First(Function(c) c.Text = "Save").PerformClick()
+                                         Else
+                                             texts.Add(frm.Text)
+                                             frm.DialogResult = DialogResult.No
+                                         End If
+                                     Next
+                                 End Sub
+            tmr.Start()
+            DrawTeethDXF(s.PartCAD(objActivePosition, False).SketchExtrudeTooth.SketchCI, s.intNumberOfTeeth)
+        End Using
+        Dim lines() As String = IO.File.ReadAllLines(strFile)
+        Assert.Equal(24, lines.Count(Function(l) l = "ARC"))
+        Assert.Equal({"SECTION", "ENTITIES", "EOF"}, lines.Where(Function(l) l = "SECTION" OrElse l = "ENTITIES" OrElse l = "EOF"))
+        Assert.Equal({"NorlaTo"}, texts)
+    End Sub
+
+    <Fact>
+    Public Sub GearAssemblyNoteSaysItIsNotAvailableForInventor()
+        AddSpur(24)
+        Dim ap2 As New AssyPosition("ap") With {.strName = "apSpur02", .intMateType = MateType.Gear, .Mating_Assembly_Position = "apSpur01"}
+        f.AddNewObjectToCollection(ap2, New Spur("Spur02") With {.Units = ciUnits.Inches, .Number_of_teeth = 30, .Pitch_Diametral = "10"}, True)
+        Using answerer As New DialogAnswerer
+            InsertAnnotationsGearAssemblyNote(False)
+            Assert.Equal({"Sorry, this function is not available for the Inventor version at this time."}, answerer.Texts)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SketchSplineDialogRefusesFewerThanFourPoints()
+        Dim doc As PartDocument = cad.Documents.Add(DocumentTypeEnum.kPartDocumentObject, "", True)
+        Dim sk As PlanarSketch = doc.ComponentDefinition.Sketches.Add(doc.ComponentDefinition.WorkPlanes(3))
+        cad.ActiveEditObject = sk
+        doc.ActivatedObject = sk
+        Using frm As New frmCADSketchSpline, answerer As New DialogAnswerer
+            frm.txtUserPoints.Text = "0,0" & vbCrLf & "1,1" & vbCrLf & "2,1"
+            Run(frm, "OK_Button_Click", frm, EventArgs.Empty)
+            Assert.Empty(answerer.Texts)
+        End Using
+        Assert.Equal({0, 0}, {sk.SketchSplines.Count, sk.SketchPoints.Count})
     End Sub
 End Class

@@ -109,6 +109,13 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub UnregisteredWindowOffersNoDesignCommands()
+        f.EnableDraleLor(False)
+        Assert.False(f.mnuInsert.Enabled OrElse f.mnuTools.Enabled OrElse f.mnuCAD.Enabled OrElse f.mnuFileOpen.Enabled)
+        Assert.True(f.mnuHelpRegistration.Enabled)
+    End Sub
+
+    <Fact>
     Public Sub LockColoursTheGrid()
         AddSpurPair()
         Dim frm As New frmLockUnlock

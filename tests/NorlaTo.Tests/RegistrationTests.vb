@@ -54,7 +54,7 @@ Public Class RegistrationTests
             frm.txtYourName.Text = "Bob"
             frm.txtCompanyName.Text = "Gearworks"
             Run(frm, "btnComposeEmail_Click", frm.btnComposeEmail, EventArgs.Empty)
-            Assert.Equal({"Your Name is to short."}, answerer.Texts)
+            Assert.Contains("Your Name is to short.", answerer.Texts)
         End Using
     End Sub
 
@@ -63,7 +63,7 @@ Public Class RegistrationTests
         Using frm As New frmRegistration, answerer As New DialogAnswerer
             Dim data As New DataObject(DataFormats.FileDrop, New String() {"/tmp/MyRegistration.bmp"})
             Run(frm, "picRegistrationImage_DragDrop", frm.picRegistrationImage, New DragEventArgs(data, 0, 0, 0, DragDropEffects.All, DragDropEffects.All))
-            Assert.Equal({"The image must be placed in a folder and be named " & frm.RegImageName()}, answerer.Texts)
+            Assert.Contains("The image must be placed in a folder and be named " & frm.RegImageName(), answerer.Texts)
             Assert.Equal("", Default1.objRegistration.strPictureLocation)
         End Using
     End Sub

@@ -62,13 +62,10 @@ Public Class YourGearTests
         End Using
     End Sub
 
-    <Fact>
-    Public Sub SavedInterfaceReopensAndWritesTheTeethIntoThePinion()
-        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "Pair.ygi")
+    ''' <summary>File > Save into an existing file, close the designer, File > New, then open the file again.</summary>
+    Private Sub SaveAndReopen(strName As String)
+        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), strName)
         IO.File.WriteAllText(strFile, "")
-        Menu("mnuFileNew_Click")
-        Menu("mnuAddComponent_Click")
-        AddProperties("Number_of_teeth", "Diameter_Pitch")
         myYGI.strFullPathName = strFile
         Using answerer As New DialogAnswerer
             Menu("mnuSaveYourGearInterface_Click")
@@ -76,6 +73,24 @@ Public Class YourGearTests
             Menu("mnuFileNew_Click")
             Run(yg, "OpenYGI", strFile)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Opens a shipped sample as the Samples menu does (OpenYGI on Documents\YGI\name.ygi); the
+    ''' menu looks under Application.StartupPath, which under the test host is not the output folder.
+    ''' </summary>
+    Private Sub OpenSample(strName As String)
+        Using answerer As New DialogAnswerer(DialogResult.Cancel)
+            Run(yg, "OpenYGI", AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c) & "\Documents\YGI\" & strName & ".ygi")
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SavedInterfaceReopensAndWritesTheTeethIntoThePinion()
+        Menu("mnuFileNew_Click")
+        Menu("mnuAddComponent_Click")
+        AddProperties("Number_of_teeth", "Diameter_Pitch")
+        SaveAndReopen("Pair.ygi")
         Assert.Equal(2, myYGI.NumberComponents)
 
         Dim strOldDiameter As String = s(0).Diameter_Pitch
@@ -84,14 +99,6 @@ Public Class YourGearTests
         Assert.Equal(24, s(0).Number_of_teeth)
         Assert.Equal(s(0).Diameter_Pitch, Box("cDiameter_Pitch1").Text)
         Assert.NotEqual(strOldDiameter, Box("cDiameter_Pitch1").Text)
-    End Sub
-
-    ''' <summary>
-    ''' Opens a shipped sample as the Samples menu does (OpenYGI on Documents\YGI\name.ygi); the
-    ''' menu looks under Application.StartupPath, which under the test host is not the output folder.
-    ''' </summary>
-    Private Sub OpenSample(strName As String)
-        Run(yg, "OpenYGI", IO.Path.GetDirectoryName(GetType(frmYourGear).Assembly.Location) & "\Documents\YGI\" & strName & ".ygi")
     End Sub
 
     <Theory>
@@ -113,5 +120,16 @@ Public Class YourGearTests
         Type("cDiameter_Pitch1", "abc")
         Assert.Equal(strOld, s(0).Diameter_Pitch)
         Assert.Equal(strOld, Box("cDiameter_Pitch1").Text)
+    End Sub
+
+    <Fact>
+    Public Sub PropertyMovedDownKeepsItsPlaceWhenReopened()
+        OpenSample("DiameterSample01")
+        Dim intBelow As Integer = Box("cDiameter_Major2").Top
+        Run(yg, "Control_Click", Box("cDiameter_Base1"), EventArgs.Empty)
+        Menu("mnuEditPropertyMoveDown_Click")
+        SaveAndReopen("Moved.ygi")
+        Assert.Equal(intBelow, Box("cDiameter_Base2").Top)
+        Assert.True(Box("cDiameter_Major1").Top < intBelow)
     End Sub
 End Class
