@@ -9,6 +9,7 @@ Module Startup
         If UBound(CmdArgs) > -1 Then
             ' Only the first argument is used, and the registration check runs only when one is
             ' given.
+            frmRegistration.LoadRegistration()
             If frmRegistration.OK_to_Run Then
                 ' Suffix match ignores case and needs no dot; other endings open the form with
                 ' nothing loaded.

@@ -450,6 +450,7 @@ Public Class frmDraleLor
         AddNewObjectToCollection(ap, obj, True)
         strFileComponent = strFile
         objOptions.AddRecentFile(strFile)
+        Me.Text = "DraleLor - " & strFile
         subZoomToFit()
     End Sub
 
@@ -473,6 +474,7 @@ Public Class frmDraleLor
         objActivePosition = Nothing : objActiveComponent = Nothing
         strFileComponent = ""
         objOptions.AddRecentFile(strFile)
+        Me.Text = "DraleLor - " & strFile
         UpdateActivePartLists("LAST")
         subZoomToFit()
     End Sub
@@ -501,7 +503,6 @@ Public Class frmDraleLor
         Else
             OpenComponent(strFile)
         End If
-        Me.Text = "DraleLor - " & strFile
     End Sub
 
     ''' <summary>
@@ -693,10 +694,9 @@ Public Class frmDraleLor
             ElseIf TypeOf objActiveComponent Is ACMEScrewThreadSet Then
                 CreatePartInCad(objActiveComponent, objActivePosition, "", enumPartType.Screw)
                 CreatePartInCad(objActiveComponent, objActivePosition, "", enumPartType.Nut)
-            ElseIf TypeOf objActiveComponent Is SplineExternal Then
-                CreatePartInCad(objActiveComponent, objActivePosition, "", enumPartType.let_PartType_External_Splined_Shaft)
             Else
-                CreatePartInCad(objActiveComponent, objActivePosition, "", enumPartType.let_PartType_Spur_Gear)
+                ' Every other component builds from its own PartCAD, the shaft case of CreatePartInCad.
+                CreatePartInCad(objActiveComponent, objActivePosition, "", enumPartType.let_PartType_External_Splined_Shaft)
             End If
         Finally
             frmCreateModels.Close()

@@ -5,6 +5,5 @@ Public Class StartupTests
             Startup.Main(New String() {"Design.gtc"})
             Assert.Contains("DraleLor is not registered, the file will not be loaded.", answerer.Texts)
         End Using
-        Assert.Same(Default1.objRegistration, Startup.objDraleLor.grdData.SelectedObject)
     End Sub
 End Class

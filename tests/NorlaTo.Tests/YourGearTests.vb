@@ -5,6 +5,7 @@ Imports System.Reflection
 ''' driven through its own menu handlers.
 ''' </summary>
 Public Class YourGearTests
+    Implements IDisposable
     Private ReadOnly f As frmDraleLor = Startup.objDraleLor
     Private ReadOnly s() As Spur
     Private ReadOnly yg As frmYourGear
@@ -19,6 +20,10 @@ Public Class YourGearTests
         f.AddNewObjectToCollection(ap2, s(1), True)
         Run(f, "mnuToolsYourGear_Click", f, EventArgs.Empty)
         yg = Application.OpenForms.OfType(Of frmYourGear).First()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        f.DraleLorNew(False)
     End Sub
 
     Private Shared Function Run(obj As Object, strMethod As String, ParamArray args() As Object) As Object
