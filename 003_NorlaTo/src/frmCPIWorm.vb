@@ -36,7 +36,7 @@ Public Class frmCPIWorm
             With WGS
                 txtDPn.Text = .Diametral_Pitch
                 txtLeadAngle_worm.Text = .Lead_Worm_Angle
-                txtPA.Text = .Pressure_Angle_Normal
+                txtPA.Text = .Pressure_Angle
                 ' NumericUpDown throws if the value is outside its Minimum..Maximum range of 1 to
                 ' 1000. After load, setting Value fires ValueChanged, which writes back and calls
                 ' LoadValues again. The nesting stops because ValueChanged fires only when the
@@ -45,7 +45,7 @@ Public Class frmCPIWorm
                 nudTeeth_wheel.Value = .intNumberOfTeeth
                 txtAddendum_worm.Text = .Addendum_Worm
                 txtAddendum_wheel.Text = .Addendum_Gear
-                txtAddendumModification_wheel.Text = .Addendum_Modification_Coefficient_Wheel
+                txtAddendumModification_wheel.Text = .Addendum_Modification_Wheel
                 txtAddModCoef_wheel.Text = .Addendum_Modification_Coefficient_Wheel
                 txtBacklash_worm.Text = .Backlash_Worm
                 txtBacklash_wheel.Text = .Backlash_Gear

@@ -9,6 +9,7 @@ Imports System.Data.SqlTypes
 Imports System.Management
 Imports System.Windows.Forms
 Imports System.Windows.Forms.ComboBox
+Imports Excel = Microsoft.Office.Interop.Excel
 Imports System.Management.Automation
 Imports System.Runtime.Serialization.Formatters.Soap
 

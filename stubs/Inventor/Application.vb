@@ -1,7 +1,6 @@
 ' Stand-in for the Inventor CAD host (no Inventor here): the application object CreateObject("Inventor.Application")
 ' gives, its documents, iProperties and view. It keeps what NorlaTo creates so a job's result can be read back.
 Option Strict Off
-Imports System.Collections
 Imports System.Runtime.InteropServices
 
 Namespace Inventor

@@ -1,7 +1,6 @@
 ' Stand-in for the Inventor CAD host (no Inventor here): transient geometry (points, vectors, matrices) and
 ' object collections, written from NorlaTo's calls. Lengths are centimetres, angles radians, as the callers pass them.
 Option Strict Off
-Imports System.Collections
 
 Namespace Inventor
 

@@ -2,7 +2,6 @@
 ' its features (extrude, revolve, coil, loft, circular and rectangular patterns) and their parameters, and the
 ' assembly's occurrences. It records what NorlaTo creates; it does not compute solids.
 Option Strict Off
-Imports System.Collections
 
 Namespace Inventor
 

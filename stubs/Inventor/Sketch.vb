@@ -2,7 +2,6 @@
 ' circles and splines, geometric constraints, dimensions and profiles. Entities share SketchPoints; a profile is
 ' closed when every curve end meets an even number of curve ends. No constraint solving is done.
 Option Strict Off
-Imports System.Collections
 
 Namespace Inventor
 
