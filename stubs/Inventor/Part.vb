@@ -447,12 +447,34 @@ Namespace Inventor
         End Property
     End Class
 
-    Public Class ExtrudeFeatures
+    ''' <summary>The features of one kind in a part, by name or 1-based index; unnamed ones are named prefix & n.</summary>
+    Public MustInherit Class FeatureList(Of T As PartFeature)
         Implements IEnumerable
-        Private ReadOnly m_Def As PartComponentDefinition
-        Private ReadOnly m_List As New NamedList(Of PartFeature)("Extrusion")
-        Friend Sub New(def As PartComponentDefinition)
+        Friend ReadOnly m_Def As PartComponentDefinition
+        Friend ReadOnly m_List As NamedList(Of PartFeature)
+        Friend Sub New(def As PartComponentDefinition, prefix As String)
             m_Def = def
+            m_List = New NamedList(Of PartFeature)(prefix)
+        End Sub
+        Default Public ReadOnly Property Item(Index As Object) As T
+            Get
+                Return DirectCast(m_List.Find(Index), T)
+            End Get
+        End Property
+        Public ReadOnly Property Count As Integer
+            Get
+                Return m_List.Items.Count
+            End Get
+        End Property
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return m_List.Snapshot()
+        End Function
+    End Class
+
+    Public Class ExtrudeFeatures
+        Inherits FeatureList(Of ExtrudeFeature)
+        Friend Sub New(def As PartComponentDefinition)
+            MyBase.New(def, "Extrusion")
         End Sub
         Public Function AddByDistanceExtent(Profile As Profile, Distance As Object, ExtentDirection As PartFeatureExtentDirectionEnum, Operation As PartFeatureOperationEnum, Optional Taper As Object = Nothing) As ExtrudeFeature
             If CDbl(Distance) <= 0 Then Throw New ArgumentException("The extent distance must be positive.")
@@ -464,27 +486,12 @@ Namespace Inventor
             Dim f As New ExtrudeFeature With {.Profile = PartFeature.CheckProfile(Profile), .ExtentDirection = ExtentDirection, .Operation = Operation, .Def = m_Def}
             Return m_List.Add(f)
         End Function
-        Default Public ReadOnly Property Item(Index As Object) As ExtrudeFeature
-            Get
-                Return m_List.Find(Index)
-            End Get
-        End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_List.Items.Count
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_List.Snapshot()
-        End Function
     End Class
 
     Public Class RevolveFeatures
-        Implements IEnumerable
-        Private ReadOnly m_Def As PartComponentDefinition
-        Private ReadOnly m_List As New NamedList(Of PartFeature)("Revolution")
+        Inherits FeatureList(Of RevolveFeature)
         Friend Sub New(def As PartComponentDefinition)
-            m_Def = def
+            MyBase.New(def, "Revolution")
         End Sub
         Public Function AddFull(Profile As Profile, AxisEntity As Object, Operation As PartFeatureOperationEnum) As RevolveFeature
             If AxisEntity Is Nothing Then Throw New ArgumentNullException("AxisEntity")
@@ -492,27 +499,12 @@ Namespace Inventor
             f.AddParameters(m_Def, 2 * Math.PI)
             Return m_List.Add(f)
         End Function
-        Default Public ReadOnly Property Item(Index As Object) As RevolveFeature
-            Get
-                Return m_List.Find(Index)
-            End Get
-        End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_List.Items.Count
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_List.Snapshot()
-        End Function
     End Class
 
     Public Class CoilFeatures
-        Implements IEnumerable
-        Private ReadOnly m_Def As PartComponentDefinition
-        Private ReadOnly m_List As New NamedList(Of PartFeature)("Coil")
+        Inherits FeatureList(Of CoilFeature)
         Friend Sub New(def As PartComponentDefinition)
-            m_Def = def
+            MyBase.New(def, "Coil")
         End Sub
         Public Function AddByPitchAndHeight(Profile As Profile, AxisEntity As Object, Pitch As Object, Height As Object, Operation As PartFeatureOperationEnum,
                                             Optional AxisDirectionReversed As Boolean = False, Optional RotateClockwise As Boolean = False, Optional Taper As Object = Nothing) As CoilFeature
@@ -522,27 +514,12 @@ Namespace Inventor
             f.AddParameters(m_Def, CDbl(Pitch), CDbl(Height))
             Return m_List.Add(f)
         End Function
-        Default Public ReadOnly Property Item(Index As Object) As CoilFeature
-            Get
-                Return m_List.Find(Index)
-            End Get
-        End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_List.Items.Count
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_List.Snapshot()
-        End Function
     End Class
 
     Public Class CircularPatternFeatures
-        Implements IEnumerable
-        Private ReadOnly m_Def As PartComponentDefinition
-        Private ReadOnly m_List As New NamedList(Of PartFeature)("Circular Pattern")
+        Inherits FeatureList(Of CircularPatternFeature)
         Friend Sub New(def As PartComponentDefinition)
-            m_Def = def
+            MyBase.New(def, "Circular Pattern")
         End Sub
         ''' <summary>Parameter 1 is the angle, parameter 2 the count.</summary>
         Public Function Add(ParentFeatures As ObjectCollection, AxisEntity As Object, NaturalAxisDirection As Boolean, Count As Object, Angle As Object,
@@ -560,27 +537,12 @@ Namespace Inventor
                 If Not TypeOf o Is PartFeature Then Throw New ArgumentException("Only features can be patterned.")
             Next
         End Sub
-        Default Public ReadOnly Property Item(Index As Object) As CircularPatternFeature
-            Get
-                Return m_List.Find(Index)
-            End Get
-        End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_List.Items.Count
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_List.Snapshot()
-        End Function
     End Class
 
     Public Class RectangularPatternFeatures
-        Implements IEnumerable
-        Private ReadOnly m_Def As PartComponentDefinition
-        Private ReadOnly m_List As New NamedList(Of PartFeature)("Rectangular Pattern")
+        Inherits FeatureList(Of RectangularPatternFeature)
         Friend Sub New(def As PartComponentDefinition)
-            m_Def = def
+            MyBase.New(def, "Rectangular Pattern")
         End Sub
         ''' <summary>Parameters: X count, X spacing; then Y count and spacing when given.</summary>
         Public Function Add(ParentFeatures As ObjectCollection, XDirectionEntity As Object, NaturalXDirection As Boolean, XCount As Object, XSpacing As Object,
@@ -596,27 +558,12 @@ Namespace Inventor
             If YDirectionEntity IsNot Nothing AndAlso Not TypeOf YDirectionEntity Is System.Reflection.Missing Then f.AddParameters(m_Def, CDbl(YCount), CDbl(YSpacing))
             Return m_List.Add(f)
         End Function
-        Default Public ReadOnly Property Item(Index As Object) As RectangularPatternFeature
-            Get
-                Return m_List.Find(Index)
-            End Get
-        End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_List.Items.Count
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_List.Snapshot()
-        End Function
     End Class
 
     Public Class LoftFeatures
-        Implements IEnumerable
-        Private ReadOnly m_Def As PartComponentDefinition
-        Private ReadOnly m_List As New NamedList(Of PartFeature)("Loft")
+        Inherits FeatureList(Of LoftFeature)
         Friend Sub New(def As PartComponentDefinition)
-            m_Def = def
+            MyBase.New(def, "Loft")
         End Sub
         Public Function CreateLoftDefinition(Sections As ObjectCollection, Operation As PartFeatureOperationEnum) As LoftDefinition
             Return New LoftDefinition(Sections, Operation)
@@ -628,19 +575,6 @@ Namespace Inventor
                 PartFeature.CheckProfile(s)
             Next
             Return m_List.Add(New LoftFeature With {.Definition = Definition, .Operation = Definition.Operation, .Def = m_Def})
-        End Function
-        Default Public ReadOnly Property Item(Index As Object) As LoftFeature
-            Get
-                Return m_List.Find(Index)
-            End Get
-        End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_List.Items.Count
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_List.Snapshot()
         End Function
     End Class
 #End Region

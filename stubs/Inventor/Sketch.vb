@@ -366,11 +366,32 @@ Namespace Inventor
         End Function
     End Class
 
-    Public Class SketchLines
+    ''' <summary>The entities of one type in a sketch, in the order they were drawn (1-based).</summary>
+    Public MustInherit Class SketchEntityList(Of T)
         Implements IEnumerable
-        Private ReadOnly m_Sk As Sketch
+        Friend ReadOnly m_Sk As Sketch
         Friend Sub New(sk As Sketch)
             m_Sk = sk
+        End Sub
+        Default Public ReadOnly Property Item(Index As Integer) As T
+            Get
+                Return m_Sk.OfType(Of T)()(Index - 1)
+            End Get
+        End Property
+        Public ReadOnly Property Count As Integer
+            Get
+                Return m_Sk.OfType(Of T)().Count
+            End Get
+        End Property
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return m_Sk.OfType(Of T)().GetEnumerator()
+        End Function
+    End Class
+
+    Public Class SketchLines
+        Inherits SketchEntityList(Of SketchLine)
+        Friend Sub New(sk As Sketch)
+            MyBase.New(sk)
         End Sub
         ''' <summary>A line between two Point2d or SketchPoint ends; a given SketchPoint is shared.</summary>
         Public Function AddByTwoPoints(StartPoint As Object, EndPoint As Object) As SketchLine
@@ -378,26 +399,12 @@ Namespace Inventor
             m_Sk.Entities.Add(l)
             Return l
         End Function
-        Default Public ReadOnly Property Item(Index As Integer) As SketchLine
-            Get
-                Return m_Sk.OfType(Of SketchLine)()(Index - 1)
-            End Get
-        End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_Sk.OfType(Of SketchLine)().Count
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_Sk.OfType(Of SketchLine)().GetEnumerator()
-        End Function
     End Class
 
     Public Class SketchArcs
-        Implements IEnumerable
-        Private ReadOnly m_Sk As Sketch
+        Inherits SketchEntityList(Of SketchArc)
         Friend Sub New(sk As Sketch)
-            m_Sk = sk
+            MyBase.New(sk)
         End Sub
         ''' <summary>An arc about CenterPoint; a clockwise arc is kept counterclockwise with its ends swapped.</summary>
         Public Function AddByCenterStartEndPoint(CenterPoint As Object, StartPoint As Object, EndPoint As Object, Optional CounterClockwise As Boolean = True) As SketchArc
@@ -419,26 +426,12 @@ Namespace Inventor
             ' d > 0: the points turn counterclockwise, so the arc runs from StartPoint to EndPoint.
             Return AddByCenterStartEndPoint(New Point2d(cx, cy), StartPoint, EndPoint, d > 0)
         End Function
-        Default Public ReadOnly Property Item(Index As Integer) As SketchArc
-            Get
-                Return m_Sk.OfType(Of SketchArc)()(Index - 1)
-            End Get
-        End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_Sk.OfType(Of SketchArc)().Count
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_Sk.OfType(Of SketchArc)().GetEnumerator()
-        End Function
     End Class
 
     Public Class SketchCircles
-        Implements IEnumerable
-        Private ReadOnly m_Sk As Sketch
+        Inherits SketchEntityList(Of SketchCircle)
         Friend Sub New(sk As Sketch)
-            m_Sk = sk
+            MyBase.New(sk)
         End Sub
         Public Function AddByCenterRadius(CenterPoint As Object, Radius As Double) As SketchCircle
             If Radius <= 0 Then Throw New ArgumentException("The radius must be positive.")
@@ -446,26 +439,12 @@ Namespace Inventor
             m_Sk.Entities.Add(c)
             Return c
         End Function
-        Default Public ReadOnly Property Item(Index As Integer) As SketchCircle
-            Get
-                Return m_Sk.OfType(Of SketchCircle)()(Index - 1)
-            End Get
-        End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_Sk.OfType(Of SketchCircle)().Count
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_Sk.OfType(Of SketchCircle)().GetEnumerator()
-        End Function
     End Class
 
     Public Class SketchSplines
-        Implements IEnumerable
-        Private ReadOnly m_Sk As Sketch
+        Inherits SketchEntityList(Of SketchSpline)
         Friend Sub New(sk As Sketch)
-            m_Sk = sk
+            MyBase.New(sk)
         End Sub
         ''' <summary>A spline through the fit points (Point2d or SketchPoint); needs two or more.</summary>
         Public Function Add(FitPoints As ObjectCollection, Optional FitMethod As SplineFitMethodEnum = SplineFitMethodEnum.kSweetSplineFit) As SketchSpline
@@ -477,19 +456,6 @@ Namespace Inventor
             Dim s As New SketchSpline(m_Sk, pts, FitMethod)
             m_Sk.Entities.Add(s)
             Return s
-        End Function
-        Default Public ReadOnly Property Item(Index As Integer) As SketchSpline
-            Get
-                Return m_Sk.OfType(Of SketchSpline)()(Index - 1)
-            End Get
-        End Property
-        Public ReadOnly Property Count As Integer
-            Get
-                Return m_Sk.OfType(Of SketchSpline)().Count
-            End Get
-        End Property
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_Sk.OfType(Of SketchSpline)().GetEnumerator()
         End Function
     End Class
 #End Region
