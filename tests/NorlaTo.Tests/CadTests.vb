@@ -121,7 +121,7 @@ Public Class CadTests
     <Fact>
     Public Sub DxfOfTheSpurTeethHoldsOneArcPerTooth()
         Dim s As Spur = AddSpur(24)
-        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), "CadTestsSpur.dxf")
+        Dim strFile As String = IO.Path.Combine(TestFiles.Folder, "CadTestsSpur.dxf")
         IO.File.Delete(strFile)
         Dim texts As New List(Of String)
         ' The save dialog gets the file name, the closing question is answered No.

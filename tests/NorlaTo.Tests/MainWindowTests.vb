@@ -90,8 +90,8 @@ Public Class MainWindowTests
     Public Sub SavedComponentAndAssemblyReopenWithTheirValues()
         Dim s() As Spur = AddSpurPair()
         s(0).Number_of_teeth = 31
-        Dim strGtc As String = IO.Path.Combine(IO.Path.GetTempPath(), "Spur01.gtc")
-        Dim strAsm As String = IO.Path.Combine(IO.Path.GetTempPath(), "Pair.gtqasm")
+        Dim strGtc As String = IO.Path.Combine(TestFiles.Folder, "Spur01.gtc")
+        Dim strAsm As String = IO.Path.Combine(TestFiles.Folder, "Pair.gtqasm")
         f.PartTree.SelectedNode = f.PartTree.Nodes(0).Nodes(0).Nodes(0)
         Run(f, "SaveComponent", strGtc)
         Run(f, "SaveAssembly", strAsm)

@@ -58,7 +58,7 @@ Public Class SizingTests
     <Fact>
     Public Sub DataSheetsHoldTheValues()
         Dim f = OpenSizing()
-        Dim strDir = IO.Path.Combine(IO.Path.GetTempPath(), "SizingSheets")
+        Dim strDir = IO.Path.Combine(TestFiles.Folder, "SizingSheets")
         IO.Directory.CreateDirectory(strDir)
         IO.Directory.CreateDirectory("c:/") ' the text sheet goes to c:\ (under Mono a folder "c:" in the working folder)
         Try

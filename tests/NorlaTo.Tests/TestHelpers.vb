@@ -1,5 +1,10 @@
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
+''' <summary>The folder this test run keeps its files in, made fresh under the temporary folder.</summary>
+Public Module TestFiles
+    Public ReadOnly Folder As String = IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), "NorlaTo.Tests." & Guid.NewGuid().ToString("N"))).FullName
+End Module
+
 ''' <summary>
 ''' Answers the message boxes and modal dialogs a job shows while a test runs it, and keeps their texts.
 ''' Create it on the test's thread before the call that shows them; a WinForms timer closes each one.

@@ -69,7 +69,7 @@ Public Class YourGearTests
 
     ''' <summary>File > Save into an existing file, close the designer, File > New, then open the file again.</summary>
     Private Sub SaveAndReopen(strName As String)
-        Dim strFile As String = IO.Path.Combine(IO.Path.GetTempPath(), strName)
+        Dim strFile As String = IO.Path.Combine(TestFiles.Folder, strName)
         IO.File.WriteAllText(strFile, "")
         myYGI.strFullPathName = strFile
         Using answerer As New DialogAnswerer
