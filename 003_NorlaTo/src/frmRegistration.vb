@@ -345,14 +345,14 @@ Public Class frmRegistration
     End Function
     Public Function RegImageFilePath() As String
         If objRegistration.strPictureLocation = "" Then
-            Dim strPath As String = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & RegImageName()
+            Dim strPath As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), RegImageName())
             Return strPath
         Else
-            Return objRegistration.strPictureLocation & "\" & RegImageName()
+            Return IO.Path.Combine(objRegistration.strPictureLocation, RegImageName())
         End If
     End Function
     Public Function RegImageFilePathAlternative() As String
-        Dim strPath As String = Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) & "\" & RegImageName()
+        Dim strPath As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments), RegImageName())
         Return strPath
     End Function
     Public Function RegImagePresent() As Boolean
@@ -430,45 +430,49 @@ Public Class frmRegistration
 
     End Sub
     Private Function RoughCheckImage(strPath As String) As Boolean
-        Dim myRegistrationImage As Bitmap = Image.FromFile(strPath)
-        Dim mySecurityImage As Bitmap
-        Select Case My.Application.Info.Version.Major
-            Case 2014
-                mySecurityImage = Me.picSecurityImage2014.Image
-            Case 2015
-                mySecurityImage = Me.picSecurityImage2015.Image
-            Case 2016
-                mySecurityImage = Me.picSecurityImage2016.Image
-            Case 2017
-                mySecurityImage = Me.picSecurityImage2017.Image
-            Case 2018
-                MessageBox.Show("Pic missing")
-        End Select
-        Dim myPixSecurity, myPixRegistration As Color
-        Dim blnOK As Boolean = True
-        For w As Int16 = 0 To mySecurityImage.Width - 1
-            For h As Int16 = 0 To 400
-                myPixSecurity = mySecurityImage.GetPixel(w, h)
-                myPixRegistration = myRegistrationImage.GetPixel(w, h)
-                If myPixRegistration.A >= myPixSecurity.A And myPixRegistration.A < myPixSecurity.A + 11 Then
-                Else
-                    Return False
-                End If
-                If myPixRegistration.R >= myPixSecurity.R And myPixRegistration.R < myPixSecurity.R + 11 Then
-                Else
-                    Return False
-                End If
-                If myPixRegistration.G >= myPixSecurity.G And myPixRegistration.G < myPixSecurity.G + 11 Then
-                Else
-                    Return False
-                End If
-                If myPixRegistration.B >= myPixSecurity.B And myPixRegistration.B < myPixSecurity.B + 11 Then
-                Else
-                    Return False
-                End If
+        Try
+            Dim myRegistrationImage As Bitmap = Image.FromFile(strPath)
+            Dim mySecurityImage As Bitmap
+            Select Case My.Application.Info.Version.Major
+                Case 2014
+                    mySecurityImage = Me.picSecurityImage2014.Image
+                Case 2015
+                    mySecurityImage = Me.picSecurityImage2015.Image
+                Case 2016
+                    mySecurityImage = Me.picSecurityImage2016.Image
+                Case 2017
+                    mySecurityImage = Me.picSecurityImage2017.Image
+                Case 2018
+                    MessageBox.Show("Pic missing")
+            End Select
+            Dim myPixSecurity, myPixRegistration As Color
+            Dim blnOK As Boolean = True
+            For w As Int16 = 0 To mySecurityImage.Width - 1
+                For h As Int16 = 0 To 400
+                    myPixSecurity = mySecurityImage.GetPixel(w, h)
+                    myPixRegistration = myRegistrationImage.GetPixel(w, h)
+                    If myPixRegistration.A >= myPixSecurity.A And myPixRegistration.A < myPixSecurity.A + 11 Then
+                    Else
+                        Return False
+                    End If
+                    If myPixRegistration.R >= myPixSecurity.R And myPixRegistration.R < myPixSecurity.R + 11 Then
+                    Else
+                        Return False
+                    End If
+                    If myPixRegistration.G >= myPixSecurity.G And myPixRegistration.G < myPixSecurity.G + 11 Then
+                    Else
+                        Return False
+                    End If
+                    If myPixRegistration.B >= myPixSecurity.B And myPixRegistration.B < myPixSecurity.B + 11 Then
+                    Else
+                        Return False
+                    End If
+                Next
             Next
-        Next
-        Return True
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
     End Function
 
     Private blnLoadingRegistration As Boolean = False

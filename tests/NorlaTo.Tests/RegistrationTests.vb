@@ -89,4 +89,35 @@ Public Class RegistrationTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub UncheckablePictureIsCalledInvalid()
+        Dim objOld As Registration = Default1.objRegistration
+        Dim strDat As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "NorlaTo" & GetType(Registration).Assembly.GetName().Version.Major & "Registration.dat")
+        Try
+            Default1.objRegistration = New Registration
+            Using frm As New frmRegistration, answerer As New DialogAnswerer
+                For Each sz As Drawing.Size In {New Drawing.Size(900, 700), New Drawing.Size(64, 64), Drawing.Size.Empty} ' not white; white as the blank security image but smaller; a text
+                    Dim strFolder As String = IO.Directory.CreateDirectory(IO.Path.Combine(TestFiles.Folder, "reg" & sz.Width)).FullName
+                    IO.File.WriteAllText(IO.Path.Combine(strFolder, frm.RegImageName()), "no picture")
+                    If sz.Width > 0 Then
+                        Using bmp As New Drawing.Bitmap(sz.Width, sz.Height), g As Drawing.Graphics = Drawing.Graphics.FromImage(bmp)
+                            If sz.Width = 64 Then g.Clear(Drawing.Color.White)
+                            bmp.Save(IO.Path.Combine(strFolder, frm.RegImageName()), Drawing.Imaging.ImageFormat.Bmp)
+                        End Using
+                    End If
+                    Default1.objRegistration.strPictureLocation = strFolder ' as Browse Registration File does, then save and load
+                    frm.SaveRegistration()
+                    frm.LoadRegistration()
+                Next
+                Assert.Equal(3, answerer.Texts.Where(Function(s) s = "The registration picture is present but invalid.").Count())
+                IO.File.Delete(strDat)
+                frm.SaveRegistration()
+                Assert.True(IO.File.Exists(strDat))
+            End Using
+        Finally
+            IO.File.Delete(strDat)
+            Default1.objRegistration = objOld
+        End Try
+    End Sub
+
 End Class
