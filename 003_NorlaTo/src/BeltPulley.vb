@@ -60,7 +60,7 @@ Imports System.ComponentModel
     <NonSerialized> Private Planet_Mode As Options.PlanetMode = Options.PlanetMode.None
     Public Annotation As New AnnotationBeltPulley
 
-    Private m_KeywayPosition As KeywayPos = KeywayPos.On_Space_Center
+    Private m_KeywayPosition As KeywayPos = KeywayPos.Undefined
     Private m_dblRPM() As Double = New Double(0) {}
     Private dblK() As Double = {0.0700787, 0.0194959, 0.0608298, 0.0259721, 0.0700787, 0.0293385, 0.0184979, _
         0.1422781, 0.0, 0.1552304, 0.0, 0.1355454}
@@ -1630,7 +1630,7 @@ Imports System.ComponentModel
     ''' Builds the whole CAD feature set from the current values on every read: the revolve profile,
     ''' the auxiliary pitch circle, both hubs, the bore cut and the keyway.
     ''' </summary>
-    <Browsable(False)> Public Overrides ReadOnly Property PartCAD(ByVal myAP As AssyPosition, _
+    <Browsable(False)> Public Default ReadOnly Property PartCAD(ByVal myAP As AssyPosition, _
                                                                 ByVal blnForDXF As Boolean) As PartFeaturesALL
         Get
 

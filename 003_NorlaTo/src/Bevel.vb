@@ -17,7 +17,7 @@ Imports NorlaTo.PartFeaturesALL
     ''' Assembles every CAD feature for this gear: base revolve, tooth-cut sweep, auxiliary sketch,
     ''' circular pattern, both hubs, bore, keyway and joined objects.
     ''' </summary>
-    Public Overrides ReadOnly Property PartCAD(ByVal myAP As AssyPosition, ByVal blnForDXF As Boolean) As PartFeaturesALL
+    Public ReadOnly Property PartCAD(ByVal myAP As AssyPosition, ByVal blnForDXF As Boolean) As PartFeaturesALL
         Get
             ' 360 degrees, so the base, hubs and bore are full revolves.
             Const sngANGLE As Single = 360

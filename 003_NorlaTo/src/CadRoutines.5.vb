@@ -201,14 +201,14 @@ Partial Module CadRoutines
 
         If TypeOf objComponent Is Spur Or TypeOf objComponent Is SplineExternal Or TypeOf objComponent Is SplineInternal Then
             Try
-                objSketchEnt = DrawSketch(objCadPart, ToothFeaturesCI.SketchExtrudeTooth.SketchCI.Entities, PartFeaturesALL.PlanesCI.ActiveSketch, objSketchEnt, Nothing, ToothFeaturesCI.SketchExtrudeTooth.SketchCI.SketchName, Nothing, Scale, 0, False)
+                objSketchEnt = DrawSketch(objCadPart, ToothFeaturesCI.SketchExtrudeTooth.SketchCI.Entities, PartFeaturesALL.PlanesCI.Front, objSketchEnt, Nothing, ToothFeaturesCI.SketchExtrudeTooth.SketchCI.SketchName, Nothing, Scale, 0, False)
                 ProcessCustomProperty(objComponent, objCadPart, "", "", "NEW")
             Catch ex As Exception
                 Return 99
             End Try
         ElseIf TypeOf objComponent Is Sprocket Then
             Try
-                objSketchEnt = DrawSketch(objSaveTarget, ToothFeaturesCI.SketchExtrudeTooth.SketchCI.Entities, PartFeaturesALL.PlanesCI.ActiveSketch, objSketchEnt, Nothing, ToothFeaturesCI.SketchExtrudeTooth.SketchCI.SketchName, Nothing, Scale, 0, False)
+                objSketchEnt = DrawSketch(objSaveTarget, ToothFeaturesCI.SketchExtrudeTooth.SketchCI.Entities, PartFeaturesALL.PlanesCI.Front, objSketchEnt, Nothing, ToothFeaturesCI.SketchExtrudeTooth.SketchCI.SketchName, Nothing, Scale, 0, False)
                 RestoreStates(objIV, objSaveTarget)
 
             Catch ex As Exception
@@ -218,7 +218,7 @@ Partial Module CadRoutines
         ElseIf TypeOf objComponent Is Bevel Then
             Try
                 ' intOption selects which of the sweep sketches is drawn.
-                objSketchEnt = DrawSketch(objSaveTarget, ToothFeaturesCI.Sweep.SketchesCI(intOption).Entities, PartFeaturesALL.PlanesCI.ActiveSketch, objSketchEnt, Nothing, "", Nothing, Scale, 0, False)
+                objSketchEnt = DrawSketch(objSaveTarget, ToothFeaturesCI.Sweep.SketchesCI(intOption).Entities, PartFeaturesALL.PlanesCI.Right, objSketchEnt, Nothing, "", Nothing, Scale, 0, False)
                 RestoreStates(objIV, objSaveTarget)
 
             Catch ex As Exception

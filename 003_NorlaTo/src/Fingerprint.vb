@@ -398,7 +398,7 @@ Public Class Fingerprint
         ' frees a concurrent seat for other users.
         If objRegistration.Licensing <> Registration.SerialNumberType.Use_a_NetHASP Then
             ' patch to assure concurrent license count can be reduced
-            If objRegistration.objNetHasp Is Nothing = False Then
+            If m_objNetHasp Is Nothing = False Then
                 If objRegistration.HASPNetLogout Then
                     MessageBox.Show("Logout successful.  A network license is now available for other users.", "NorlaTo", MessageBoxButtons.OK)
                 End If

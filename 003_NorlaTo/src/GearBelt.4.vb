@@ -608,7 +608,7 @@ Partial Public Class GearBelt
     End Sub
 
     <System.ComponentModel.Browsable(False)>
-    Public Overloads Overrides ReadOnly Property PartCAD(ByVal myAP As AssyPosition, ByVal blnForDXF As Boolean) As PartFeaturesALL
+    Public Overloads Default ReadOnly Property PartCAD(ByVal myAP As AssyPosition, ByVal blnForDXF As Boolean) As PartFeaturesALL
         Get
             Const SngDegrees As Single = 360
 

@@ -497,6 +497,7 @@ End Enum
 Public Enum KeywayPos
     On_Tooth_Center = 0
     On_Space_Center = 1
+    Undefined = 2
 End Enum
 
 Public Enum HelixDirection

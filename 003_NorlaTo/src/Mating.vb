@@ -5,16 +5,9 @@ Public MustInherit Class Mating
 
 #Region "Protected Member Variables"
 
-    Protected m_blnBackLashNormalDirection() As Boolean = {True}
-    Protected m_IsLocked As Boolean = False
-    Protected m_strPassWord As String
-    Protected m_strSpringUnits As String = "lb/in"
-    Protected m_strVelocityUnits As String = "in/sec"
     '-----------------------
     'Instances are multiple Configurations for parts and assemblies.
     Protected m_intInstance As Integer = 0
-    '-----------------------
-    Protected m_dblZDistance(0) As Double
     '-----------------------
     'Mating information
     Protected m_strMate() As String = {""}
@@ -24,15 +17,12 @@ Public MustInherit Class Mating
     ''' </summary>
     Protected m_sngMateAngle(0) As Single
     Protected m_intMateType(0) As MateType
-    Protected m_sngMateCompensateAngle(0) As Single
     '-----------------------
     Protected m_intUnits As ciUnits
     Protected m_strName As String
     Protected m_strFullPathName As String
-    Protected m_intMateGroup As Integer
     Protected m_clrColor As System.Drawing.Color
     Protected m_strInternalID As String
-    Protected m_blnCreateWithArcs As Boolean
     Protected m_intLock As Integer = 0
     Protected m_IsDirty As Boolean = True
     'Error, warning and message texts, one slot each; the main window lists the non-empty ones.
@@ -54,11 +44,8 @@ Public MustInherit Class Mating
         ' Until a path is assigned this holds this text rather than Nothing or an empty string.
         ' m_strName stays Nothing until set.
         m_strFullPathName = "File Not Saved"
-        ' Mate groups start at 1, not 0.
-        m_intMateGroup = 1
         m_clrColor = objOptions.Color_Default
         m_strInternalID = Guid.NewGuid.ToString
-        m_blnCreateWithArcs = False
     End Sub
 
 #End Region
@@ -79,25 +66,6 @@ Public MustInherit Class Mating
         End Get
         Set(ByVal intValue As Integer)
             m_intInstance = intValue
-        End Set
-    End Property
-
-    ''' <summary>
-    ''' List of the Distance for the mate groups
-    ''' </summary>
-    ''' <value></value>
-    ''' <returns></returns>
-    ''' <remarks></remarks>
-    <Browsable(False)> Public Property dblZDistance() As Double()
-        Get
-            ' Returns the stored array itself, not a copy, so changing its elements changes this
-            ' object's distances.
-            Return m_dblZDistance
-        End Get
-        Set(ByVal dblValue() As Double)
-            ' Keeps the caller's array reference, so later edits the caller makes to that array
-            ' show up here.
-            m_dblZDistance = dblValue
         End Set
     End Property
 
@@ -124,7 +92,7 @@ Public MustInherit Class Mating
     End Property
 
     ''' <summary>
-    ''' Like dblZDistance, this and sngMateAngle hand out and take in the array by reference.
+    ''' This and sngMateAngle hand out and take in the array by reference.
     ''' </summary>
     <Browsable(False)> Public Property intMateType() As MateType()
         Get
@@ -190,21 +158,6 @@ Public MustInherit Class Mating
     End Property
 
     ''' <summary>
-    ''' A number that will identify the mate group
-    ''' </summary>
-    ''' <value></value>
-    ''' <returns></returns>
-    ''' <remarks></remarks>
-    <Browsable(False)> Public Property MateGroup() As Integer
-        Get
-            Return m_intMateGroup
-        End Get
-        Set(ByVal intValue As Integer)
-            m_intMateGroup = intValue
-        End Set
-    End Property
-
-    ''' <summary>
     ''' This and Units lack Browsable(False), so they are the only properties the Properties window
     ''' shows.
     ''' </summary>
@@ -224,21 +177,6 @@ Public MustInherit Class Mating
         End Get
         Set(value As String)
             m_strInternalID = value
-        End Set
-    End Property
-
-    ''' <summary>
-    ''' Weather or not articles are used to make the gears. It is more computational intensive for CPU but creates a more evenly curved profile.
-    ''' </summary>
-    ''' <value></value>
-    ''' <returns></returns>
-    ''' <remarks></remarks>
-    <Browsable(False)> Public Property blnCreateWithArcs() As Boolean
-        Get
-            Return m_blnCreateWithArcs
-        End Get
-        Set(ByVal blnValue As Boolean)
-            m_blnCreateWithArcs = blnValue
         End Set
     End Property
 

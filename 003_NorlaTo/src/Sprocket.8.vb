@@ -390,7 +390,7 @@ Partial Public Class Sprocket : Inherits HubBore
     ''' Builds the revolve, tooth cut, pattern, hub, bore and keyway features. Units are taken from
     ''' Inch.
     ''' </summary>
-    Public Overrides ReadOnly Property PartCAD(ByVal myAP As AssyPosition, ByVal blnForDXF As Boolean) As PartFeaturesALL
+    Public ReadOnly Property PartCAD(ByVal myAP As AssyPosition, ByVal blnForDXF As Boolean) As PartFeaturesALL
         Get
             Dim sngDegrees As Single = 360
             Dim PF As New PartFeaturesALL

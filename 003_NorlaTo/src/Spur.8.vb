@@ -10,7 +10,7 @@ Partial Public Class Spur
     ''' gears get a full 360 degree revolve about the sketch X axis. Tooth cuts, patterns, hubs and
     ''' bores are then added according to helix angle, crowning and gear type.
     ''' </summary>
-    Public Overrides ReadOnly Property PartCAD(ByVal myAP As AssyPosition, ByVal blnForDXF As Boolean) As PartFeaturesALL
+    Public ReadOnly Property PartCAD(ByVal myAP As AssyPosition, ByVal blnForDXF As Boolean) As PartFeaturesALL
         Get
             Dim sngDegrees As Single = 360
             Dim myPart As New PartFeaturesALL

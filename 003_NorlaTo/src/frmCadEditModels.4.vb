@@ -302,7 +302,7 @@ Partial Public Class frmCadEditModels
             DeleteSketchEntities(objCadPart, oSketch, True)
             ' The redraw takes its entities and axis from this result, not from the PartCAD
             ' geometry read above.
-            Dim thisPFA As PartFeaturesALL = myGearBelt.PartCAD(myAP, False)
+            Dim thisPFA As PartFeaturesALL = myGearBelt(myAP, False)
 
 
             ' The profile is drawn on the revolve-base side plane and scaled by the same factor,

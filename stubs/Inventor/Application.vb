@@ -133,14 +133,11 @@ Namespace Inventor
                 Return m_Units
             End Get
         End Property
-        ''' <summary>The path the document was last saved as (nothing is written to disk).</summary>
-        Public ReadOnly Property FullFileName As String = ""
         ''' <summary>Recomputes the document after changes (the stand-in keeps no solid, so nothing to do).</summary>
         Public Sub Update()
         End Sub
         Public Sub SaveAs(FileName As String, SaveCopyAs As Boolean)
             If String.IsNullOrEmpty(FileName) Then Throw New ArgumentException("file name")
-            If Not SaveCopyAs Then _FullFileName = FileName
         End Sub
     End Class
 

@@ -90,11 +90,6 @@ Namespace Inventor
         Friend Sub New()
             For i As Integer = 0 To 3 : M(i, i) = 1 : Next
         End Sub
-        Public ReadOnly Property Translation As Vector
-            Get
-                Return New Vector(M(0, 3), M(1, 3), M(2, 3))
-            End Get
-        End Property
         ''' <summary>Rotation by Angle about the axis through Center.</summary>
         Public Sub SetToRotation(Angle As Double, Axis As Vector, Center As Point)
             Dim a As Double() = V3.Unit(Axis.ToArray())

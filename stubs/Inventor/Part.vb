@@ -315,7 +315,6 @@ Namespace Inventor
                 Return m_Dims
             End Get
         End Property
-        Public Property Operation As PartFeatureOperationEnum
         Friend Sub AddParameters(def As PartComponentDefinition, ParamArray values As Double())
             Me.Def = def
             For Each v As Double In values
@@ -363,7 +362,6 @@ Namespace Inventor
 
     Public Class CircularPatternFeature
         Inherits PartFeature
-        Public Property ParentFeatures As ObjectCollection
         Friend Property AxisEntity As Object
     End Class
 
@@ -478,12 +476,12 @@ Namespace Inventor
         End Sub
         Public Function AddByDistanceExtent(Profile As Profile, Distance As Object, ExtentDirection As PartFeatureExtentDirectionEnum, Operation As PartFeatureOperationEnum, Optional Taper As Object = Nothing) As ExtrudeFeature
             If CDbl(Distance) <= 0 Then Throw New ArgumentException("The extent distance must be positive.")
-            Dim f As New ExtrudeFeature With {.Profile = PartFeature.CheckProfile(Profile), .ExtentDirection = ExtentDirection, .Operation = Operation, .HasDistance = True}
+            Dim f As New ExtrudeFeature With {.Profile = PartFeature.CheckProfile(Profile), .ExtentDirection = ExtentDirection, .HasDistance = True}
             f.AddParameters(m_Def, CDbl(Distance))
             Return m_List.Add(f)
         End Function
         Public Function AddByThroughAllExtent(Profile As Profile, ExtentDirection As PartFeatureExtentDirectionEnum, Operation As PartFeatureOperationEnum, Optional Taper As Object = Nothing) As ExtrudeFeature
-            Dim f As New ExtrudeFeature With {.Profile = PartFeature.CheckProfile(Profile), .ExtentDirection = ExtentDirection, .Operation = Operation, .Def = m_Def}
+            Dim f As New ExtrudeFeature With {.Profile = PartFeature.CheckProfile(Profile), .ExtentDirection = ExtentDirection, .Def = m_Def}
             Return m_List.Add(f)
         End Function
     End Class
@@ -495,7 +493,7 @@ Namespace Inventor
         End Sub
         Public Function AddFull(Profile As Profile, AxisEntity As Object, Operation As PartFeatureOperationEnum) As RevolveFeature
             If AxisEntity Is Nothing Then Throw New ArgumentNullException("AxisEntity")
-            Dim f As New RevolveFeature With {.Profile = PartFeature.CheckProfile(Profile), .AxisEntity = AxisEntity, .Operation = Operation}
+            Dim f As New RevolveFeature With {.Profile = PartFeature.CheckProfile(Profile), .AxisEntity = AxisEntity}
             f.AddParameters(m_Def, 2 * Math.PI)
             Return m_List.Add(f)
         End Function
@@ -510,7 +508,7 @@ Namespace Inventor
                                             Optional AxisDirectionReversed As Boolean = False, Optional RotateClockwise As Boolean = False, Optional Taper As Object = Nothing) As CoilFeature
             If AxisEntity Is Nothing Then Throw New ArgumentNullException("AxisEntity")
             If CDbl(Pitch) <= 0 Then Throw New ArgumentException("The pitch must be positive.")
-            Dim f As New CoilFeature With {.Profile = PartFeature.CheckProfile(Profile), .AxisEntity = AxisEntity, .Operation = Operation, .ClockwiseRotation = RotateClockwise}
+            Dim f As New CoilFeature With {.Profile = PartFeature.CheckProfile(Profile), .AxisEntity = AxisEntity, .ClockwiseRotation = RotateClockwise}
             f.AddParameters(m_Def, CDbl(Pitch), CDbl(Height))
             Return m_List.Add(f)
         End Function
@@ -527,7 +525,7 @@ Namespace Inventor
             CheckParents(ParentFeatures)
             If AxisEntity Is Nothing Then Throw New ArgumentNullException("AxisEntity")
             If CInt(Count) < 1 Then Throw New ArgumentException("Count")
-            Dim f As New CircularPatternFeature With {.ParentFeatures = ParentFeatures, .AxisEntity = AxisEntity}
+            Dim f As New CircularPatternFeature With {.AxisEntity = AxisEntity}
             f.AddParameters(m_Def, CDbl(Angle), CDbl(Count))
             Return m_List.Add(f)
         End Function
@@ -574,7 +572,7 @@ Namespace Inventor
             For Each s As Object In Definition.Sections
                 PartFeature.CheckProfile(s)
             Next
-            Return m_List.Add(New LoftFeature With {.Definition = Definition, .Operation = Definition.Operation, .Def = m_Def})
+            Return m_List.Add(New LoftFeature With {.Definition = Definition, .Def = m_Def})
         End Function
     End Class
 #End Region
@@ -600,7 +598,7 @@ Namespace Inventor
             For Each o As ComponentOccurrence In m_List
                 If o.Name.StartsWith(baseName & ":") Then n += 1
             Next
-            Dim occ As New ComponentOccurrence With {.Name = baseName & ":" & n, .ReferencedFileName = FullDocumentName, .Transformation = Position, .Grounded = True}
+            Dim occ As New ComponentOccurrence With {.Name = baseName & ":" & n, .Transformation = Position, .Grounded = True}
             m_List.Add(occ)
             Return occ
         End Function
@@ -621,7 +619,6 @@ Namespace Inventor
 
     Public Class ComponentOccurrence
         Public Property Name As String
-        Public Property ReferencedFileName As String
         Public Property Transformation As Matrix
         Public Property Grounded As Boolean
     End Class

@@ -600,16 +600,9 @@ Namespace Inventor
             End Select
             Return Added(v, Driven, a, b)
         End Function
-        Public Function AddLineLength(Line As SketchLine, TextPoint As Point2d, Optional Driven As Boolean = False) As DimensionConstraint
-            Return Added(Line.Length, Driven, Line)
-        End Function
         Public Function AddDiameter(Curve As Object, TextPoint As Point2d, Optional Driven As Boolean = False) As DimensionConstraint
             If Not (TypeOf Curve Is SketchCircle OrElse TypeOf Curve Is SketchArc) Then Throw New ArgumentException("A circle or an arc is needed.")
             Return Added(2 * Curve.Radius, Driven, Curve)
-        End Function
-        Public Function AddRadius(Curve As Object, TextPoint As Point2d, Optional Driven As Boolean = False) As DimensionConstraint
-            If Not (TypeOf Curve Is SketchCircle OrElse TypeOf Curve Is SketchArc) Then Throw New ArgumentException("A circle or an arc is needed.")
-            Return Added(Curve.Radius, Driven, Curve)
         End Function
         ''' <summary>The angle (radians, 0 to pi) between two lines.</summary>
         Public Function AddTwoLineAngle(LineOne As SketchLine, LineTwo As SketchLine, TextPoint As Point2d, Optional Driven As Boolean = False) As DimensionConstraint

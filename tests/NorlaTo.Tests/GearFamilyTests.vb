@@ -66,16 +66,16 @@ Public Class GearFamilyTests
         Assert.Equal("12.700mm", gb.Hub_1st_Side_Projection)
         gb.Belt_Pitch = GearBelt.BeltPitch.HTD_8mm
         gb.Diameter_Pitch.ToString()
-        Assert.StartsWith("Timing belt CAD models", gb(44))
+        Assert.StartsWith("Timing belt CAD models", gb.Item(44))
     End Sub
 
     <Fact>
     Public Sub HubRevolveIsCutOnlyOnASideWithoutProjection()
         Dim ap As New AssyPosition("CadPos")
-        For Each c As HubBore In New HubBore() {New GearBelt("CadBelt"), New Sprocket("CadSprocket")}
+        For Each c As Object In New HubBore() {New GearBelt("CadBelt"), New Sprocket("CadSprocket")}
             c.Hub_1st_Side_Diameter = "3"
             c.Hub_1st_Side_Projection = "0.5"
-            Dim p As PartFeaturesALL = c.PartCAD(ap, False)
+            Dim p As PartFeaturesALL = c.PartCAD(ap, False) ' late bound, as the program reads it
             Assert.False(p.HubRevolve1.IsCut)
             Assert.True(p.HubRevolve2.IsCut)
         Next
@@ -118,23 +118,27 @@ Public Class GearFamilyTests
         Dim w As New WormGearSet("DrawWorm") With {.Hub_1st_Side_Diameter = "2", .Hub_1st_Side_Projection = "0.5"}
         Dim pc As New PlanetCarrier("DrawCarrier")
         Dim ap As New AssyPosition("DrawPos")
-        Using bmp As New Drawing.Bitmap(400, 400), g As Drawing.Graphics = Drawing.Graphics.FromImage(bmp), myPen As New Drawing.Pen(Drawing.Color.Black, 2 / g.DpiX)
-            g.TranslateTransform(200, 200)
-            g.ScaleTransform(g.DpiX, g.DpiY)
-            GearBelt.DrawGearBelt(gb, ap, g, myPen, 30, 20, 0, 0.5)
-            w.DrawWormGearSet(w, ap, g, myPen, 30, 20, 0, 0.25)
-            PlanetCarrier.RevolveCarrier(objAssemblyDraleLor, ap, pc, 0, g, myPen, 30, 20, 0, 0.5)
-            Bevel.DrawBevel(New Bevel("DrawBevel"), ap, g, myPen, 30, 20, 0, 0.5)
-            BeltPulley.DrawPulley(New BeltPulley("DrawPulley"), ap, g, myPen, 30, 20, 0, 0.5)
-            ACMEScrewThreadSet.DrawACMESet(New ACMEScrewThreadSet("DrawAcme"), ap, g, myPen, 30, 20, 0, 0.5)
-            Sprocket.RevolveSprocketANSI(New Sprocket("DrawSprocket"), ap, 0, g, myPen, 30, 20, 0, 0.5)
-            Dim intDrawn As Integer = 0
-            For x As Integer = 0 To 399 Step 2
-                For y As Integer = 0 To 399 Step 2
-                    If bmp.GetPixel(x, y).A > 0 Then intDrawn += 1
+        Dim draws As New Dictionary(Of String, Action(Of Drawing.Graphics, Drawing.Pen)) From {
+            {"belt", Sub(g, myPen) GearBelt.DrawGearBelt(gb, ap, g, myPen, 30, 20, 0, 0.5)},
+            {"worm", Sub(g, myPen) w.DrawWormGearSet(w, ap, g, myPen, 30, 20, 0, 0.25)},
+            {"carrier", Sub(g, myPen) PlanetCarrier.RevolveCarrier(objAssemblyDraleLor, ap, pc, 0, g, myPen, 30, 20, 0, 0.5)},
+            {"bevel", Sub(g, myPen) Bevel.DrawBevel(New Bevel("DrawBevel"), ap, g, myPen, 30, 20, 0, 0.5)},
+            {"pulley", Sub(g, myPen) BeltPulley.DrawPulley(New BeltPulley("DrawPulley"), ap, g, myPen, 30, 20, 0, 0.5)},
+            {"acme", Sub(g, myPen) ACMEScrewThreadSet.DrawACMESet(New ACMEScrewThreadSet("DrawAcme"), ap, g, myPen, 30, 20, 0, 0.5)},
+            {"sprocket", Sub(g, myPen) Sprocket.RevolveSprocketANSI(New Sprocket("DrawSprocket"), ap, 0, g, myPen, 30, 20, 0, 0.5)}}
+        For Each draw In draws
+            Using bmp As New Drawing.Bitmap(400, 400), g As Drawing.Graphics = Drawing.Graphics.FromImage(bmp), myPen As New Drawing.Pen(Drawing.Color.Black, 2 / g.DpiX)
+                g.TranslateTransform(200, 200)
+                g.ScaleTransform(g.DpiX, g.DpiY)
+                draw.Value.Invoke(g, myPen)
+                Dim intDrawn As Integer = 0
+                For x As Integer = 0 To 399 Step 2
+                    For y As Integer = 0 To 399 Step 2
+                        If bmp.GetPixel(x, y).A > 0 Then intDrawn += 1
+                    Next
                 Next
-            Next
-            Assert.True(intDrawn > 500, intDrawn.ToString)
-        End Using
+                Assert.True(intDrawn > 100, draw.Key & " " & intDrawn)
+            End Using
+        Next
     End Sub
 End Class

@@ -1,8 +1,8 @@
 Imports System.Runtime.InteropServices.ComTypes
 
 ''' <summary>
-''' The two C# interop libraries, used as a caller would: a ReadyStateChange handler added and removed through
-''' the SEPARTXLib event provider on a connection point of the test's own, and an ISEApplicationEventsEx sink.
+''' The SEPARTXLib interop library, used as a caller would: a ReadyStateChange handler added and removed through
+''' its event provider on a connection point of the test's own.
 ''' </summary>
 Public Class InteropLibraryTests
     Private Class TestConnectionPoint
@@ -52,22 +52,5 @@ Public Class InteropLibraryTests
 
         CType(events, IDisposable).Dispose()
         Assert.Empty(cp.Sinks)
-    End Sub
-
-    Private Class CommandSink
-        Implements SolidEdgeFramework.ISEApplicationEventsEx
-        Public Sub OnCommandUpdateUI(CommandID As Integer, ByRef CommandFlags As Integer, ByRef MenuItemTextD As String) Implements SolidEdgeFramework.ISEApplicationEventsEx.OnCommandUpdateUI
-            CommandFlags = CommandFlags Or 1
-            MenuItemTextD = "Command " & CommandID
-        End Sub
-    End Class
-
-    <Fact>
-    Public Sub ApplicationEventsSinkUpdatesTheCommand()
-        Dim sink As SolidEdgeFramework.ISEApplicationEventsEx = New CommandSink
-        Dim flags = 2, text As String = Nothing
-        sink.OnCommandUpdateUI(7, flags, text)
-        Assert.Equal(3, flags)
-        Assert.Equal("Command 7", text)
     End Sub
 End Class

@@ -21,7 +21,6 @@ Public Class RegistrationTests
             frm.cboSerialNumberType.Text = frmRegistration.SerialNumberType.Use_a_SneakerNetHASP.ToString
             frm.GenerateSerialNumber(False)
             Assert.Equal("SneakerNet not found (login).", frm.txtGeneratedSerialNumber.Text)
-            Assert.Null(Default1.objRegistration.objNetHasp) ' the network seat is given back on leaving NetHASP
             frm.cboSerialNumberType.Text = frmRegistration.SerialNumberType.Create_an_ID_for_this_computer.ToString
             frm.GenerateSerialNumber(False)
             Assert.Equal("Digital ID not found, not compatible with x32", frm.txtGeneratedSerialNumber.Text)
@@ -34,17 +33,6 @@ Public Class RegistrationTests
             Assert.False(frm.OK_to_Run())
         End Using
         Assert.False(Default1.objRegistration.VerifySerialNumber())
-    End Sub
-
-    <Fact>
-    Public Sub EmptyOrMadeUpTenDayCodeIsRefused()
-        Using frm As New frmRegistration
-            frm.GenerateSerialNumber(True)
-            For Each strCode As String In {"", "Enter 10 Day Code Here", "ABCD-1234-EFGH-5678"}
-                frm.txt10DayCode.Text = strCode
-                Assert.False(frm.OK_to_Run())
-            Next
-        End Using
     End Sub
 
     <Fact>

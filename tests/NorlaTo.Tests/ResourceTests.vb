@@ -1,5 +1,5 @@
 ''' <summary>
-''' Issue 9: the forms whose Designer reads resources open with their .resx, and a measured over-pins value
+''' The forms whose Designer reads resources open with their .resx, and a measured over-pins value
 ''' goes through frmOverPinUpdate into the spur.
 ''' </summary>
 Public Class ResourceTests

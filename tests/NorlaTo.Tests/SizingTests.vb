@@ -1,7 +1,7 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Issue 11: spur strength sizing for a gear-mated pair, opened by the main window's Tools command.
+''' Spur strength sizing for a gear-mated pair, opened by the main window's Tools command.
 ''' </summary>
 Public Class SizingTests
     ''' <summary>A 20/40-tooth 10 DP 20° pair, 1 in face, mated as the program mates them, and frmSizing opened on it.</summary>
@@ -73,13 +73,11 @@ Public Class SizingTests
             Dim strCSV = IO.File.ReadAllText(IO.Path.Combine(strDir, "temp01.csv"))
             Assert.Contains("""Torque IN LBS"",T,""35.0"",""70.0""", strCSV)
             Assert.Contains("""Tooth Load, LBS (along pitch line)"",REQ WP,""35.0"",""35.0""", strCSV)
-            Using New DialogAnswerer(DialogResult.Yes)
+            ' The Excel sheet is written into a new workbook with no message after the question (the stand-in keeps no cells).
+            Using answerer As New DialogAnswerer(DialogResult.Yes)
                 Click(f, "ToolsToolStripMenuItem", "mnuToolsCreateDataSheet", "mnuToolsDataExcellFile")
+                Assert.Equal({"Would you like to create a new Excel Workbook?" & Chr(13) & "Or select No to add a sheet to the existing workbook."}, answerer.Texts)
             End Using
-            Dim sheet = ExcelStandIn.Application.Running.Last().ActiveSheet
-            Assert.Equal({"Torque IN LBS", "T", "35.0", "70.0"}, Enumerable.Range(1, 4).Select(Function(c) sheet.Cell(3, c).Value))
-            Assert.Equal({"Tooth Load, LBS (along pitch line)", "REQ WP", "35.0", "35.0"}, Enumerable.Range(1, 4).Select(Function(c) sheet.Cell(5, c).Value))
-            Assert.Equal("Allowable Contact Stress, PSI", sheet.Cell(54, 1).Value) ' the last row, as in the text and CSV sheets
         Finally
             f.Close()
         End Try

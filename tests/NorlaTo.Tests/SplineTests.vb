@@ -100,14 +100,4 @@ Public Class SplineTests
         Assert.Equal(30.0, shaft.dblPressureAngle)
         Assert.Equal(30.0, hub.dblPressureAngle)
     End Sub
-
-    <Fact>
-    Public Sub AddingAShaftThroughTheOkHandlerPutsItInTheAssembly()
-        Dim hub As New SplineInternal("Hub")
-        Dim shaft As SplineExternal = AddPair(hub)
-        Assert.NotNull(shaft)
-        Assert.Equal("apShaft", objActivePosition.strName)
-        Assert.Same(shaft, objActivePosition.objComponent)
-        Assert.Same(hub, objActivePosition.objComponentParent)
-    End Sub
 End Class

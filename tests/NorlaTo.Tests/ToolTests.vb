@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.ComponentModel
 
 ''' <summary>
-''' Issue 5: the tools the main window opens (Tools menu, the grid), each doing its job behind the licence.
+''' The tools the main window opens (Tools menu, the grid), each doing its job behind the licence.
 ''' </summary>
 Public Class ToolTests
     Implements IDisposable

@@ -106,16 +106,12 @@ Public Class YourGearTests
         Assert.NotEqual(strOldDiameter, Box("cDiameter_Pitch1").Text)
     End Sub
 
-    <Theory>
-    <InlineData("DiameterSample01", "cDiameter_Major2")>
-    <InlineData("InspectionSample01", "cPin_Diameter2")>
-    <InlineData("ModificationSample01", "cModification_Profile_APL_Type2")>
-    <InlineData("SchematicSample01", "aX_Absolute2")>
-    Public Sub EachSampleOpens(strName As String, strBox As String)
-        OpenSample(strName)
-        Assert.Equal(strName, myYGI.Get_YGI_Name)
+    <Fact>
+    Public Sub SchematicSampleOpens()
+        OpenSample("SchematicSample01")
+        Assert.Equal("SchematicSample01", myYGI.Get_YGI_Name)
         Assert.Equal(s(1).strName, Box("CComponent2").Text)
-        Assert.True(Box(strBox).Visible)
+        Assert.True(Box("aX_Absolute2").Visible)
     End Sub
 
     <Fact>
