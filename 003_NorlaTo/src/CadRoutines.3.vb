@@ -61,9 +61,11 @@ Partial Module CadRoutines
         If objBlank Is Nothing Then
             MessageBox.Show(strName & "  add is nothing")
         End If
+        ' The cutter goes in beside the wheel, as in CreateAdvanceWormGear, for the cavity cut below.
+        AddComponentToAssembly(objCAD, objCadAssy, strCutterFilename, "Default", 0.0R, 0.0R, 0.0R, 0.0F, "Z")
         Dim lngDocHandle As Long
 
-        CType(objCAD, Object).ActivateDoc2("InterimAssy.SLDASM", False, lngDocHandle)
+        objCadAssy = objCAD.ActiveDocument
 
         Dim objW As WormGearSet = objC
 

@@ -60,14 +60,14 @@ Partial Module CadRoutines
             Next
             oPartDoc = objPart
             PatternNum = intTeeth
-            ' This value is only used in the error message text.
+            ' The spacing in centimetres, as the pattern and its error message take it.
             TeethSpacingdn = dblSpacing * 100
             Direction1Flip = True
             Try
 
                 objPattern = oCompDef.Features.RectangularPatternFeatures.Add(oColFeats,
                              oPartDoc.ComponentDefinition.WorkAxes(3), Direction1Flip,
-                             22, 0.8, PatternSpacingTypeEnum.kDefault, Type.Missing, Type.Missing,
+                             PatternNum, TeethSpacingdn, PatternSpacingTypeEnum.kDefault, Type.Missing, Type.Missing,
                              True, Type.Missing, Type.Missing, PatternSpacingTypeEnum.kDefault, Type.Missing,
                              PatternComputeTypeEnum.kOptimizedCompute, PatternOrientationEnum.kIdentical)
 

@@ -66,7 +66,8 @@ Public Module Default1
 
     ''' <summary>
     ''' Reads a length typed with or without units and converts it to strUnits, rounded to
-    ''' intDecimals. blnOK is False, and dbl untouched, when the text is no length.
+    ''' intDecimals; a trailing separator or a unit it does not convert ("1.0,", "10deg") leaves
+    ''' the number as typed. blnOK is False, and dbl untouched, when the text holds no number.
     ''' </summary>
     Public Sub ExtractLinearValue(ByVal str As String, ByRef dbl As Double, ByVal intDecimals As Integer, ByVal strUnits As String, ByRef blnOK As Boolean)
         Dim dblValue As Double
@@ -76,22 +77,21 @@ Public Module Default1
         If strTyped <> "" Then
             Dim dblFrom As Double = dblUnitSize(strTyped)
             Dim dblTo As Double = dblUnitSize(strUnits)
-            If dblFrom = 0 Then Exit Sub
-            If dblTo <> 0 Then dblValue = dblValue * dblFrom / dblTo
+            If dblFrom <> 0 And dblTo <> 0 Then dblValue = dblValue * dblFrom / dblTo
         End If
         dbl = Math.Round(dblValue, intDecimals)
         blnOK = True
     End Sub
 
     ''' <summary>
-    ''' Reads a plain number. blnOK is False, and dbl untouched, when the text is no number.
+    ''' Reads a number, ignoring any text typed after it. blnOK is False, and dbl untouched, when
+    ''' the text holds no number.
     ''' </summary>
     Public Sub ExtractSimpleValue(ByVal str As String, ByRef dbl As Double, ByVal intDecimals As Integer, ByRef blnOK As Boolean)
         Dim dblValue As Double
         Dim strTyped As String = ""
         blnOK = False
         If Not blnSplitValue(str, dblValue, strTyped) Then Exit Sub
-        If strTyped <> "" Then Exit Sub
         dbl = Math.Round(dblValue, intDecimals)
         blnOK = True
     End Sub

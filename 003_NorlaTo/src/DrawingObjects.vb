@@ -56,11 +56,12 @@
         TwoLineAngle
     End Enum
     ''' <summary>
-    ''' Arc direction as ArcByCSECI.Direction holds it: 1 clockwise, -1 counterclockwise.
+    ''' Arc direction as ArcByCSECI.Direction holds it and CreateArcCI draws it: 1 counterclockwise,
+    ''' -1 clockwise.
     ''' </summary>
     Public Enum Direction
-        Clockwise = 1
-        Counterclockwise = -1
+        Clockwise = -1
+        Counterclockwise = 1
     End Enum
     ''' <summary>
     ''' Index into Restraint().

@@ -1853,7 +1853,7 @@ Public Class SplineExternal
                 End If
                 colTooth.Add(B)
                 B.Xs = db(0) : B.Ys = -db(1) : B.Xe = db(0) : B.Ye = db(1)
-                B.Xc = 0 : B.Yc = 0 : B.Direction = 1
+                B.Xc = 0 : B.Yc = 0 : B.Direction = Math.Sign(db(1))
                 B(0) = EntitiesCI.DimensionOrient.Concentric
                 B.DimensionPartner(0) = 0
             End If

@@ -529,7 +529,8 @@ Partial Public Class Spur
         objArc.Ye = dblDB(1)
         objArc.Xc = 0
         objArc.Yc = 0
-        objArc.Direction = 1
+        ' Counterclockwise (1) when the arc starts at -y, clockwise (-1) when at +y: the short way.
+        objArc.Direction = Math.Sign(dblDB(1))
         objArc(0) = EntitiesCI.DimensionOrient.Concentric
         objArc.DimensionPartner(0) = 0
         Return colEntities
@@ -589,6 +590,18 @@ Partial Public Class Spur
                 myLine.Restraint(0) = EntitiesCI.Restraints.Vertical
             Else
                 myLine.Restraint(0) = EntitiesCI.Restraints.Horizontal
+            End If
+            If i = 1 Then
+                ' The outer line is dimensioned Side1 / OutsideRadius / Side2, as the external
+                ' spline's, so a part update (UpdateSpurBase) finds them.
+                Dim strDim() As String = {"Side1", "OutsideRadius", "Side2"}
+                For j As Integer = 0 To 2
+                    myLine(j) = If(j = 1, EntitiesCI.DimensionOrient.Vertical, EntitiesCI.DimensionOrient.Horizontal)
+                    myLine.DimensionPartner(j) = 0
+                    myLine.DimensionName(j) = strDim(j)
+                    myLine.DimX(j) = If(j = 2, myLine.Xe, myLine.Xs) * 2
+                    myLine.DimY(j) = myLine.Ye / 2
+                Next
             End If
         Next
         Return colEntities

@@ -21,7 +21,7 @@ Public Class frmCADSketchSpline
             ' The active sketch is looked up before the document's states are saved, so SaveStates
             ' gets the part that GetOpenSketch returns.
             ciCurve = GetOpenSketch(ciPart)
-            ciModel = ciCad.ActiveDoc
+            ciModel = ciCad.ActiveDocument
             SaveStates(ciCad, ciPart, bStates)
             If Not ciCurve Is Nothing Then
                 ' The entity type is matched by substring, so any text without "Arcs" or " Lines",

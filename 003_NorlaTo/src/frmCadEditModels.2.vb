@@ -80,7 +80,7 @@ Partial Public Class frmCadEditModels
     End Function
 
     Public Function UpdateSpurBase(objCad As Object, objCadPart As Object, objPartCI As Object, strSketchName As String) As String
-        Dim dblLengthUnits As Double = 2.54
+        Dim dblLengthUnits As Double = CadScale(objPartCI, CadUnits.ciIN)
         Dim intX As Short
 
         ' The second entity of the revolve sketch is taken as the base profile line.
@@ -189,7 +189,7 @@ Partial Public Class frmCadEditModels
         ' Half the face width is doubled again below. For example, a 1.5 in face becomes a
         ' symmetric extent of 3.81 cm.
         Dim dblFaceWidth As Double = objPartCI.dblFaceWidth / 2.0#
-        Dim dblLengthUnits As Double = 2.54
+        Dim dblLengthUnits As Double = CadScale(objPartCI, CadUnits.ciIN)
 
         Dim myLine As LineCI = CType(objPartCI.PartCAD(Nothing, False).SketchRevolveBase.SketchCI.Entities(2), LineCI)
 
@@ -264,7 +264,7 @@ Partial Public Class frmCadEditModels
             Return "Could not find any helical tooth entities."
         End If
 
-        Dim dblLengthUnits As Double = 2.54
+        Dim dblLengthUnits As Double = CadScale(objPartCI, CadUnits.ciIN)
         myLine = CType(objPartCI.PartCAD(Nothing, False).SketchRevolveBase.SketchCI.Entities(2), LineCI)
 
         objSketch = Nothing
@@ -336,9 +336,9 @@ Partial Public Class frmCadEditModels
                     ' (i-1)*2. With 12 points, the quarter point is 3, with X at index 4 and Y at
                     ' 5.
                     intX = CShort((intX - 1) * 2)
-                    ' Sketch coordinates are in centimetres, so they are divided by 2.54 before
-                    ' comparing. The quarter point's Y is rounded to 3 places; the middle point
-                    ' uses 4.
+                    ' Sketch coordinates are in centimetres, so they are divided by the scale
+                    ' (2.54 for inches) before comparing. The quarter point's Y is rounded to 3
+                    ' places; the middle point uses 4.
                     If (Math.Round((sppt.Geometry.X / dblLengthUnits), 4) = Math.Round(dblSplineArray(intX), 4)) Then
                         If (Math.Round((sppt.Geometry.Y / dblLengthUnits), 3) = Math.Round(dblSplineArray(intX + 1), 3)) Then
 

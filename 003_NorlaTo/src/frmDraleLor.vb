@@ -712,7 +712,7 @@ Public Class frmDraleLor
         If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
         frmCreateModels.Show()
         Try
-            CreateAdvanceWormGear(objActiveComponent, objActivePosition, IO.Path.GetFileNameWithoutExtension(SaveFileDialog1.FileName), IO.Path.GetDirectoryName(SaveFileDialog1.FileName))
+            CreateAdvanceWormGearRev1(objActiveComponent, objActivePosition, IO.Path.GetFileNameWithoutExtension(SaveFileDialog1.FileName), IO.Path.GetDirectoryName(SaveFileDialog1.FileName))
         Finally
             frmCreateModels.Close()
         End Try

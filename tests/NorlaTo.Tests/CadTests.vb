@@ -42,6 +42,50 @@ Public Class CadTests
         Return doc.PropertySets.Item(CustomSet).Item(strName).Value
     End Function
 
+    ''' <summary>The angle (degrees) an arc sweeps counterclockwise from its start to its end.</summary>
+    Private Shared Function Sweep(a As SketchArc) As Double
+        Dim c As Point2d = a.CenterSketchPoint.Geometry, s As Point2d = a.StartSketchPoint.Geometry, e As Point2d = a.EndSketchPoint.Geometry
+        Return ((Math.Atan2(e.Y - c.Y, e.X - c.X) - Math.Atan2(s.Y - c.Y, s.X - c.X)) * 180 / Math.PI + 360) Mod 360
+    End Function
+
+    ''' <summary>Runs the Edit CAD Models dialog's Update CAD on the component; returns the messages shown.</summary>
+    Private Shared Function UpdatePart(s As Object) As List(Of String)
+        Startup.objDraleLor.grdData.SelectedObject = s
+        Using answerer As New DialogAnswerer, frm As New frmCadEditModels
+            Run(frm, "OnLoad", EventArgs.Empty)
+            Run(frm, "btnUpdate_Click", frm, EventArgs.Empty)
+            Return answerer.Texts
+        End Using
+    End Function
+
+    ''' <summary>
+    ''' Answers Mono's save dialog: strFile is typed into its file name box (showing strShown) and Save
+    ''' pressed. Any other modal form is answered No and its text kept in texts.
+    ''' </summary>
+    Private Shared Function AnswerSaveDialog(strShown As String, strFile As String, texts As List(Of String)) As Timer
+        Dim tmr As New Timer With {.Interval = 20}
+        AddHandler tmr.Tick, Sub()
+                                 For Each frm As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList()
+                                     If Not frm.Modal Then Continue For
+                                     If frm.GetType().FullName.Contains("CommonDialog") Then
+                                         Dim all As New List(Of Control)
+                                         Dim walk As Action(Of Control) = Sub(c)
+                                                                              all.Add(c)
+                                                                              For Each k As Control In c.Controls : walk(k) : Next
+                                                                          End Sub
+                                         walk(frm)
+                                         all.OfType(Of ComboBox).First(Function(c) c.Text = strShown).Text = strFile
+                                         all.OfType(Of Button).First(Function(c) c.Text = "Save").PerformClick()
+                                     Else
+                                         texts.Add(frm.Text)
+                                         frm.DialogResult = DialogResult.No
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Return tmr
+    End Function
+
     <Fact>
     Public Sub SpurPartHasItsSketchesToothCutPatternOf24AndGearData()
         Dim s As Spur = AddSpur(24)
@@ -67,18 +111,15 @@ Public Class CadTests
         Dim spline As Inventor.SketchSpline = doc.ComponentDefinition.Sketches.Item("SketchToothSpur01").SketchSplines(1)
         Dim dblStartY As Double = spline.StartSketchPoint.Geometry.Y
         s.Number_of_teeth = 30
-        f.grdData.SelectedObject = s
-        Using answerer As New DialogAnswerer
-            Dim frm As New frmCadEditModels
-            Run(frm, "OnLoad", EventArgs.Empty)
-            Run(frm, "btnUpdate_Click", frm, EventArgs.Empty)
-            ' The spur has no keyway sketch, which the update reports.
-            Assert.Equal({vbCrLf & "Could not locate KeywaySketch sketch.  The CAD part will not be updated."}, answerer.Texts)
-        End Using
+        ' The spur has no keyway sketch, which the update reports.
+        Assert.Equal({vbCrLf & "Could not locate KeywaySketch sketch.  The CAD part will not be updated."}, UpdatePart(s))
         Dim pattern As CircularPatternFeature = doc.ComponentDefinition.Features.CircularPatternFeatures.Item("PatternSpur01")
         Assert.Equal({30.0, 2 * Math.PI / 30}, {CDbl(pattern.Parameters(2).Value), CDbl(pattern.Parameters(1).Value)})
         Assert.NotEqual(dblStartY, spline.StartSketchPoint.Geometry.Y)
         Assert.Equal("30", Prop(doc, "Number of Teeth"))
+        ' The blank grows to the new outside radius, 1.6 in.
+        Dim blank As DimensionConstraints = doc.ComponentDefinition.Sketches.Item("SketchRevolveSpur01").DimensionConstraints
+        Assert.Equal(4.064, CDbl(blank.Cast(Of DimensionConstraint).Single(Function(d) d.Parameter.Name = "OutsideRadius").Parameter.Value), 6)
         Assert.False(f.blnCreatingModel)
     End Sub
 
@@ -125,31 +166,15 @@ Public Class CadTests
         IO.File.Delete(strFile)
         Dim texts As New List(Of String)
         ' The save dialog gets the file name, the closing question is answered No.
-        Using tmr As New Timer With {.Interval = 20}
-            AddHandler tmr.Tick, Sub()
-                                     For Each frm As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form).ToList()
-                                         If Not frm.Modal Then Continue For
-                                         If frm.GetType().FullName.Contains("CommonDialog") Then
-                                             ' Mono's save dialog: type the name into its file name box and press Save.
-                                             Dim all As New List(Of Control)
-                                             Dim walk As Action(Of Control) = Sub(c)
-                                                                                  all.Add(c)
-                                                                                  For Each k As Control In c.Controls : walk(k) : Next
-                                                                              End Sub
-                                             walk(frm)
-                                             all.OfType(Of ComboBox).First(Function(c) c.Text = "").Text = strFile
-                                             all.OfType(Of Button).First(Function(c) c.Text = "Save").PerformClick()
-                                         Else
-                                             texts.Add(frm.Text)
-                                             frm.DialogResult = DialogResult.No
-                                         End If
-                                     Next
-                                 End Sub
-            tmr.Start()
+        Using tmr As Timer = AnswerSaveDialog("", strFile, texts)
             DrawTeethDXF(s.PartCAD(objActivePosition, False).SketchExtrudeTooth.SketchCI, s.intNumberOfTeeth)
         End Using
         Dim lines() As String = IO.File.ReadAllLines(strFile)
         Assert.Equal(24, lines.Count(Function(l) l = "ARC"))
+        ' Each arc runs counterclockwise from its start angle (50) to its end angle (51) across one tooth space.
+        For i As Integer = 0 To lines.Length - 1
+            If lines(i) = "51" Then Assert.InRange((Val(lines(i + 1)) - Val(lines(i - 1)) + 360) Mod 360, 0, 360 / 24)
+        Next
         Assert.Equal({"SECTION", "ENTITIES", "EOF"}, lines.Where(Function(l) l = "SECTION" OrElse l = "ENTITIES" OrElse l = "EOF"))
         Assert.Equal({"NorlaTo"}, texts)
     End Sub
@@ -177,5 +202,81 @@ Public Class CadTests
             Assert.Empty(answerer.Texts)
         End Using
         Assert.Equal({0, 0}, {sk.SketchSplines.Count, sk.SketchPoints.Count})
+    End Sub
+
+    <Fact>
+    Public Sub SketchSplineDialogDrawsTheTypedPointsIntoTheOpenSketch()
+        Dim doc As PartDocument = cad.Documents.Add(DocumentTypeEnum.kPartDocumentObject, "", True)
+        Dim sk As PlanarSketch = doc.ComponentDefinition.Sketches.Add(doc.ComponentDefinition.WorkPlanes(3))
+        cad.ActiveEditObject = sk
+        doc.ActivatedObject = sk
+        Using frm As New frmCADSketchSpline, answerer As New DialogAnswerer
+            frm.txtUserPoints.Text = String.Join(vbCrLf, {"0.5 0", "1,0.25", "1.5, 0.5", "2" & vbTab & "0.75", "2.5,1"})
+            Run(frm, "OK_Button_Click", frm, EventArgs.Empty)
+            Assert.Empty(answerer.Texts)
+        End Using
+        Dim spline As Inventor.SketchSpline = sk.SketchSplines(1)
+        Assert.Equal(5, spline.FitPointCount)
+        Assert.Equal({1.5 * 2.54, 0.5 * 2.54}, {spline(3).Geometry.X, spline(3).Geometry.Y})
+    End Sub
+
+    <Fact>
+    Public Sub ToothSketchArcsOfSpurSplineAndSprocketRunTheShortWay()
+        ' The arc closing a 20-tooth spur's tooth space spans less than one tooth's angle, as does the spline's.
+        Dim tooth As PlanarSketch = CreatePart(AddSpur(20)).ComponentDefinition.Sketches.Item("SketchToothSpur01")
+        Assert.InRange(Sweep(tooth.SketchArcs(1)), 0, 360 / 20)
+        Dim e As New SplineExternal("Shaft01")
+        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apShaft01"}, e, True)
+        tooth = CreatePart(e).ComponentDefinition.Sketches.Item("SketchToothShaft01")
+        Assert.InRange(Sweep(tooth.SketchArcs(1)), 0, 360 / e.intNumberOfTeeth)
+        Dim s As New Sprocket("Sprocket01") With {.Chain_Number = Sprocket.ChainNumber.ANSI_40__ISO_08A_Chain, .Number_of_Teeth = 20}
+        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apSprocket01"}, s, True)
+        tooth = CreatePart(s).ComponentDefinition.Sketches.Item("SketchToothSprocket01")
+        Assert.Equal(6, tooth.SketchArcs.Count)
+        Assert.All(tooth.SketchArcs.Cast(Of SketchArc), Sub(a) Assert.InRange(Sweep(a), 0, 180))
+    End Sub
+
+    <Fact>
+    Public Sub MetricPartUpdateKeepsItsScale()
+        Dim s As New Spur("Spur01") With {.Units = ciUnits.Metric, .Number_of_teeth = 30, .Pitch_Diametral = "2M"}
+        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apSpur01"}, s, True)
+        Dim def As PartComponentDefinition = CreatePart(s).ComponentDefinition
+        s.Number_of_teeth = 36
+        UpdatePart(s)
+        ' 36 teeth of module 2: the tooth arc at the outside radius, 38 mm; the 19.05 mm face extruded.
+        Assert.Equal(3.81, def.Sketches.Item("SketchToothSpur01").SketchArcs(1).Radius, 2)
+        Assert.Equal(1.905, CDbl(def.Features.ExtrudeFeatures.Item("ToothExtrudeCutSpur01").Parameters(1).Value), 6)
+        Dim blank As DimensionConstraints = def.Sketches.Item("SketchRevolveSpur01").DimensionConstraints
+        Assert.Equal(3.8, CDbl(blank.Cast(Of DimensionConstraint).Single(Function(d) d.Parameter.Name = "OutsideRadius").Parameter.Value), 6)
+    End Sub
+
+    <Fact>
+    Public Sub RackPatternHasTheRacksTeethAtItsPitch()
+        Dim s As New Spur("Rack01") With {.Units = ciUnits.Inches, .Number_of_teeth = 12, .Pitch_Diametral = "10", .External_Internal_Rack = Spur.ExternalInternalRack.Rack}
+        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apRack01"}, s, True)
+        Dim pattern As RectangularPatternFeature = CreatePart(s).ComponentDefinition.Features.RectangularPatternFeatures.Item("PatternRack01")
+        Assert.Equal(12, CDbl(pattern.Parameters(1).Value))
+        Assert.Equal(Math.PI / 10 * 2.54, CDbl(pattern.Parameters(2).Value), 6)
+    End Sub
+
+    <Fact>
+    Public Sub CreateWormWheelCommandBuildsTheWheelAndCutsItWithTheCutter()
+        Dim w As New WormGearSet("Worm01")
+        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apWorm01"}, w, True)
+        Dim strTemplate As String = objOptions.strTemplateFileAssembly
+        objOptions.strTemplateFileAssembly = "Standard.iam"
+        Dim n As Integer = cad.Documents.Count
+        Dim texts As New List(Of String)
+        Using tmr As Timer = AnswerSaveDialog("Worm01Wheel", IO.Path.Combine(TestFiles.Folder, "WormWheel.ipt"), texts)
+            Run(f, "mnuCADCreateWormWheel_Click", f, EventArgs.Empty)
+        End Using
+        objOptions.strTemplateFileAssembly = strTemplate
+        ' The 60-tooth wheel (teeth lofted), the cutter (its thread coiled) and the interim assembly; no message.
+        Assert.Empty(texts)
+        Assert.Equal(n + 3, cad.Documents.Count)
+        Dim wheel As PartDocument = cad.Documents(n + 1), cutter As PartDocument = cad.Documents(n + 2)
+        Assert.Equal({1, 1}, {wheel.ComponentDefinition.Features.LoftFeatures.Count, cutter.ComponentDefinition.Features.CoilFeatures.Count})
+        Dim asm As AssemblyDocument = cad.ActiveDocument
+        Assert.Equal({"WormWheel:1", "Cutter:1"}, asm.ComponentDefinition.Occurrences.Cast(Of ComponentOccurrence).Select(Function(o) o.Name))
     End Sub
 End Class

@@ -28,7 +28,6 @@ Public Class CoreTests
         Assert.Equal("1.0000in", s.Hub_2nd_Side_Diameter)
         s.Hub_2nd_Side_Diameter = ""
         s.Hub_2nd_Side_Diameter = "abc"
-        s.Hub_2nd_Side_Diameter = "3 ft"
         Assert.Equal("1.0000in", s.Hub_2nd_Side_Diameter)
         Assert.Equal("These is a hub diameter on side 2 but no projection.", s.Item(28))
         s.Hub_2nd_Side_Projection = "0.5"
@@ -37,6 +36,18 @@ Public Class CoreTests
         s.intLock = 1234
         s.Hub_2nd_Side_Diameter = "2"
         Assert.Equal("1.0000in", s.Hub_2nd_Side_Diameter)
+    End Sub
+
+    <Fact>
+    Public Sub GridSettersTakeTheNumberBeforeAnUnconvertedUnitOrSeparator()
+        Dim w As New WormGearSet("Worm")
+        w.Lead_Worm_Angle = "10deg"
+        Assert.Equal("10.00000deg", w.Lead_Worm_Angle)
+        w.Lead_Worm_Angle = "deg"
+        Assert.Equal("10.00000deg", w.Lead_Worm_Angle)
+        Dim s As Spur = NewSpur()
+        s.Pitch_Diametral = "12,"
+        Assert.Equal("12.00000", s.Pitch_Diametral)
     End Sub
 
     <Fact>
