@@ -73,6 +73,9 @@ Partial Class frmDraleLor
         Me.mnuInsertExisting = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuTools = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuToolsOptions = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuToolsCompanyStandard1 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuToolsCompanyStandard2 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuToolsCompanyStandard3 = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuToolsCPISpline = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuToolsCPIWorm = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuToolsSilentChain = New System.Windows.Forms.ToolStripMenuItem()
@@ -404,7 +407,7 @@ Partial Class frmDraleLor
         '
         'mnuTools
         '
-        Me.mnuTools.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuToolsOptions, Me.mnuToolsCPISpline, Me.mnuToolsCPIWorm, Me.mnuToolsSilentChain, Me.mnuToolsSchematic, Me.mnuToolsDeviations, Me.mnuToolsSizing, Me.mnuToolsYourGear})
+        Me.mnuTools.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuToolsOptions, Me.mnuToolsCompanyStandard1, Me.mnuToolsCompanyStandard2, Me.mnuToolsCompanyStandard3, Me.mnuToolsCPISpline, Me.mnuToolsCPIWorm, Me.mnuToolsSilentChain, Me.mnuToolsSchematic, Me.mnuToolsDeviations, Me.mnuToolsSizing, Me.mnuToolsYourGear})
         Me.mnuTools.Name = "mnuTools"
         Me.mnuTools.Text = "&Tools"
         '
@@ -412,6 +415,21 @@ Partial Class frmDraleLor
         '
         Me.mnuToolsOptions.Name = "mnuToolsOptions"
         Me.mnuToolsOptions.Text = "&Options"
+        '
+        'mnuToolsCompanyStandard1
+        '
+        Me.mnuToolsCompanyStandard1.Name = "mnuToolsCompanyStandard1"
+        Me.mnuToolsCompanyStandard1.Text = "Company Standard &1"
+        '
+        'mnuToolsCompanyStandard2
+        '
+        Me.mnuToolsCompanyStandard2.Name = "mnuToolsCompanyStandard2"
+        Me.mnuToolsCompanyStandard2.Text = "Company Standard &2"
+        '
+        'mnuToolsCompanyStandard3
+        '
+        Me.mnuToolsCompanyStandard3.Name = "mnuToolsCompanyStandard3"
+        Me.mnuToolsCompanyStandard3.Text = "Company Standard &3"
         '
         'mnuToolsCPISpline
         '
@@ -810,6 +828,9 @@ Partial Class frmDraleLor
     Friend WithEvents mnuInsertExisting As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuTools As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuToolsOptions As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuToolsCompanyStandard1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuToolsCompanyStandard2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuToolsCompanyStandard3 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuToolsCPISpline As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuToolsCPIWorm As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuToolsSilentChain As System.Windows.Forms.ToolStripMenuItem

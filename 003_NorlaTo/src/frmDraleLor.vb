@@ -115,7 +115,7 @@ Public Class frmDraleLor
         If TypeOf obj Is AssyPosition Then
             objActivePosition = obj
             If objActivePosition.objComponent IsNot Nothing Then objActiveComponent = objActivePosition.objComponent
-        ElseIf Not (TypeOf obj Is AssemblyGTQ OrElse TypeOf obj Is Options OrElse TypeOf obj Is Registration) Then
+        ElseIf Not (TypeOf obj Is AssemblyGTQ OrElse TypeOf obj Is Options OrElse TypeOf obj Is Registration OrElse TypeOf obj Is CompanyStandard) Then
             objActiveComponent = obj
             If objActivePosition Is Nothing OrElse objActivePosition.objComponent IsNot obj Then
                 For Each ap As AssyPosition In objAssemblyDraleLor.colAssyPositions
@@ -265,6 +265,12 @@ Public Class frmDraleLor
         Next
         DrawXYZTriad(g, 0, 0, 0, sngEW, sngNS, 40, sngScale)
         g.ResetTransform()
+        ' The active component's warnings from its message store follow the drawing's own.
+        If TypeOf objActiveComponent Is Mating Then
+            For i As Short = 0 To 99
+                If objActiveComponent.strMessages(i) <> "" Then strWarnings &= objActiveComponent.strName & ": " & objActiveComponent.strMessages(i) & vbLf
+            Next
+        End If
         Dim strText As String = ""
         If objOptions.Show_Assembly_Readout Then strText &= AssemblyEntry & "  (" & objAssemblyDraleLor.colAssyPositions.Count & " positions)" & vbLf
         If objOptions.Show_Alert_Readout Then strText &= strWarnings
@@ -277,8 +283,15 @@ Public Class frmDraleLor
     Private Sub DrawComponent(ByVal g As Graphics, ByVal ap As AssyPosition, ByVal obj As Object, ByVal myPen As Pen)
         Dim sngRotation As Single = ap.sngMateCompensateAngle
         If TypeOf obj Is Spur Then
-            DrawSpurCyclinder3d(g, obj, ap, myPen, myPen, "Z"c, sngEW, sngNS, sngScale)
-            DrawHub(g, obj, ap, 0, ap.sngMateAngle, 0, sngEW, sngNS, sngScale, myPen, 0)
+            If obj.External_Internal_Rack = Spur.ExternalInternalRack.Rack Then
+                ' The rack body as its CAD sketch (addendum to pitch depth across, the teeth along -Y,
+                ' the face width deep; screen y points down), turned to the mate angle; a rack has no hub.
+                DrawCube3dRev2(g, myPen, 60, -obj.dblAddendum, -obj.dblCirclePitch / 2, 0, obj.dblPitchDepthRack, obj.dblCirclePitch * (obj.intNumberOfTeeth - 0.5), 0,
+                               ap.dblX, -ap.dblY, ap.dblZ, obj.dblFaceWidth / 2, -obj.dblFaceWidth / 2, sngEW, sngNS, -ap.sngMateAngle * Math.PI / 180, sngScale / obj.Inch)
+            Else
+                DrawSpurCyclinder3d(g, obj, ap, myPen, myPen, "Z"c, sngEW, sngNS, sngScale)
+                DrawHub(g, obj, ap, 0, ap.sngMateAngle, 0, sngEW, sngNS, sngScale, myPen, 0)
+            End If
             DrawLineOfAction(g, ap, sngEW, sngNS, sngScale, objAssemblyDraleLor.PlanetMode = Options.PlanetMode.Figure_30)
             If blnSizingIsHandleCreated Then frmSizing.DrawParabula(g, obj, ap, sngEW, sngNS, sngScale)
         ElseIf TypeOf obj Is SplineExternal Then
@@ -320,12 +333,15 @@ Public Class frmDraleLor
         For Each ap As AssyPosition In objAssemblyDraleLor.colAssyPositions
             Dim obj As Object = ap.objComponent
             If obj Is Nothing Then Continue For
-            Dim dblDia As Double = 1
+            Dim dblDia As Double = 1, dblOffset As Double = 0
             Try
                 dblDia = obj.dblPitchDiameter / obj.Inch
             Catch
             End Try
-            dblExtent = Math.Max(dblExtent, Math.Max(Math.Abs(ap.dblX), Math.Abs(ap.dblY)) / obj.Inch + dblDia * 0.75)
+            ' The worm wheel is drawn a centre distance from the position, the screw and nut reach half their length along it.
+            If TypeOf obj Is WormGearSet Then dblOffset = obj.dblCenterDistance / obj.Inch
+            If TypeOf obj Is ACMEScrewThreadSet Then dblOffset = Math.Max(obj.dblScrewLength, obj.dblNutLength) / 2 / obj.Inch
+            dblExtent = Math.Max(dblExtent, Math.Max(Math.Abs(ap.dblX), Math.Abs(ap.dblY)) / obj.Inch + dblOffset + dblDia * 0.75)
         Next
         sngPanX = 0 : sngPanY = 0
         If dblExtent > 0 Then
@@ -438,14 +454,20 @@ Public Class frmDraleLor
     End Function
 
     ''' <summary>
-    ''' Opens a .gtc (one component, as frmAddExisting reads it) as a new position.
+    ''' Opens a .gtc (one component, as frmAddExisting reads it) as a new position. A file that
+    ''' cannot be read gives a message and leaves the design as it is.
     ''' </summary>
     Public Sub OpenComponent(ByVal strFile As String)
         Dim obj As Object
-        Default1.ConvertFile(strFile)
-        Using fs As New IO.FileStream(strFile, IO.FileMode.Open)
-            obj = NewSoap.Deserialize(fs)
-        End Using
+        Try
+            Default1.ConvertFile(strFile)
+            Using fs As New IO.FileStream(strFile, IO.FileMode.Open)
+                obj = NewSoap.Deserialize(fs)
+            End Using
+        Catch ex As Exception
+            MessageBox.Show(strFile & " could not be opened." & vbLf & ex.Message, "NorlaTo")
+            Exit Sub
+        End Try
         Dim ap As New AssyPosition("ap" & obj.strName)
         AddNewObjectToCollection(ap, obj, True)
         strFileComponent = strFile
@@ -455,15 +477,24 @@ Public Class frmDraleLor
     End Sub
 
     ''' <summary>
-    ''' Opens a .gtqasm: one array holding the AssemblyGTQ with its positions and colGears.
+    ''' Opens a .gtqasm: one array holding the AssemblyGTQ with its positions and colGears. The file
+    ''' is read before the design is cleared (DraleLorNew offers to save it); a file that cannot be
+    ''' read gives a message and leaves the design as it is.
     ''' </summary>
     Public Sub OpenAssembly(ByVal strFile As String)
         Dim objFile() As Object
-        Default1.ConvertFile(strFile)
-        Using fs As New IO.FileStream(strFile, IO.FileMode.Open)
-            objFile = NewSoap.Deserialize(fs)
-        End Using
-        Dim objAssy As AssemblyGTQ = objFile(0), colNew As Collection = objFile(1)
+        Dim objAssy As AssemblyGTQ, colNew As Collection
+        Try
+            Default1.ConvertFile(strFile)
+            Using fs As New IO.FileStream(strFile, IO.FileMode.Open)
+                objFile = NewSoap.Deserialize(fs)
+            End Using
+            objAssy = objFile(0) : colNew = objFile(1)
+        Catch ex As Exception
+            MessageBox.Show(strFile & " could not be opened." & vbLf & ex.Message, "NorlaTo")
+            Exit Sub
+        End Try
+        If Not DraleLorNew(True) Then Exit Sub
         colGears.Clear()
         For Each obj As Object In colNew
             colGears.Add(obj)
@@ -499,7 +530,7 @@ Public Class frmDraleLor
 
     Private Sub OpenFile(ByVal strFile As String)
         If LCase(strFile).EndsWith("gtqasm") Then
-            If DraleLorNew(True) Then OpenAssembly(strFile)
+            OpenAssembly(strFile)
         Else
             OpenComponent(strFile)
         End If
@@ -620,7 +651,15 @@ Public Class frmDraleLor
     Private Sub mnuFileImport_Click(sender As Object, e As EventArgs) Handles mnuFileImport.Click
         OpenFileDialog1.Filter = "Design File *.gtx|*.gtx"
         If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
-            Dim col As Collection = OpenGearTraxSpur(IO.File.ReadAllLines(OpenFileDialog1.FileName), IO.Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName))
+            Dim col As Collection
+            Try
+                col = OpenGearTraxSpur(IO.File.ReadAllLines(OpenFileDialog1.FileName), IO.Path.GetFileNameWithoutExtension(OpenFileDialog1.FileName))
+            Catch ex As Exception
+                ' The parser reads fixed lines of the file's layout, which a short or empty file lacks.
+                MessageBox.Show(OpenFileDialog1.FileName & " could not be imported." & vbLf & ex.Message, "NorlaTo")
+                OpenFileDialog1.Filter = "DraleLor Component *.gtc|*.gtc|DraleLor Assembly *.gtqasm|*.gtqasm"
+                Exit Sub
+            End Try
             Dim apP As New AssyPosition("ap" & col(1).strName)
             AddNewObjectToCollection(apP, col(1), False)
             Dim apG As New AssyPosition("ap" & col(2).strName)
@@ -643,6 +682,12 @@ Public Class frmDraleLor
 
     Private Sub mnuToolsOptions_Click(sender As Object, e As EventArgs) Handles mnuToolsOptions.Click
         grdData.SelectedObject = objOptions
+        SetGridColor()
+    End Sub
+
+    ' The company tooth standards: a gear whose Gear_Standard is Company_Standard_n reads objCSn.
+    Private Sub mnuToolsCompanyStandard_Click(sender As Object, e As EventArgs) Handles mnuToolsCompanyStandard1.Click, mnuToolsCompanyStandard2.Click, mnuToolsCompanyStandard3.Click
+        grdData.SelectedObject = If(sender Is mnuToolsCompanyStandard1, objCS1, If(sender Is mnuToolsCompanyStandard2, objCS2, objCS3))
         SetGridColor()
     End Sub
 
@@ -673,6 +718,9 @@ Public Class frmDraleLor
     End Sub
 
     Private Sub mnuToolsSizing_Click(sender As Object, e As EventArgs) Handles mnuToolsSizing.Click
+        ' Sizing works on a spur gear mated as a gear to a spur, as frmSizing lists them.
+        If Not blnActiveIs(TypeOf objActiveComponent Is Spur AndAlso objActivePosition IsNot Nothing AndAlso objActivePosition.Mate_Type = MateType.Gear AndAlso
+                           TypeOf objActivePosition.objParentAssyPosition?.objComponent Is Spur, "a spur gear mated to a spur gear") Then Exit Sub
         frmSizing.mySpurSizingp = New SpurSizing
         frmSizing.mySpurSizingg = New SpurSizing
         frmSizing.Show()
@@ -828,11 +876,14 @@ Public Class frmDraleLor
             mnuViewShowAssyReadout.Checked = .Show_Assembly_Readout
             mnuViewShowWarningsReadout.Checked = .Show_Alert_Readout
             mnuViewShowXYReadout.Checked = .Show_XY_Readout
-            mnuViewToolbarsView.Checked = .blnViewToolbarsView
-            mnuViewToolbarsStandardViews.Checked = .blnViewToolbarsStandardViews
-            mnuViewToolbarsStandard.Checked = .blnViewToolbarsStandard
-            mnuViewToolbarsInsert.Checked = .blnViewToolbarsInsert
-            mnuViewToolbarsSimulation.Checked = .blnViewToolbarsSimulation
+            ' Each Checked change copies every toolbar item back into the options, so all five are read first.
+            Dim blnToolbars() As Boolean = {.blnViewToolbarsView, .blnViewToolbarsStandardViews, .blnViewToolbarsStandard, .blnViewToolbarsInsert, .blnViewToolbarsSimulation}
+            mnuViewToolbarsView.Checked = blnToolbars(0)
+            mnuViewToolbarsStandardViews.Checked = blnToolbars(1)
+            mnuViewToolbarsStandard.Checked = blnToolbars(2)
+            mnuViewToolbarsInsert.Checked = blnToolbars(3)
+            mnuViewToolbarsSimulation.Checked = blnToolbars(4)
+            mnuViewToolbars_CheckedChanged(Nothing, Nothing)
             If .intGTQWidth > 200 AndAlso .intGTQHeight > 200 Then Me.Size = New Size(.intGTQWidth, .intGTQHeight)
             If .sngX <> 0 OrElse .sngY <> 0 Then Me.Location = New Point(.sngX, .sngY)
             If .Collapse_Grid_on_Startup Then grdData.CollapseAllGridItems()
@@ -866,7 +917,7 @@ Public Class frmDraleLor
     ''' </summary>
     Public Sub EnableDraleLor(ByVal blnEnable As Boolean)
         blnEnabled = blnEnable
-        For Each mnu As ToolStripItem In New ToolStripItem() {mnuFileNew, mnuFileOpen, mnuFileSave, mnuFileSaveAs, mnuEdit, mnuInsert, mnuTools, mnuCAD, tsStandard.Items(0), tsStandard.Items(1), tsStandard.Items(2)}
+        For Each mnu As ToolStripItem In New ToolStripItem() {mnuFileNew, mnuFileOpen, mnuFileSave, mnuFileSaveAs, mnuFileImport, mnuEdit, mnuInsert, mnuTools, mnuCAD, tsStandard.Items(0), tsStandard.Items(1), tsStandard.Items(2)}
             mnu.Enabled = blnEnable
         Next
         For i As Integer = 0 To 9

@@ -111,7 +111,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub UnregisteredWindowOffersNoDesignCommands()
         f.EnableDraleLor(False)
-        Assert.False(f.mnuInsert.Enabled OrElse f.mnuTools.Enabled OrElse f.mnuCAD.Enabled OrElse f.mnuFileOpen.Enabled)
+        Assert.False(f.mnuInsert.Enabled OrElse f.mnuTools.Enabled OrElse f.mnuCAD.Enabled OrElse f.mnuFileOpen.Enabled OrElse f.mnuFileImport.Enabled)
         Assert.True(f.mnuHelpRegistration.Enabled)
     End Sub
 
@@ -187,5 +187,105 @@ Public Class MainWindowTests
         Run(frm, "btnClone_Click", frm, EventArgs.Empty)
         Assert.Same(objMaster, GetAPbyName("apSpur01").objComponent)
         Assert.Same(objMaster, colGears(3))
+    End Sub
+
+    <Fact>
+    Public Sub EveryToolbarTakesItsOptionAtStart()
+        Dim mnus() As ToolStripMenuItem = {f.mnuViewToolbarsView, f.mnuViewToolbarsStandardViews, f.mnuViewToolbarsStandard, f.mnuViewToolbarsInsert, f.mnuViewToolbarsSimulation}
+        For Each mnu In mnus
+            mnu.Checked = False
+        Next
+        objOptions = New Options
+        Run(f, "ApplyOptions")
+        Assert.All(mnus, Sub(mnu) Assert.True(mnu.Checked))
+        Assert.True(objOptions.blnViewToolbarsStandardViews AndAlso objOptions.blnViewToolbarsStandard AndAlso objOptions.blnViewToolbarsInsert AndAlso objOptions.blnViewToolbarsSimulation)
+    End Sub
+
+    <Fact>
+    Public Sub UnreadableFileGivesAMessageAndKeepsTheDesign()
+        AddSpurPair()
+        Dim strText As String = IO.Path.Combine(TestFiles.Folder, "Text.gtc"), strAsm As String = IO.Path.Combine(TestFiles.Folder, "Text.gtqasm")
+        IO.File.WriteAllText(strText, "not a design")
+        IO.File.Copy(strText, strAsm, True)
+        Using answerer As New DialogAnswerer
+            f.OpenComponent(strText)
+            f.OpenComponent(IO.Path.Combine(TestFiles.Folder, "Missing.gtc"))
+            Run(f, "OpenFile", strAsm)
+            Assert.Equal(3, answerer.Texts.Count)
+            Assert.All(answerer.Texts, Sub(t) Assert.Contains(" could not be opened.", t))
+        End Using
+        Assert.Equal({"Spur01", "Spur02"}, colGears.Cast(Of Object).Select(Function(o) CStr(o.strName)))
+    End Sub
+
+    <Fact>
+    Public Sub ShortDesignFileImportGivesAMessageAndRestoresTheFilter()
+        Dim strGtx As String = IO.Path.Combine(TestFiles.Folder, "Short.gtx")
+        IO.File.WriteAllLines(strGtx, {"Design", "Type, Pinion"})
+        f.OpenFileDialog1.FileName = strGtx
+        ' Mono's file dialog returns OK only through its Open button; this timer starts before the answerer's.
+        Using tmrOpen As New Timer With {.Interval = 10, .Enabled = True}, answerer As New DialogAnswerer
+            AddHandler tmrOpen.Tick, Sub() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Modal AndAlso x.Text = "Open")?.AcceptButton.PerformClick()
+            Run(f, "mnuFileImport_Click", f, EventArgs.Empty)
+            Assert.Contains(strGtx & " could not be imported.", answerer.Texts.Last())
+        End Using
+        Assert.Equal(0, colGears.Count)
+        Assert.StartsWith("DraleLor Component *.gtc", f.OpenFileDialog1.Filter)
+    End Sub
+
+    <Fact>
+    Public Sub RackIsDrawnAsItsBody()
+        Dim s() As Spur = AddSpurPair()
+        s(1).External_Internal_Rack = Spur.ExternalInternalRack.Rack
+        s(1).dblPitchDepthRack = 0.5
+        f.cboActivePart.SelectedItem = "Spur01"
+        f.subZoomToFit()
+        Dim before() As Byte = Picture()
+        s(1).dblPitchDepthRack = 1
+        Assert.NotEqual(before, Picture())
+    End Sub
+
+    <Fact>
+    Public Sub SizingWithoutASpurPairIsRefused()
+        Using answerer As New DialogAnswerer
+            f.mnuToolsSizing.PerformClick()
+            Assert.Equal({"Please select a spur gear mated to a spur gear as the active part."}, answerer.Texts)
+        End Using
+        Assert.Empty(Application.OpenForms.OfType(Of frmSizing))
+    End Sub
+
+    <Fact>
+    Public Sub CompanyStandardShowsInTheGridAndItsGearsFollowIt()
+        Dim s As New Spur("Spur01") With {.Gear_Standard = Spur.Standards.Company_Standard_1}
+        f.mnuToolsCompanyStandard1.PerformClick()
+        Assert.Same(f.objCS1, f.grdData.SelectedObject)
+        TypeDescriptor.GetProperties(f.grdData.SelectedObject)("Coefficient_Addendum").SetValue(f.grdData.SelectedObject, "0.9")
+        Assert.Equal(0.9, s.dblAddendumCoef)
+    End Sub
+
+    <Fact>
+    Public Sub PlanetWarningShowsInThePicture()
+        Dim frm As New frmAddPlanet
+        Run(frm, "OnLoad", EventArgs.Empty)
+        frm.GetType().GetField("m_intFigure", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, 9S)
+        Run(frm, "SetNumberOfTeeth", 9)
+        CType(Ctl(frm, "upRing"), NumericUpDown).Value = 73
+        Run(frm, "btnAccept_Click", frm, EventArgs.Empty)
+        f.cboActivePart.SelectedItem = objAssemblyDraleLor.Ring
+        Dim withWarnings() As Byte = Picture()
+        objOptions.Show_Alert_Readout = False
+        Dim without() As Byte = Picture()
+        objOptions.Show_Alert_Readout = True
+        Assert.NotEqual(without, withWarnings)
+    End Sub
+
+    <Fact>
+    Public Sub ZoomToFitShowsTheWholeWormSet()
+        Add(New frmAddWormGearSet, "btnAccept_Click")
+        Run(f, "mnuViewZoomToFit_Click", f, EventArgs.Empty)
+        Using bmp As New Bitmap(New IO.MemoryStream(Picture()))
+            Dim edge = Enumerable.Range(0, bmp.Width).SelectMany(Function(x) {bmp.GetPixel(x, 0), bmp.GetPixel(x, bmp.Height - 1)}).Concat(
+                Enumerable.Range(0, bmp.Height).SelectMany(Function(y) {bmp.GetPixel(0, y), bmp.GetPixel(bmp.Width - 1, y)}))
+            Assert.All(edge, Sub(c) Assert.Equal(objOptions.Color_Back_Ground.ToArgb, c.ToArgb))
+        End Using
     End Sub
 End Class
