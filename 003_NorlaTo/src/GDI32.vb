@@ -2,8 +2,8 @@ Option Explicit On
 
 ''' <summary>
 ''' The bit-block copy the capture-to-clipboard buttons use. Where gdi32.dll does not exist
-''' (Mono), the window (or the child control) of that size is drawn into the destination instead
-''' of copying its screen pixels.
+''' (Mono), the screen pixels of the window (or the child control) of that size are copied into
+''' the destination.
 ''' </summary>
 Public Class GDI32
 
@@ -23,11 +23,12 @@ Public Class GDI32
         End If
         Dim ctlSource As Control = FindControl(nWidth, nHeight)
         If ctlSource Is Nothing Then Return False
-        Using bmp As New Bitmap(nWidth, nHeight)
-            ctlSource.DrawToBitmap(bmp, New Rectangle(0, 0, nWidth, nHeight))
-            Using g As Graphics = Graphics.FromHdc(hdcDest)
-                g.DrawImageUnscaled(bmp, nXDest, nYDest)
-            End Using
+        Dim ptSource As Point = ctlSource.PointToScreen(New Point(nXSrc, nYSrc))
+        ' Only the part on the screen is copied, as BitBlt does; X refuses a rectangle reaching beyond it.
+        Dim rect As Rectangle = Rectangle.Intersect(New Rectangle(ptSource, New Size(nWidth, nHeight)), SystemInformation.VirtualScreen)
+        If rect.IsEmpty Then Return False
+        Using g As Graphics = Graphics.FromHdc(hdcDest)
+            g.CopyFromScreen(rect.Location, New Point(nXDest + rect.X - ptSource.X, nYDest + rect.Y - ptSource.Y), rect.Size)
         End Using
         Return True
     End Function

@@ -270,10 +270,33 @@ Public MustInherit Class SplineInherit
         End Get
     End Property
 
+    ''' <summary>
+    ''' The splines of the other kind in the position this one mates to and in the positions that
+    ''' mate to it, the pair frmCPISpline and GetChildSplineMates find.
+    ''' </summary>
+    Private Function colSplineMates() As Collection
+        Dim mates As New Collection
+        For Each myAP As AssyPosition In objAssemblyDraleLor.colAssyPositions
+            Dim objMate As Object = Nothing
+            If myAP.objComponent Is Me Then objMate = myAP.objComponentParent
+            If myAP.objComponentParent Is Me Then objMate = myAP.objComponent
+            If TypeOf objMate Is SplineInherit AndAlso Not objMate.GetType() Is Me.GetType() Then mates.Add(objMate)
+        Next
+        Return mates
+    End Function
+
     Protected Sub SetAllMateDPs()
+        For Each mate As SplineInherit In colSplineMates()
+            mate.m_dblDiametralPitch = m_dblDiametralPitch
+            mate.IsDirty = True
+        Next
     End Sub
 
     Protected Sub SetAllMatePressureAngles()
+        For Each mate As SplineInherit In colSplineMates()
+            mate.m_dblPressureAngle = m_dblPressureAngle
+            mate.IsDirty = True
+        Next
     End Sub
 
     Protected Function GetInternalMajorDiaFitMinorDiaTol(ByVal Pitch As Double) As Double

@@ -120,8 +120,6 @@ Public Class SplineInternal
                 Case InternationalStandard.JIS_B_1603
                 Case InternationalStandard.ANSI_Module_B92_2M_1980_R1989
                     .dblFaceWidth *= x
-
-                    .dblBlankDiameter *= x
                 Case InternationalStandard.SAE
                 ' Each line is a read, scale and write through the property. With a tolerance
                 ' class set, the getters recompute on the next read, so in practice this keeps
@@ -1875,7 +1873,7 @@ Public Class SplineInternal
             ElseIf Standard = InternationalStandard.DIN_5480 Then
 
             ElseIf Standard = InternationalStandard.JIS_B_1603 Then
-                Dim dbl As Double = dblTotalToleranceModule(intClass)
+                Dim dbl As Double = dblTotalToleranceModule(intClassJIS)
                 dblTotalSplineTolerance = dbl * 0.001
 
             End If
@@ -2608,7 +2606,7 @@ Public Class SplineInternal
                 ' width (Ke).
                 If Not Deviation = enmTolerance_Position.No_Class Then m_dblMinActualSpaceWidth = dblDinBasicSpaceWidth + dblDINAeiE
             ElseIf Standard = InternationalStandard.JIS_B_1603 Then
-                If Not Tolerance_Class_JIS = enumTolerance_ClassJIS.No_Class Then m_dblMinActualSpaceWidth = dblBasicToothThickness + GetEffectiveVariation(intClass)
+                If Not Tolerance_Class_JIS = enumTolerance_ClassJIS.No_Class Then m_dblMinActualSpaceWidth = dblBasicToothThickness + GetEffectiveVariation(intClassJIS)
             ElseIf Standard = InternationalStandard.SAE Then
                 If Not Tolerance_Class = enumTolerance_Class.No_Class Then
                     ' Reads the backing field m_dblMaxActualSpaceWidth, not the property. The SAE
@@ -2642,7 +2640,7 @@ Public Class SplineInternal
                 ' unchanged.
                 If Not Deviation = enmTolerance_Position.No_Class Then Return 0
             ElseIf Standard = InternationalStandard.JIS_B_1603 Then
-                If Not Tolerance_Class_JIS = enumTolerance_ClassJIS.No_Class Then m_dblMaxEffectiveSpaceWidth = dblMaxActualSpaceWidth - GetEffectiveVariation(intClass)
+                If Not Tolerance_Class_JIS = enumTolerance_ClassJIS.No_Class Then m_dblMaxEffectiveSpaceWidth = dblMaxActualSpaceWidth - GetEffectiveVariation(intClassJIS)
             ElseIf Standard = InternationalStandard.SAE Then
                 If Not Tolerance_Class = enumTolerance_Class.No_Class Then
                 End If

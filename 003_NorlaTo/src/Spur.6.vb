@@ -1111,7 +1111,12 @@ Partial Public Class Spur
             Else
                ' Any other AGMA_Class, including classes above 100, subtracts the total profile
                ' tolerance.
-               Return dblNormalToothThickness - dblProfileToleranceTotal
+               ' In mm the total profile tolerance is in micrometres.
+               If LengthUnits = "mm" Then
+                  Return dblNormalToothThickness - dblProfileToleranceTotal / 1000
+               Else
+                  Return dblNormalToothThickness - dblProfileToleranceTotal
+               End If
 
             End If
          End If

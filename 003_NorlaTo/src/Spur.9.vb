@@ -140,11 +140,11 @@ Partial Public Class Spur
     End Enum
 
     ''' <summary>
-    ''' Index of AssyPosition.dblHPSTC: the position's own gear (0) or its parent, the pinion (1).
+    ''' Index of AssyPosition.dblHPSTC: the position's own gear (0) or its parent, the pinion (-1).
     ''' </summary>
     Public Enum eGearPosition As Integer
         Gear = 0
-        Pinion = 1
+        Pinion = -1
     End Enum
 
     Public Enum Pitches As Integer

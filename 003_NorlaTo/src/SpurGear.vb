@@ -317,11 +317,25 @@ Partial Public Class Spur
         strName = Name
     End Sub
 
+    ''' <summary>
+    ''' The spurs gear-mated to objMe: in the position objMe's position mates to, and in the
+    ''' positions that mate to objMe.
+    ''' </summary>
+    Private Function colGearMates(ByVal objMe As Object) As Collection
+        Dim mates As New Collection
+        For Each myAP As AssyPosition In objAssemblyDraleLor.colAssyPositions
+            If myAP.intMateType = MateType.Gear Then
+                If myAP.objComponent Is objMe And TypeOf myAP.objComponentParent Is Spur Then mates.Add(myAP.objComponentParent)
+                If myAP.objComponentParent Is objMe And TypeOf myAP.objComponent Is Spur Then mates.Add(myAP.objComponent)
+            End If
+        Next
+        Return mates
+    End Function
+
     Private Sub SetAllMateDPs(ByVal objMe As Object)
         Dim mate As Spur
-        Dim mates As New Collection
         If Not Default1.AddingNewComponent Then
-            For Each mate In mates
+            For Each mate In colGearMates(objMe)
                 If mate IsNot Nothing Then
                     mate.m_dblNormalPitch = CDbl(objMe.dblNormalPitch)
                     mate.IsDirty = True
@@ -331,6 +345,12 @@ Partial Public Class Spur
     End Sub
 
     Public Sub SetAllMateHelixAngles(ByVal Angle As Double)
+        If Not Default1.AddingNewComponent Then
+            For Each mate As Spur In colGearMates(Me)
+                mate.dblHelicalAngle = Angle
+                mate.IsDirty = True
+            Next
+        End If
     End Sub
 
 End Class

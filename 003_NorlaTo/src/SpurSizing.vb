@@ -815,7 +815,8 @@ Imports System.Runtime.Serialization.Formatters
                     ' ^1. PA load must be given back to load it in by the equation of the circle of the point G.
                     ' ^2. the Angle A0' is the drive pully angle of the load line angle. 
                     ''SWITCH FROM THIS TO FORCE THE TOOTH UP REVERSE OF EARLIER
-                    If CLP <> 0 Then
+                    ' Points above the load point (C < 0) give a negative CL, so the scan starts below it.
+                    If CLP > 0 Then
                         If CLP < CL Then
                             Dim YP As Double = (f + LastY) / 4 / Math.Tan((rotang + lastRotang) / 2)
                             myT = Math.Abs(f + LastY)
@@ -842,6 +843,7 @@ Imports System.Runtime.Serialization.Formatters
                         End If
                     End If
 
+                    lastC = C
                     LastY = f
                     lastRotang = rotang
                     CLPP = CLP

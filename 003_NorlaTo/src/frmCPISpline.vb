@@ -511,18 +511,17 @@ Public Class frmCPISpline
         pdialog.Document = objDoc
         pdialog.Document.DocumentName = "DraleLor"
 
-        With pdialog.Document.DefaultPageSettings
-            ' Margins are in hundredths of an inch, so 10 means 0.1 inch.
-            .Margins.Top = 10
-            .Margins.Left = 10
-            .Margins.Right = 10
-            .Margins.Bottom = 10
-            .Landscape = True
-        End With
-
         ' A print failure, for example with no printer installed, is shown as a message instead of
         ' ending the program.
         Try
+            With pdialog.Document.DefaultPageSettings
+                ' Margins are in hundredths of an inch, so 10 means 0.1 inch.
+                .Margins.Top = 10
+                .Margins.Left = 10
+                .Margins.Right = 10
+                .Margins.Bottom = 10
+                .Landscape = True
+            End With
             If pdialog.ShowDialog = DialogResult.OK Then
                 pd = New PrintDocument
                 pd.PrinterSettings = pdialog.PrinterSettings

@@ -311,15 +311,15 @@ Public Class frmCPIWorm
         dlgsetup.Document = doctoprint
         dlgsetup.Document.DocumentName = "DraleLor"
 
-        ' Margins are in hundredths of an inch, so 10 gives 0.1 inch on each side.
-        With dlgsetup.Document.DefaultPageSettings
-            .Margins.Top = 10
-            .Margins.Left = 10
-            .Margins.Right = 10
-            .Margins.Bottom = 10
-            .Landscape = True
-        End With
         Try
+            ' Margins are in hundredths of an inch, so 10 gives 0.1 inch on each side.
+            With dlgsetup.Document.DefaultPageSettings
+                .Margins.Top = 10
+                .Margins.Left = 10
+                .Margins.Right = 10
+                .Margins.Bottom = 10
+                .Landscape = True
+            End With
             'diaplsy the dialog 
             If dlgsetup.ShowDialog = DialogResult.OK Then
                 ' A new document is created for each print and disposed afterwards. It is assigned

@@ -174,6 +174,7 @@ Public Class frmDeviations
                 Shaft1.Top = intGaugeZeroLine + (-intAsi) * dblMagnifyFactor - Shaft1.Height
 
                 Shaft2.Height = (-intAseE - -intAse) * dblMagnifyFactor
+                Shaft2.Visible = True
                 ' This bar spans intAse down to intAseE. With intAse = -10 it starts at 192 and
                 ' ends at 212, where Shaft1 begins.
                 Shaft2.Top = intGaugeZeroLine - (intAse) * dblMagnifyFactor
@@ -189,6 +190,8 @@ Public Class frmDeviations
                 lblAsi.Text = "Cv"
                 lblAseE.Text = "T+λ"
                 lblAse.Text = "n/a"
+                txtAsi.Text = intAsi.ToString
+                txtAseE.Text = intAseE.ToString
                 ' Only the last digit of each class number is shown, so 15 displays as 5.
                 txtShaftFit.Text = " " & Strings.Right(objExternal.intClassFitANSI.ToString, 1) & " " & Strings.Right(objExternal.intClassANSI.ToString, 1)
 
@@ -206,10 +209,11 @@ Public Class frmDeviations
 
                 intGaugeZeroLine -= 1
                 ' This is a single bar for ANSI. It starts intAsi below zero and is intAseE tall,
-                ' and the second bar is collapsed.
+                ' and the second bar is hidden: under Mono a zero-height bar puts the chart above the
+                ' other bars, so none of them paints.
                 Shaft1.Height = (intAseE) * dblMagnifyFactor
                 Shaft1.Top = intGaugeZeroLine + (intAsi) * dblMagnifyFactor
-                Shaft2.Height = 0
+                Shaft2.Visible = False
                 Shaft2.Top = 0
 
                 LineShaft.Top = intGaugeZeroLine + (100 * dblMagnifyFactor)
@@ -252,6 +256,7 @@ Public Class frmDeviations
 
                 Hub2.Top = intGaugeZeroLine - (intAeiE * dblMagnifyFactor)
                 Hub2.Height = (intAeiE - intAei) * dblMagnifyFactor
+                Hub2.Visible = True
 
                 ' The line is moved up 1 pixel after the bars are placed, so it stays just above
                 ' the bands it bounds.
@@ -282,7 +287,7 @@ Public Class frmDeviations
                 Hub1.Top = intGaugeZeroLine - (intAeiE * dblMagnifyFactor)
                 Hub1.Height = (intAeiE - intAei) * dblMagnifyFactor
                 Hub2.Top = 0
-                Hub2.Height = 0
+                Hub2.Visible = False
                 intGaugeZeroLine -= 1
                 LineHub.Top = intGaugeZeroLine - (100 * dblMagnifyFactor)
                 lbl100p.Top = LineHub.Top - 8
@@ -382,14 +387,14 @@ Public Class frmDeviations
         Dim PDoc As New PrintDocument
         PSD.Document = PDoc
         PSD.Document.DocumentName = "DraleLor"
-        With PSD.Document.DefaultPageSettings
-            .Margins.Top = 10
-            .Margins.Left = 10
-            .Margins.Right = 10
-            .Margins.Bottom = 10
-            .Landscape = True
-        End With
         Try
+            With PSD.Document.DefaultPageSettings
+                .Margins.Top = 10
+                .Margins.Left = 10
+                .Margins.Right = 10
+                .Margins.Bottom = 10
+                .Landscape = True
+            End With
             If PSD.ShowDialog = Windows.Forms.DialogResult.OK Then
                 ' This uses the WithEvents field so that pd_PrintPage handles its page event. A
                 ' local PrintDocument would print without this handler.

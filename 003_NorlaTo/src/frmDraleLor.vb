@@ -446,6 +446,7 @@ Public Class frmDraleLor
         Using fs As New IO.FileStream(strFile, IO.FileMode.Open)
             obj = NewSoap.Deserialize(fs)
         End Using
+        obj.strFullPathName = strFile
         Dim ap As New AssyPosition("ap" & obj.strName)
         AddNewObjectToCollection(ap, obj, True)
         strFileComponent = strFile
@@ -490,6 +491,7 @@ Public Class frmDraleLor
     End Sub
 
     Private Sub SaveComponent(ByVal strFile As String)
+        objActiveComponent.strFullPathName = strFile
         Using fs As New IO.FileStream(strFile, IO.FileMode.Create)
             NewSoap.Serialize(fs, objActiveComponent)
         End Using

@@ -604,7 +604,7 @@ Partial Public Class frmSizing
             ColArray(2) += 2
             ColArray(3) += 2
 
-            Dim strFileName As String = ("c:\" & strActiveCell & ".txt")
+            Dim strFileName As String = (Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & strActiveCell & ".txt")
 
             Dim intFN As Short = FreeFile()
             FileOpen(intFN, strFileName, OpenMode.Output)
@@ -699,7 +699,7 @@ Partial Public Class frmSizing
             'Write to .CSV file
             Dim strCSVFilePath As String
             Dim strCSVTemp As String = ""
-            strCSVFilePath = objSpurPinion.strPath & "\" & strActiveCell & ".csv"
+            strCSVFilePath = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\" & strActiveCell & ".csv"
 
             FileOpen(1, strCSVFilePath, OpenMode.Output)
             PrintLine(1, "BENDING STRENGTH AND PITTING RESISTANCE")

@@ -113,6 +113,13 @@ Public Class GearFamilyTests
     End Sub
 
     <Fact>
+    Public Sub Agma2015MinimumToothThicknessInMillimetres()
+        Dim s As New Spur("Agma") With {.AGMA_Class = Spur.AGMA.AGMA_2015_A5}
+        s.Units = ciUnits.Metric
+        Assert.InRange(s.dblToothThicknessMinimum, s.dblNormalToothThickness - 0.1, s.dblNormalToothThickness - 0.001)
+    End Sub
+
+    <Fact>
     Public Sub DrawRoutinesDrawEachFamilyOntoABitmap()
         Dim gb As New GearBelt("DrawBelt") With {.Hub_1st_Side_Diameter = "1", .Hub_1st_Side_Projection = "0.5"}
         Dim w As New WormGearSet("DrawWorm") With {.Hub_1st_Side_Diameter = "2", .Hub_1st_Side_Projection = "0.5"}

@@ -5,11 +5,11 @@ Imports System.Reflection
 ''' </summary>
 Public Class SizingTests
     ''' <summary>A 20/40-tooth 10 DP 20° pair, 1 in face, mated as the program mates them, and frmSizing opened on it.</summary>
-    Private Shared Function OpenSizing() As frmSizing
+    Private Shared Function OpenSizing(Optional intPinionTeeth As Integer = 20) As frmSizing
         objDraleLor.EnableDraleLor(True)
         objDraleLor.DraleLorNew(False)
         Dim apP As New AssyPosition("apSpur01")
-        objDraleLor.AddNewObjectToCollection(apP, New Spur("Spur01") With {.intNumberOfTeeth = 20, .dblFaceWidth = 1}, False)
+        objDraleLor.AddNewObjectToCollection(apP, New Spur("Spur01") With {.intNumberOfTeeth = intPinionTeeth, .dblFaceWidth = 1}, False)
         Dim apG As New AssyPosition("apSpur02") With {.intMateType = MateType.Gear, .Mating_Assembly_Position = apP.strName}
         objDraleLor.AddNewObjectToCollection(apG, New Spur("Spur02") With {.intNumberOfTeeth = 40, .dblFaceWidth = 1}, True)
         CType(objDraleLor.MainMenuStrip.Items("mnuTools"), ToolStripMenuItem).DropDownItems("mnuToolsSizing").PerformClick()
@@ -58,19 +58,21 @@ Public Class SizingTests
     <Fact>
     Public Sub DataSheetsHoldTheValues()
         Dim f = OpenSizing()
-        Dim strDir = IO.Path.Combine(TestFiles.Folder, "SizingSheets")
-        IO.Directory.CreateDirectory(strDir)
-        IO.Directory.CreateDirectory("c:/") ' the text sheet goes to c:\ (under Mono a folder "c:" in the working folder)
+        Dim strDocs = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)
         Try
-            f.objSpurPinion.strFullPathName = IO.Path.Combine(strDir, "Spur01.ipt")
+            ' The pinion saved from the main window gives the CSV sheet its path.
+            Dim hTree As IntPtr = objDraleLor.PartTree.Handle
+            objDraleLor.PartTree.SelectedNode = objDraleLor.PartTree.Nodes(0).Nodes(0).Nodes(0)
+            objDraleLor.GetType().GetMethod("SaveComponent", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(objDraleLor, {IO.Path.Combine(TestFiles.Folder, "Spur01.gtc")})
             Enter(f, "txtRPMp", "1800")
             Enter(f, "txtHPp", "1")
             Click(f, "ToolsToolStripMenuItem", "mnuToolsCreateDataSheet", "mnuToolsDataTextFile")
-            Dim strText = IO.File.ReadAllText("c:/temp01.txt")
+            Dim strText = IO.File.ReadAllText(IO.Path.Combine(strDocs, "temp01.txt"))
             Assert.Matches("\|Torque IN LBS +\|T +\|35\.0 +\|70\.0 +\|", strText)
             Assert.Matches("\|Tooth Load, LBS \(along pitch line\) +\|REQ WP +\| +35\.0 +\|", strText)
             Click(f, "ToolsToolStripMenuItem", "mnuToolsCreateDataSheet", "mnuToolsDataCSV")
-            Dim strCSV = IO.File.ReadAllText(IO.Path.Combine(strDir, "temp01.csv"))
+            Dim strCSV = IO.File.ReadAllText(IO.Path.Combine(strDocs, "temp01.csv"))
+            Assert.Contains("Path: " & TestFiles.Folder & vbCrLf, strCSV)
             Assert.Contains("""Torque IN LBS"",T,""35.0"",""70.0""", strCSV)
             Assert.Contains("""Tooth Load, LBS (along pitch line)"",REQ WP,""35.0"",""35.0""", strCSV)
             Using New DialogAnswerer(DialogResult.Yes)
@@ -80,6 +82,22 @@ Public Class SizingTests
             Assert.Equal({"Torque IN LBS", "T", "35.0", "70.0"}, Enumerable.Range(1, 4).Select(Function(c) sheet.Cell(3, c).Value))
             Assert.Equal({"Tooth Load, LBS (along pitch line)", "REQ WP", "35.0", "35.0"}, Enumerable.Range(1, 4).Select(Function(c) sheet.Cell(5, c).Value))
             Assert.Equal("Allowable Contact Stress, PSI", sheet.Cell(54, 1).Value) ' the last row, as in the text and CSV sheets
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub HpstcLoadingGivesPositiveStrengthForBothGears()
+        Dim f = OpenSizing(22)
+        Try
+            CType(f.Controls.Find("cboLoadingType", True).Single(), ComboBox).SelectedIndex = LoadingType.Loading_at_HPSTC
+            ' Each gear is loaded at its own HPSTC diameter, so both load angles stay near the 20° pressure angle.
+            Assert.InRange(CDbl(Box(f, "txtLoadPAp").Replace("deg", "")), 15, 25)
+            Assert.InRange(CDbl(Box(f, "txtLoadPAg").Replace("deg", "")), 15, 25)
+            For Each strBox In {"txtYp", "txtYg", "txtJp", "txtJg", "txtToothLoadSafep", "txtToothLoadSafeg"}
+                Assert.True(Val(Box(f, strBox).Replace(",", "")) > 0, strBox & " " & Box(f, strBox))
+            Next
         Finally
             f.Close()
         End Try

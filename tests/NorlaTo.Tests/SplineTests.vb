@@ -102,6 +102,51 @@ Public Class SplineTests
     End Sub
 
     <Fact>
+    Public Sub B922MHubBlankIsTurnedIntoMillimetresOnce()
+        Dim hub As New SplineInternal("Hub")
+        hub.Standard = SplineInherit.InternationalStandard.ANSI_Module_B92_2M_1980_R1989
+        Assert.Equal("mm", hub.LengthUnits)
+        Assert.InRange(hub.dblBlankDiameter, 25.4, 100)
+    End Sub
+
+    <Fact>
+    Public Sub JisHubWidthsFollowTheJisClass()
+        Dim hub As New SplineInternal("Hub")
+        hub.Standard = SplineInherit.InternationalStandard.JIS_B_1603
+        hub.Tolerance_Class_JIS = SplineInternal.enumTolerance_ClassJIS.Class_4
+        Dim dblClass4 As Double = hub.dblMaxActualSpaceWidth
+        hub.Tolerance_Class_JIS = SplineInternal.enumTolerance_ClassJIS.Class_7
+        Assert.True(hub.dblMaxActualSpaceWidth > dblClass4)
+    End Sub
+
+    <Fact>
+    Public Sub B922MChartShowsItsBarsAndTheShaftValues()
+        Dim hub As New SplineInternal("Hub")
+        Dim shaft As SplineExternal = AddPair(hub)
+        For Each s As Object In New Object() {hub, shaft}
+            s.Standard = SplineInherit.InternationalStandard.ANSI_Module_B92_2M_1980_R1989
+        Next
+        Startup.objDraleLor.EnableDraleLor(True)
+        Startup.objDraleLor.mnuToolsDeviations.PerformClick()
+        Dim frm As frmDeviations = Application.OpenForms.OfType(Of frmDeviations).Single()
+        Try
+            Assert.Equal(CInt(shaft.dblMinEffectiveClearance * 1000).ToString, frm.Controls.Find("txtAsi", True)(0).Text)
+            Assert.Equal(CInt(shaft.dblTotalToleranceModule(shaft.intClassANSI)).ToString, frm.Controls.Find("txtAseE", True)(0).Text)
+            Using New DialogAnswerer
+                GetType(frmDeviations).GetMethod("btnCopyToClipBoard_Click", Flags).Invoke(frm, New Object() {frm, EventArgs.Empty})
+            End Using
+            ' The copy is taken from the screen, starting 3 and 21 pixels before the client area.
+            Dim img As Drawing.Bitmap = CType(GetType(frmDeviations).GetField("m_Image", Flags).GetValue(frm), Drawing.Bitmap)
+            For Each strBar In {"Hub1", "Shaft1"}
+                Dim bar As Control = frm.Controls.Find(strBar, True)(0)
+                Assert.Equal(Drawing.Color.Blue.ToArgb, img.GetPixel(bar.Left + bar.Width \ 2 + 3, bar.Top + bar.Height \ 2 + 21).ToArgb)
+            Next
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AddingAShaftThroughTheOkHandlerPutsItInTheAssembly()
         Dim hub As New SplineInternal("Hub")
         Dim shaft As SplineExternal = AddPair(hub)

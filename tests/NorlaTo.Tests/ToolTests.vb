@@ -31,12 +31,13 @@ Public Class ToolTests
         Return frm.GetType().GetProperty(strName, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(frm)
     End Function
 
-    ''' <summary>Runs an add dialog as the Insert menu does: its Load, then its OK handler.</summary>
+    ''' <summary>Runs an add dialog as the Insert menu does: its Load, its OK handler, then its closing.</summary>
     Private Shared Sub Add(strDialog As String, strOK As String)
         Using New DialogAnswerer
             Dim frm As Object = Activator.CreateInstance(GetType(Spur).Assembly.GetType("NorlaTo." & strDialog, True))
             Run(frm, "OnLoad", EventArgs.Empty)
             Run(frm, strOK, frm, EventArgs.Empty)
+            Run(frm, "OnClosing", New CancelEventArgs)
         End Using
     End Sub
 
@@ -139,6 +140,25 @@ Public Class ToolTests
             Dim img As Drawing.Bitmap = frm.GetType().GetField("m_Image", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(frm)
             Assert.Equal(pic.Size, img.Size)
             Assert.NotEqual(img.GetPixel(0, 0), img.GetPixel(pic.Width \ 2, pic.Height \ 2))
+            ' The copy is taken from the screen, so the value box over the picture shows its text in it.
+            Dim box As Control = Ctl(frm, strLabel)
+            Assert.Contains(Enumerable.Range(box.Left - pic.Left, box.Width), Function(x) Enumerable.Range(box.Top - pic.Top, box.Height).Any(Function(y) img.GetPixel(x, y).GetBrightness() < 0.5))
+        Finally
+            frm.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PrintWithoutAPrinterShowsTheMessageAndTheEditorStays()
+        Add("frmAddWormGearSet", "btnAccept_Click")
+        f.mnuToolsCPIWorm.PerformClick()
+        Dim frm As frmCPIWorm = Application.OpenForms.OfType(Of frmCPIWorm).Single()
+        Try
+            Using answerer As New DialogAnswerer
+                Run(frm, "btnPrint_Click", frm, EventArgs.Empty)
+                Assert.Equal({New Drawing.Printing.InvalidPrinterException(New Drawing.Printing.PrinterSettings).Message}, answerer.Texts)
+            End Using
+            Assert.True(frm.Visible)
         Finally
             frm.Close()
         End Try
@@ -166,5 +186,19 @@ Public Class ToolTests
         Assert.Equal({shaft.intNumberOfTeeth, shaft.dblFaceWidth / 2}, {CDbl(hub.intNumberOfTeeth), hub.dblFaceWidth})
         Assert.Equal(MateType.Shaft, GetAPbyName("apSplineInternal02").Mate_Type)
         Assert.Equal("apSplineExternal01", GetAPbyName("apSplineInternal02").Mating_Assembly_Position)
+    End Sub
+
+    <Fact>
+    Public Sub HelixAndPitchSetOnOnePartReachItsMate()
+        Add("frmAddSpur", "btnAccept_Click")
+        Add("frmAddSpur", "btnAccept_Click")
+        Dim s() As Spur = {colGears(1), colGears(2)}
+        s(0).Helix_Angle = "20"
+        Assert.Equal(20.0, s(1).dblHelicalAngle)
+        Add("frmAddSplineExternal", "btnAddNewBeltPulley_Click")
+        Dim shaft As SplineExternal = colGears(3)
+        Add("frmAddSplineInternal", "btnAddNewBeltPulley_Click")
+        CType(colGears(4), SplineInternal).Pitch_Diametral = "12"
+        Assert.Equal(12.0, shaft.dblDiametralPitch)
     End Sub
 End Class
