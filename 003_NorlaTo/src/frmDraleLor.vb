@@ -468,6 +468,7 @@ Public Class frmDraleLor
             MessageBox.Show(strFile & " could not be opened." & vbLf & ex.Message, "NorlaTo")
             Exit Sub
         End Try
+        obj.strFullPathName = strFile
         Dim ap As New AssyPosition("ap" & obj.strName)
         AddNewObjectToCollection(ap, obj, True)
         strFileComponent = strFile
@@ -521,6 +522,7 @@ Public Class frmDraleLor
     End Sub
 
     Private Sub SaveComponent(ByVal strFile As String)
+        objActiveComponent.strFullPathName = strFile
         Using fs As New IO.FileStream(strFile, IO.FileMode.Create)
             NewSoap.Serialize(fs, objActiveComponent)
         End Using
