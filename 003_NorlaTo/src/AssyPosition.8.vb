@@ -175,7 +175,7 @@ Partial Public Class AssyPosition
                         ' straight spans of C·cos α. The larger sprocket gets 180 + 2α and the
                         ' smaller 180 − 2α. With α = 0, 20 teeth on each, pitch 0.5 and C = 10,
                         ' this gives 5 + 5 + 20 = 30.
-                        Return (180 + 2 * sngAlphaRad) / 360 * intPulley1 * mydriver.dblChainPitch + (180 - 2 * sngAlphaRad) / 360 * intPulley2 * mydriver.dblChainPitch + 2 * dblCenterDistanceChain * Cos(sngAlphaRad)
+                        Return (180 + 2 * sngAlphaRad * 180 / PI) / 360 * intPulley1 * mydriver.dblChainPitch + (180 - 2 * sngAlphaRad * 180 / PI) / 360 * intPulley2 * mydriver.dblChainPitch + 2 * dblCenterDistanceChain * Cos(sngAlphaRad)
                     End If
                 End If
             End If

@@ -256,8 +256,9 @@ Partial Public Class AssyPosition
         Set(ByVal value As String)
             ' The sentinel entry is matched without regard to case.
             If UCase(value) = UCase("<add new component>") Then
+                Dim intCount As Integer = colGears.Count
                 frmAddNewComponent.ShowDialog()
-                If colGears.Count > 0 Then
+                If colGears.Count > intCount Then
                     Dim objC As Object
                     ' The entry at position Count is taken as the component the dialog just added.
                     objC = colGears.Item(colGears.Count)

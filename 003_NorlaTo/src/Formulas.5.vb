@@ -146,7 +146,7 @@ Here:
             dblAngleOfPoint = 0
             blnWithFilletLine = True
         Else
-            dblTooth = (Sqrt(Pow((B.dblFormativePitchDiameter / 2.0# - (B.dblDedendum - B.dblFilletRadius)), 2.0#)) - Pow(((B.dblFormativeBaseDiameter) / 2.0#), 2.0#))
+            dblTooth = (Sqrt(Pow((B.dblFormativePitchDiameter / 2.0# - (B.dblDedendum - B.dblFilletRadius)), 2.0#) - Pow(((B.dblFormativeBaseDiameter) / 2.0#), 2.0#)))
             dblTat = dblTooth - B.dblFilletRadius
             dblAngleOfPoint = (dblTat) / (B.dblFormativeBaseDiameter * Math.PI) * 360.0#
             blnWithFilletLine = False

@@ -337,7 +337,7 @@ Partial Public Class GearBelt
                 Case BeltPitch.XL_Pitch_0_200in : Return 0.2 * Inch
                 Case BeltPitch.L_Pitch_0_375in : Return 0.375 * Inch
                 Case BeltPitch.H_Pitch_0_500in : Return 0.5 * Inch
-                Case BeltPitch.XH_Pitch_0_875in : Return 0.6875 * Inch
+                Case BeltPitch.XH_Pitch_0_875in : Return 0.875 * Inch
                 Case BeltPitch.HTS_5mm : Return 0.1968503937007874 * Inch
                 Case BeltPitch.HTS_8mm : Return 0.31496062992125984 * Inch
                 Case BeltPitch.HTS_14mm : Return 0.5511811023622047 * Inch

@@ -352,7 +352,7 @@ Partial Public Class Sprocket
                 DrawCylinderEdges(G, myTrackPen, "Z", s.MHD, (s(s.intSeries) - s.dblSprocketWidth) / 2, s.MHD, -(s(s.intSeries) - s.dblSprocketWidth) / 2,
                             myAP.dblX, dblNegY, myAP.dblZ - A + s.dblSprocketWidth + (s(s.intSeries) - s.dblSprocketWidth) / 2 + t, 0, sngEW, sngNS, Scale / sngInch)
             End If
-            s.DrawToothCutANSI(G, s, myAP, myInstance, myPen, sngEW, sngNS, myAP.dblX, dblNegY, myAP.dblZ - A + s.dblSprocketWidth / 2 + t, Rotation, Scale / sngInch)
+            s.DrawToothCutANSI(G, s, myAP, myInstance, myPen, sngEW, sngNS, myAP.dblX, dblNegY, myAP.dblZ - A + s.dblSprocketWidth / 2 + t, Rotation, Scale)
         Next
         ' Pitch lines span the whole stack, from −A to +A about myAP.dblZ.
         DrawPitchLines(G, myTrackPen, s.dblPitchDiameter, myAP.dblZ - A, myAP.dblZ + A, sngEW, sngNS, myAP.dblX, dblNegY, 0, 0, HelixDirection.Left_hand,

@@ -70,6 +70,12 @@ Public Class frmAddExisting
     ''' Puts the opened master, as edited in the grid, into the active position as a new component.
     ''' </summary>
     Private Sub btnClone_Click(sender As Object, e As EventArgs)
+        If objCom Is Nothing Then Exit Sub
+        If CheckForDuplicateName(objCom.strName) Then
+            MessageBox.Show("A component with the proposed name for the new component already exists in the assembly." & vbLf & _
+                            "Please change the name for the new component.")
+            Exit Sub
+        End If
         Default1.objActivePosition.strComponentName = objCom.strName
         objDraleLor.AddNewObjectToCollection(Default1.objActivePosition, objCom, True)
         Me.Close()

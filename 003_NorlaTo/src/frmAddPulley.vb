@@ -22,11 +22,13 @@ Public Class frmAddPulley
 
         If TypeOf (ssType) Is BeltPulley Then
 
+            If objNew.Units <> ssType.Units Then
+                objNew.Units = ssType.Units
+            End If
             objNew.Belt_Section = ssType.Belt_Section
             objNew.Number_Of_Grooves = ssType.Number_Of_Grooves
             objNew.Deep_Groove = ssType.Deep_Groove
             objNew.dblPitchDiameter = ssType.dblPitchDiameter
-            objNew.Units = ssType.Units
 
             ' Starting centre distance is 1.5 times the pitch diameter copied above, e.g. 4.0
             ' gives 6.0.

@@ -339,6 +339,7 @@ Partial Public Class frmYourGear
 
         'Make the mouse location of MouseButton down the PointToClient
         pntMouseDown = pnt
+        blnDragOK = True
 
         'Reset the Lastlocation of button to enable new area for track mouse movement
         If myYGI.LayOutStyle = YourGearInterface.enmLayoutStyle.FreeForm Then
@@ -364,6 +365,7 @@ Partial Public Class frmYourGear
 
     Private Sub Control_MouseUp(sender As Object, e As MouseEventArgs)
         sender.Cursor = Cursors.Default
+        blnDragOK = False
 
         ' This runs on every mouse-up, including after a resize where SetDragColors was never
         ' called.

@@ -234,6 +234,7 @@ Partial Public Class frmYourGear
                 Case System.Windows.Forms.DialogResult.Yes
                     Save()
                 Case System.Windows.Forms.DialogResult.Cancel
+                    e.Cancel = True
                     Exit Sub
             End Select
         End If

@@ -72,8 +72,8 @@ Partial Public Class frmYourGear
     Private pntBoxWidthLocation As Point
 
     ''' <summary>
-    ''' Boolean fields start as False, so dragging and resizing stay off until code sets these
-    ''' flags.
+    ''' Set from a control's MouseDown to its MouseUp; only then does Control_MouseMove drag or
+    ''' resize it.
     ''' </summary>
     Private blnDragOK As Boolean
     Public m_blnIsDirty As Boolean

@@ -137,4 +137,56 @@ Public Class GearFamilyTests
             Assert.True(intDrawn > 500, intDrawn.ToString)
         End Using
     End Sub
+
+    ''' <summary>Which pixels of a white 400 px bitmap one drawing call makes dark.</summary>
+    Private Shared Function Drawn(draw As Action(Of Drawing.Graphics, Drawing.Pen)) As Boolean()
+        Using bmp As New Drawing.Bitmap(400, 400), g As Drawing.Graphics = Drawing.Graphics.FromImage(bmp), myPen As New Drawing.Pen(Drawing.Color.Black, 2 / g.DpiX)
+            g.Clear(Drawing.Color.White)
+            g.TranslateTransform(200, 200)
+            g.ScaleTransform(g.DpiX, g.DpiY)
+            draw(g, myPen)
+            Return Enumerable.Range(0, 400 * 400).Select(Function(i) bmp.GetPixel(i Mod 400, i \ 400).GetBrightness() < 0.5).ToArray()
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub MetricBevelPairDrawsAsTheInchPair()
+        Dim d(1)() As Boolean
+        For k As Integer = 0 To 1
+            Dim b1 As New Bevel("Pinion" & k), b2 As New Bevel("Gear" & k) With {.Number_of_teeth = 40}
+            Dim ap2 As AssyPosition = AddPosition(b2, AddPosition(b1).strName)
+            If k = 1 Then b1.Units = ciUnits.Metric : b2.Units = ciUnits.Metric
+            d(k) = Drawn(Sub(g, p) Bevel.DrawBevel(b2, ap2, g, p, 30, 20, 0, 0.3))
+        Next
+        Assert.Equal(d(0), d(1))
+    End Sub
+
+    <Fact>
+    Public Sub ChainLengthWrapsTheSprocketsInDegrees()
+        Dim s1 As New Sprocket("Chain12") With {.Chain_Number = Sprocket.ChainNumber.ANSI_40__ISO_08A_Chain, .Number_of_Teeth = 12}
+        Dim s2 As New Sprocket("Chain40") With {.Chain_Number = Sprocket.ChainNumber.ANSI_40__ISO_08A_Chain, .Number_of_Teeth = 40}
+        Dim ap2 As AssyPosition = AddPosition(s2, AddPosition(s1).strName)
+        ap2.intMateType = MateType.Belt_or_Chain
+        ap2.Center_Distance_Chain = "8"
+        Assert.Equal("29.6247in", ap2.Chain_Length)
+    End Sub
+
+    <Fact>
+    Public Sub MetricRollerSprocketDrawsItsTeethAsInInches()
+        Dim d(1)() As Boolean
+        For k As Integer = 0 To 1
+            Dim s As New Sprocket("Teeth" & k) With {.Chain_Number = Sprocket.ChainNumber.ANSI_60__ISO_12A_Chain}
+            If k = 1 Then s.Units = ciUnits.Metric
+            d(k) = Drawn(Sub(g, p) Sprocket.RevolveSprocketANSI(s, New AssyPosition("TeethPos"), 0, g, p, 30, 20, 0, 0.5))
+        Next
+        ' Only the centre line, which a metric sprocket draws 25.4 times as long, may differ.
+        Dim intDiff As Integer = Enumerable.Range(0, d(0).Length).Count(Function(i) d(0)(i) <> d(1)(i))
+        Assert.True(intDiff < d(0).Count(Function(b) b) / 4, intDiff & " of " & d(0).Count(Function(b) b))
+    End Sub
+
+    <Fact>
+    Public Sub XHPulleyTakesItsSevenEighthsInchPitch()
+        Dim gb As New GearBelt("XH") With {.Belt_Pitch = GearBelt.BeltPitch.XH_Pitch_0_875in, .Number_of_Teeth = 20}
+        Assert.Equal("5.5704in", gb.Diameter_Pitch)
+    End Sub
 End Class

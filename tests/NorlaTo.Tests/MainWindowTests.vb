@@ -188,4 +188,35 @@ Public Class MainWindowTests
         Assert.Same(objMaster, GetAPbyName("apSpur01").objComponent)
         Assert.Same(objMaster, colGears(3))
     End Sub
+
+    <Fact>
+    Public Sub SecondVBeltPulleyKeepsTheFirstsPitchDiameter()
+        Add(New frmAddPulley, "btnAddNewBeltPulley_Click")
+        Add(New frmAddPulley, "btnAddNewBeltPulley_Click")
+        Assert.Equal({"5.0000in", "5.0000in"}, colGears.Cast(Of BeltPulley).Select(Function(p) p.Diameter_Pitch))
+    End Sub
+
+    <Fact>
+    Public Sub ExistingDialogClonesNothingWithoutAMasterNorUnderATakenName()
+        AddSpurPair()
+        f.PartTree.SelectedNode = f.PartTree.Nodes(0).Nodes(0)
+        Dim frm As New frmAddExisting
+        Run(frm, "btnClone_Click", frm, EventArgs.Empty)
+        frm.GetType().GetField("objCom", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(frm, New Spur("Spur02"))
+        Using answerer As New DialogAnswerer
+            Run(frm, "btnClone_Click", frm, EventArgs.Empty)
+            Assert.StartsWith("A component with the proposed name for the new component already exists", answerer.Texts.Single())
+        End Using
+        Assert.Equal({"Spur01", "Spur02"}, colGears.Cast(Of Spur).Select(Function(s) s.strName))
+        Assert.Equal("Spur01", GetAPbyName("apSpur01").strComponentName)
+    End Sub
+
+    <Fact>
+    Public Sub CancelledNewComponentLeavesThePositionAsItWas()
+        AddSpurPair()
+        Using answerer As New DialogAnswerer(DialogResult.Cancel)
+            GetAPbyName("apSpur01").Component_at_this_location = "<add new component>"
+        End Using
+        Assert.Equal("Spur01", GetAPbyName("apSpur01").Component_at_this_location)
+    End Sub
 End Class

@@ -137,4 +137,33 @@ Public Class YourGearTests
         Assert.Equal(intBelow, Box("cDiameter_Base2").Top)
         Assert.True(Box("cDiameter_Major1").Top < intBelow)
     End Sub
+
+    <Fact>
+    Public Sub BoxDraggedWithTheMouseMovesAndKeepsItsPlace()
+        OpenSample("DiameterSample01")
+        yg.mnuEditEnableDrag.Checked = True
+        Dim pntOld As Drawing.Point = Box("cDiameter_Pitch1").Location
+        Cursor.Position = yg.PointToScreen(pntOld + New Drawing.Size(8, 8))
+        Run(yg, "Control_MouseDown", Box("cDiameter_Pitch1"), New MouseEventArgs(MouseButtons.Left, 1, 8, 8, 0))
+        Cursor.Position += New Drawing.Size(40, 40)
+        Run(yg, "Control_MouseMove", Box("cDiameter_Pitch1"), New MouseEventArgs(MouseButtons.Left, 0, 48, 48, 0))
+        Run(yg, "Control_MouseUp", Box("cDiameter_Pitch1"), New MouseEventArgs(MouseButtons.Left, 1, 48, 48, 0))
+        Dim pntNew As Drawing.Point = Box("cDiameter_Pitch1").Location
+        Assert.NotEqual(pntOld, pntNew)
+        SaveAndReopen("Dragged.ygi")
+        Assert.Equal(pntNew, Box("cDiameter_Pitch1").Location)
+    End Sub
+
+    <Fact>
+    Public Sub ExitCancelledKeepsTheDesignerOpenWithItsChanges()
+        Menu("mnuFileNew_Click")
+        Menu("mnuAddComponent_Click")
+        Using answerer As New DialogAnswerer(DialogResult.Cancel)
+            Menu("ExitToolStripMenuItem_Click")
+            Assert.Single(answerer.Texts)
+        End Using
+        Assert.True(yg.Visible)
+        Assert.Equal(2, myYGI.NumberComponents)
+        Assert.True(yg.IsDirty)
+    End Sub
 End Class
