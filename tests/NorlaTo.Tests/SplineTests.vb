@@ -26,8 +26,7 @@ Public Class SplineTests
     ''' the hub as the dialog's Load does.
     ''' </summary>
     Private Shared Function AddPair(ByVal hub As SplineInternal) As SplineExternal
-        objAssemblyDraleLor.colAssyPositions.Clear()
-        colGears.Clear()
+        Startup.objDraleLor.DraleLorNew(False)
         Dim apHub As New AssyPosition("apHub")
         Startup.objDraleLor.AddNewObjectToCollection(apHub, hub, True)
         Using frm As New frmAddSplineExternal

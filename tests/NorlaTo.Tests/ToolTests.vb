@@ -9,9 +9,10 @@ Public Class ToolTests
     Private ReadOnly f As frmDraleLor = Startup.objDraleLor
 
     Public Sub New()
-        Dim hTree As IntPtr = f.PartTree.Handle
         f.EnableDraleLor(True)
         f.DraleLorNew(False)
+        ' The tree's handle is made after the design is cleared, so the node it selects exists.
+        Dim hTree As IntPtr = f.PartTree.Handle
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
