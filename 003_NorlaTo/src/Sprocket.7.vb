@@ -362,7 +362,7 @@ Partial Public Class Sprocket
         ' in is changed as a side effect of drawing.
         s.dblSprocketThickness = A + t
         s.dblCutDepth = s.dblSprocketThickness
-        DrawLine3dRev2(G, myGreyPen, 0, 0, -A / 0.8, 0, 0, A / 0.8, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0, Scale, 1)
+        DrawLine3dRev2(G, myGreyPen, 0, 0, -A / 0.8, 0, 0, A / 0.8, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0, Scale / sngInch, 1)
 
         myGreyPen.Dispose()
 
@@ -428,7 +428,7 @@ Partial Public Class Sprocket
         ' loop.
         s.dblSprocketThickness = A + t
         s.dblCutDepth = s.dblSprocketThickness
-        DrawLine3dRev2(G, myGreyPen, 0, 0, -A / 0.8, 0, 0, A / 0.8, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0, Scale, 1)
+        DrawLine3dRev2(G, myGreyPen, 0, 0, -A / 0.8, 0, 0, A / 0.8, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0, Scale / sngInch, 1)
         myGreyPen.Dispose()
 
     End Sub
@@ -462,7 +462,7 @@ Partial Public Class Sprocket
         ' This routine never sets dblSprocketThickness, so the cut depth takes whatever value an
         ' earlier call left there.
         s.dblCutDepth = s.dblSprocketThickness
-        DrawLine3dRev2(G, myGreyPen, 0, 0, -A / 0.8, 0, 0, A / 0.8, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0, Scale, 1)
+        DrawLine3dRev2(G, myGreyPen, 0, 0, -A / 0.8, 0, 0, A / 0.8, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0, Scale / sngInch, 1)
 
         myGreyPen.Dispose()
 

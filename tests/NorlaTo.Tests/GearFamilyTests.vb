@@ -190,9 +190,9 @@ Public Class GearFamilyTests
             If k = 1 Then s.Units = ciUnits.Metric
             d(k) = Drawn(Sub(g, p) Sprocket.RevolveSprocketANSI(s, New AssyPosition("TeethPos"), 0, g, p, 30, 20, 0, 0.5))
         Next
-        ' Only the centre line, which a metric sprocket draws 25.4 times as long, may differ.
+        ' The metric sizes are rounded, so a few pixels may differ.
         Dim intDiff As Integer = Enumerable.Range(0, d(0).Length).Count(Function(i) d(0)(i) <> d(1)(i))
-        Assert.True(intDiff < d(0).Count(Function(b) b) / 4, intDiff & " of " & d(0).Count(Function(b) b))
+        Assert.True(intDiff < d(0).Count(Function(b) b) / 20, intDiff & " of " & d(0).Count(Function(b) b))
     End Sub
 
     <Fact>
