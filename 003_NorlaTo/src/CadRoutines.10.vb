@@ -5,7 +5,7 @@ Imports Inventor
 Partial Module CadRoutines
 
     ''' <summary>
-    ''' The interim assembly the worm wheel is cut in (set by CreateAdvanceWormGear).
+    ''' The interim assembly the worm wheel is cut in (set by CreateAdvanceWormGearRev1).
     ''' </summary>
     Public objCadAssy As Object
     ''' <summary>

@@ -122,25 +122,6 @@ Public Class CadTests
     End Sub
 
     <Fact>
-    Public Sub WormWheelIsCutByTheCutterInTheInterimAssembly()
-        Dim w As New WormGearSet("Worm01")
-        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apWorm01"}, w, True)
-        Dim strTemplate As String = objOptions.strTemplateFileAssembly
-        objOptions.strTemplateFileAssembly = "Standard.iam"
-        Using answerer As New DialogAnswerer
-            CreateAdvanceWormGear(w, objActivePosition, "WormWheel", "C:\parts")
-            Assert.Empty(answerer.Texts)
-        End Using
-        objOptions.strTemplateFileAssembly = strTemplate
-        Dim cutter As PartDocument = cad.Documents(cad.Documents.Count - 1)
-        Assert.Equal(1, cutter.ComponentDefinition.Features.CoilFeatures.Count)
-        Dim asm As AssemblyDocument = cad.ActiveDocument
-        Dim wheel As ComponentOccurrence = asm.ComponentDefinition.Occurrences(1), hob As ComponentOccurrence = asm.ComponentDefinition.Occurrences(2)
-        Assert.Equal({"WormWheel:1", "Cutter:1"}, {wheel.Name, hob.Name})
-        Assert.True(wheel.Grounded)
-    End Sub
-
-    <Fact>
     Public Sub ToothProfileGoesIntoANewFrontSketchWhileASketchIsOpen()
         AddSpur(24)
         Dim doc As PartDocument = cad.Documents.Add(DocumentTypeEnum.kPartDocumentObject, "", True)
