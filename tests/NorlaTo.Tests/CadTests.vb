@@ -167,7 +167,7 @@ Public Class CadTests
     End Sub
 
     <Fact>
-    Public Sub SketchSplineDialogRefusesFewerThanFourPoints()
+    Public Sub SketchSplineDialogRefusesFewerThanFourPointsAndDrawsMoreIntoTheOpenSketch()
         Dim doc As PartDocument = cad.Documents.Add(DocumentTypeEnum.kPartDocumentObject, "", True)
         Dim sk As PlanarSketch = doc.ComponentDefinition.Sketches.Add(doc.ComponentDefinition.WorkPlanes(3))
         cad.ActiveEditObject = sk
@@ -175,18 +175,7 @@ Public Class CadTests
         Using frm As New frmCADSketchSpline, answerer As New DialogAnswerer
             frm.txtUserPoints.Text = "0,0" & vbCrLf & "1,1" & vbCrLf & "2,1"
             Run(frm, "OK_Button_Click", frm, EventArgs.Empty)
-            Assert.Empty(answerer.Texts)
-        End Using
-        Assert.Equal({0, 0}, {sk.SketchSplines.Count, sk.SketchPoints.Count})
-    End Sub
-
-    <Fact>
-    Public Sub SketchSplineDialogDrawsTheTypedPointsIntoTheOpenSketch()
-        Dim doc As PartDocument = cad.Documents.Add(DocumentTypeEnum.kPartDocumentObject, "", True)
-        Dim sk As PlanarSketch = doc.ComponentDefinition.Sketches.Add(doc.ComponentDefinition.WorkPlanes(3))
-        cad.ActiveEditObject = sk
-        doc.ActivatedObject = sk
-        Using frm As New frmCADSketchSpline, answerer As New DialogAnswerer
+            Assert.Equal({0, 0}, {sk.SketchSplines.Count, sk.SketchPoints.Count})
             frm.txtUserPoints.Text = String.Join(vbCrLf, {"0.5 0", "1,0.25", "1.5, 0.5", "2" & vbTab & "0.75", "2.5,1"})
             Run(frm, "OK_Button_Click", frm, EventArgs.Empty)
             Assert.Empty(answerer.Texts)
