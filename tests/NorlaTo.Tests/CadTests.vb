@@ -58,6 +58,38 @@ Public Class CadTests
         End Using
     End Function
 
+    ''' <summary>The part's sketch dimensions and feature parameters, keyed by sketch or feature name and their order.</summary>
+    Private Shared Function Lengths(def As PartComponentDefinition) As Dictionary(Of String, Double)
+        Dim d As New Dictionary(Of String, Double)
+        For Each sk As PlanarSketch In def.Sketches
+            For Each c As DimensionConstraint In sk.DimensionConstraints
+                d(sk.Name & "/" & d.Count) = CDbl(c.Parameter.Value)
+            Next
+        Next
+        Dim fs As PartFeatures = def.Features
+        For Each features As IEnumerable In New IEnumerable() {fs.ExtrudeFeatures, fs.RevolveFeatures, fs.CoilFeatures, fs.CircularPatternFeatures, fs.RectangularPatternFeatures}
+            For Each feature As PartFeature In features
+                For Each p As Parameter In feature.Parameters
+                    d(feature.Name & "/" & d.Count) = CDbl(p.Value)
+                Next
+            Next
+        Next
+        Return d
+    End Function
+
+    ''' <summary>
+    ''' Builds the component's part, edits the component and updates the part through Edit CAD Models; the updated part's
+    ''' lengths must be those of the part Create Part makes from the edited values. Returns the update's messages.
+    ''' </summary>
+    Private Function AssertUpdateGivesTheCreatedPart(obj As Object, edit As Action) As List(Of String)
+        Dim updated As PartComponentDefinition = CreatePart(obj).ComponentDefinition
+        edit()
+        Dim texts As List(Of String) = UpdatePart(obj)
+        Dim created As Dictionary(Of String, Double) = Lengths(CreatePart(obj).ComponentDefinition)
+        Assert.Empty(From kv In Lengths(updated) Where Math.Abs(kv.Value - created(kv.Key)) > 0.000001 Select $"{kv.Key}: {kv.Value} updated, {created(kv.Key)} created")
+        Return texts
+    End Function
+
     ''' <summary>
     ''' Answers Mono's save dialog: strFile is typed into its file name box (showing strShown) and Save
     ''' pressed. Any other modal form is answered No and its text kept in texts.
