@@ -114,7 +114,30 @@ Partial Module CadRoutines
     End Function
 
     Function CreateSeriesofLines(objCadPart As Object, objSketch As Object, myArray() As Double, mUnits As Double, Construction As Boolean, Fixed As Boolean, RotateRad As Single)
-        Return Nothing
+        If objSketch Is Nothing Then Return Nothing
+        Dim objLine As SketchLine
+        Dim intI As Short
+        Dim intXY As Short
+        Dim myJ1, myI1 As Double
+        Dim myJ2, myI2 As Double
+        Dim oSketchPtB As SketchPoint
+
+        ' Each point takes two entries, x then y, so this is the index of the last point.
+        intXY = myArray.Length / 2 - 1
+        objLine = Nothing
+        oSketchPtB = Nothing
+        ' Each line runs from one point to the next and starts on the previous line's end
+        ' sketch point B, so the chain stays connected.
+        For intI = 0 To intXY - 1
+            myJ1 = myArray(intI * 2) * Math.Cos(RotateRad) + myArray(intI * 2 + 1) * Math.Sin(RotateRad)
+            myI1 = -myArray(intI * 2) * Math.Sin(RotateRad) + myArray(intI * 2 + 1) * Math.Cos(RotateRad)
+            myJ2 = myArray(intI * 2 + 2) * Math.Cos(RotateRad) + myArray(intI * 2 + 3) * Math.Sin(RotateRad)
+            myI2 = -myArray(intI * 2 + 2) * Math.Sin(RotateRad) + myArray(intI * 2 + 3) * Math.Cos(RotateRad)
+            objLine = CreateLineCI(objCadPart, objSketch, myJ1, myI1, 0, oSketchPtB, myJ2, myI2, 0, Nothing, mUnits, Construction)
+            If Fixed Then ConstraintFixedCI(objCadPart, objSketch, objLine)
+            If objLine IsNot Nothing Then oSketchPtB = objLine.EndSketchPoint
+        Next
+        Return objLine
     End Function
 
     Function CreateSeriesofArcs(objCadPart As Object, objSketch As Object, myArray() As Double, mUnits As Double, Construction As Boolean, Fixed As Boolean, RotateRad As Single)

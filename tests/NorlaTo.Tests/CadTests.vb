@@ -210,11 +210,20 @@ Public Class CadTests
             Assert.Equal({0, 0}, {sk.SketchSplines.Count, sk.SketchPoints.Count})
             frm.txtUserPoints.Text = String.Join(vbCrLf, {"0.5 0", "1,0.25", "1.5, 0.5", "2" & vbTab & "0.75", "2.5,1"})
             Run(frm, "OK_Button_Click", frm, EventArgs.Empty)
+            frm.cboLineType.SelectedIndex = 2
+            Run(frm, "OK_Button_Click", frm, EventArgs.Empty)
             Assert.Empty(answerer.Texts)
         End Using
         Dim spline As Inventor.SketchSpline = sk.SketchSplines(1)
         Assert.Equal(5, spline.FitPointCount)
         Assert.Equal({1.5 * 2.54, 0.5 * 2.54}, {spline(3).Geometry.X, spline(3).Geometry.Y})
+        ' Series of Lines: four lines, each starting on the previous one's end point, in cm.
+        Assert.Equal(4, sk.SketchLines.Count)
+        For i = 2 To 4
+            Assert.Same(sk.SketchLines(i - 1).EndSketchPoint, sk.SketchLines(i).StartSketchPoint)
+        Next
+        Assert.Equal({0.5 * 2.54, 0}, {sk.SketchLines(1).StartSketchPoint.Geometry.X, sk.SketchLines(1).StartSketchPoint.Geometry.Y})
+        Assert.Equal({2.5 * 2.54, 1 * 2.54}, {sk.SketchLines(4).EndSketchPoint.Geometry.X, sk.SketchLines(4).EndSketchPoint.Geometry.Y})
     End Sub
 
     <Fact>
