@@ -338,8 +338,9 @@ Public Class frmDraleLor
                 dblDia = obj.dblPitchDiameter / obj.Inch
             Catch
             End Try
-            ' The worm wheel is drawn a centre distance from the position, the screw and nut reach half their length along it.
+            ' The worm wheel is drawn a centre distance from the position, the screw and nut reach half their length along it, a rack its length.
             If TypeOf obj Is WormGearSet Then dblOffset = obj.dblCenterDistance / obj.Inch
+            If TypeOf obj Is Spur AndAlso obj.External_Internal_Rack = Spur.ExternalInternalRack.Rack Then dblOffset = obj.dblCirclePitch * (obj.intNumberOfTeeth - 0.5) / obj.Inch
             If TypeOf obj Is ACMEScrewThreadSet Then dblOffset = Math.Max(obj.dblScrewLength, obj.dblNutLength) / 2 / obj.Inch
             dblExtent = Math.Max(dblExtent, Math.Max(Math.Abs(ap.dblX), Math.Abs(ap.dblY)) / obj.Inch + dblOffset + dblDia * 0.75)
         Next
@@ -464,11 +465,16 @@ Public Class frmDraleLor
             Using fs As New IO.FileStream(strFile, IO.FileMode.Open)
                 obj = NewSoap.Deserialize(fs)
             End Using
+            obj.strFullPathName = strFile
         Catch ex As Exception
             MessageBox.Show(strFile & " could not be opened." & vbLf & ex.Message, "NorlaTo")
             Exit Sub
         End Try
-        obj.strFullPathName = strFile
+        If GetComponentByName(obj.strName) IsNot Nothing Then
+            MessageBox.Show("A component with the proposed name for the new component already exists in the assembly." & vbLf & _
+                            "Please change the name for the new component.")
+            Exit Sub
+        End If
         Dim ap As New AssyPosition("ap" & obj.strName)
         AddNewObjectToCollection(ap, obj, True)
         strFileComponent = strFile
@@ -720,9 +726,9 @@ Public Class frmDraleLor
     End Sub
 
     Private Sub mnuToolsSizing_Click(sender As Object, e As EventArgs) Handles mnuToolsSizing.Click
-        ' Sizing works on a spur gear mated as a gear to a spur, as frmSizing lists them.
-        If Not blnActiveIs(TypeOf objActiveComponent Is Spur AndAlso objActivePosition IsNot Nothing AndAlso objActivePosition.Mate_Type = MateType.Gear AndAlso
-                           TypeOf objActivePosition.objParentAssyPosition?.objComponent Is Spur, "a spur gear mated to a spur gear") Then Exit Sub
+        ' Sizing works on a spur gear mated as a gear to a spur, as frmSizing lists them; the user picks one there.
+        If Not blnActiveIs(objAssemblyDraleLor.colAssyPositions.Cast(Of AssyPosition).Any(Function(ap) TypeOf ap.objComponent Is Spur AndAlso ap.Mate_Type = MateType.Gear AndAlso
+                           TypeOf ap.objParentAssyPosition?.objComponent Is Spur), "a spur gear mated to a spur gear") Then Exit Sub
         frmSizing.mySpurSizingp = New SpurSizing
         frmSizing.mySpurSizingg = New SpurSizing
         frmSizing.Show()

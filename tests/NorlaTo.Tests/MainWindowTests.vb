@@ -203,19 +203,27 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub UnreadableFileGivesAMessageAndKeepsTheDesign()
+    Public Sub UnreadableOrEmptyFileOrTakenNameGivesAMessageAndKeepsTheDesign()
         AddSpurPair()
         Dim strText As String = IO.Path.Combine(TestFiles.Folder, "Text.gtc"), strAsm As String = IO.Path.Combine(TestFiles.Folder, "Text.gtqasm")
+        Dim strAsmGtc As String = IO.Path.Combine(TestFiles.Folder, "Assembly.gtc"), strSpur As String = IO.Path.Combine(TestFiles.Folder, "Second.gtc")
         IO.File.WriteAllText(strText, "not a design")
         IO.File.Copy(strText, strAsm, True)
+        Run(f, "SaveAssembly", strAsmGtc)
+        f.PartTree.SelectedNode = f.PartTree.Nodes(0).Nodes(0).Nodes(0)
+        Run(f, "SaveComponent", strSpur)
         Using answerer As New DialogAnswerer
             f.OpenComponent(strText)
             f.OpenComponent(IO.Path.Combine(TestFiles.Folder, "Missing.gtc"))
             Run(f, "OpenFile", strAsm)
-            Assert.Equal(3, answerer.Texts.Count)
-            Assert.All(answerer.Texts, Sub(t) Assert.Contains(" could not be opened.", t))
+            Run(f, "OpenFile", strAsmGtc)
+            Run(f, "OpenFile", strSpur)
+            Assert.Equal(5, answerer.Texts.Count)
+            Assert.All(answerer.Texts.Take(4), Sub(t) Assert.Contains(" could not be opened.", t))
+            Assert.StartsWith("A component with the proposed name for the new component already exists", answerer.Texts(4))
         End Using
         Assert.Equal({"Spur01", "Spur02"}, colGears.Cast(Of Object).Select(Function(o) CStr(o.strName)))
+        Assert.Equal(2, objAssemblyDraleLor.colAssyPositions.Count)
     End Sub
 
     <Fact>
@@ -246,12 +254,23 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub SizingWithoutASpurPairIsRefused()
+    Public Sub SizingOpensWithEitherGearOfASpurPairActiveAndIsRefusedWithoutOne()
         Using answerer As New DialogAnswerer
             f.mnuToolsSizing.PerformClick()
             Assert.Equal({"Please select a spur gear mated to a spur gear as the active part."}, answerer.Texts)
         End Using
         Assert.Empty(Application.OpenForms.OfType(Of frmSizing))
+        Dim s() As Spur = AddSpurPair()
+        s(0).Number_of_teeth = 22 : s(1).Number_of_teeth = 40
+        Using answerer As New DialogAnswerer
+            For Each strPart In {"Spur01", "Spur02"}
+                f.cboActivePart.SelectedItem = strPart
+                Assert.Equal(strPart, objActiveComponent.strName)
+                f.mnuToolsSizing.PerformClick()
+                Application.OpenForms.OfType(Of frmSizing).Single().Close()
+            Next
+            Assert.Empty(answerer.Texts)
+        End Using
     End Sub
 
     <Fact>
@@ -280,14 +299,23 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
-    Public Sub ZoomToFitShowsTheWholeWormSet()
+    Public Sub ZoomToFitShowsTheWholeWormSetAndRack()
         Add(New frmAddWormGearSet, "btnAccept_Click")
-        Run(f, "mnuViewZoomToFit_Click", f, EventArgs.Empty)
-        Using bmp As New Bitmap(New IO.MemoryStream(Picture()))
-            Dim edge = Enumerable.Range(0, bmp.Width).SelectMany(Function(x) {bmp.GetPixel(x, 0), bmp.GetPixel(x, bmp.Height - 1)}).Concat(
-                Enumerable.Range(0, bmp.Height).SelectMany(Function(y) {bmp.GetPixel(0, y), bmp.GetPixel(bmp.Width - 1, y)}))
-            Assert.All(edge, Sub(c) Assert.Equal(objOptions.Color_Back_Ground.ToArgb, c.ToArgb))
-        End Using
+        For Each blnRack In {False, True}
+            If blnRack Then
+                ' A 12T 10DP rack (3.6 in long) mated to a spur.
+                f.DraleLorNew(False)
+                Dim s() As Spur = AddSpurPair()
+                s(1).External_Internal_Rack = Spur.ExternalInternalRack.Rack
+                s(1).Number_of_teeth = 12 : s(1).Pitch_Diametral = "10"
+            End If
+            Run(f, "mnuViewZoomToFit_Click", f, EventArgs.Empty)
+            Using bmp As New Bitmap(New IO.MemoryStream(Picture()))
+                Dim edge = Enumerable.Range(0, bmp.Width).SelectMany(Function(x) {bmp.GetPixel(x, 0), bmp.GetPixel(x, bmp.Height - 1)}).Concat(
+                    Enumerable.Range(0, bmp.Height).SelectMany(Function(y) {bmp.GetPixel(0, y), bmp.GetPixel(bmp.Width - 1, y)}))
+                Assert.All(edge, Sub(c) Assert.Equal(objOptions.Color_Back_Ground.ToArgb, c.ToArgb))
+            End Using
+        Next
     End Sub
 
     <Fact>
