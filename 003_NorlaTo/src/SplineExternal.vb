@@ -351,7 +351,7 @@ Public Class SplineExternal
             Dim dblValue As Double
             Dim blnIsNotNull As Boolean
             Default1.ExtractDegreeValue(strValue, dblValue, 4, blnIsNotNull)
-            If blnIsNotNull = True Then m_dblPressureAngle = dblValue
+            If blnIsNotNull = True Then m_dblPressureAngle = dblValue : SetAllMatePressureAngles()
         End Set
     End Property
 

@@ -799,6 +799,7 @@ Public Class SplineInternal
             Default1.ExtractDegreeValue(strValue, dblValue, 4, blnIsNotNull)
             If blnIsNotNull = True Then
                 m_dblPressureAngle = dblValue
+                SetAllMatePressureAngles()
             End If
         End Set
     End Property

@@ -190,7 +190,7 @@ Public Class ToolTests
     End Sub
 
     <Fact>
-    Public Sub HelixAndPitchSetOnOnePartReachItsMate()
+    Public Sub HelixPitchAndPressureAngleSetOnOnePartReachItsMate()
         Add("frmAddSpur", "btnAccept_Click")
         Add("frmAddSpur", "btnAccept_Click")
         Dim s() As Spur = {colGears(1), colGears(2)}
@@ -199,7 +199,12 @@ Public Class ToolTests
         Add("frmAddSplineExternal", "btnAddNewBeltPulley_Click")
         Dim shaft As SplineExternal = colGears(3)
         Add("frmAddSplineInternal", "btnAddNewBeltPulley_Click")
-        CType(colGears(4), SplineInternal).Pitch_Diametral = "12"
+        Dim hub As SplineInternal = colGears(4)
+        hub.Pitch_Diametral = "12"
         Assert.Equal(12.0, shaft.dblDiametralPitch)
+        hub.Pressure_Angle = "37.5"
+        Assert.Equal(37.5, shaft.dblPressureAngle)
+        shaft.Pressure_Angle = "45"
+        Assert.Equal(45.0, hub.dblPressureAngle)
     End Sub
 End Class
