@@ -13,8 +13,8 @@ Partial Public Class frmCadEditModels
         ' split evenly about the sketch plane. For example, 1.5 in gives 0.75 * 2.54 * 2 = 3.81
         ' cm.
         Dim dblFaceWidth As Double = objPartCI.dblFaceWidth / 2
-        ' Part dimensions are in inches, and the Inventor API works in centimetres.
-        Dim dblLengthUnits As Double = 2.54
+        ' Part dimensions are in the part's units, and the Inventor API works in centimetres.
+        Dim dblLengthUnits As Double = CadScale(objPartCI, CadUnits.ciIN)
 
         Dim myLine As LineCI = CType(objPartCI.PartCAD(Nothing, False).SketchRevolveBase.SketchCI.Entities(2), LineCI)
 
@@ -164,9 +164,9 @@ Partial Public Class frmCadEditModels
             For intCount = 1 To objCoil.Parameters.Count
             Next intCount
 
-            ' The lead is passed as the coil pitch, and the coil height is twice the plane offset,
-            ' both converted to centimetres.
-            objCoil.SetPitchAndHeightExtent(dblHeight * dblLengthUnits, dblPlaneOffset * dblLengthUnits * 2)
+            ' The lead (in the part's units) is passed as the coil pitch, and the coil height is twice
+            ' the plane offset (held in inches), both converted to centimetres.
+            objCoil.SetPitchAndHeightExtent(dblHeight * CadScale(objPartCI, CadUnits.ciIN), dblPlaneOffset * dblLengthUnits * 2)
 
             ' A reversed helical tooth winds counterclockwise; any other tooth winds clockwise.
             If myPartCI.PartCAD(Nothing, False).HelicalGearTooth.Reversed Then

@@ -8,9 +8,9 @@ Partial Public Class frmCadEditModels
         Dim objLine As LineCI
         Dim objLineSide1 As LineCI
         Dim objLineSide2 As LineCI
-        ' Lengths are scaled by 2.54 before being written to Inventor, whose length parameters are
-        ' held in centimetres. For example, 1.5 becomes 3.81.
-        Dim dblMultiplyBy As Double = 2.54
+        ' Lengths are scaled from the part's units before being written to Inventor, whose length
+        ' parameters are held in centimetres. For example, 1.5 in becomes 3.81.
+        Dim dblMultiplyBy As Double = CadScale(objPartCI, CadUnits.ciIN)
         Dim objSketch As Sketch = Nothing
 
         ' Returning an empty string means there is nothing to report. Callers add only non-empty
@@ -120,7 +120,7 @@ Partial Public Class frmCadEditModels
         Dim objSketchSide2 As Sketch = Nothing
         Dim objDimension As DimensionConstraint = Nothing
         Dim objCircle1 As CircleCI
-        Dim dblMultiplyBy As Double = 2.54
+        Dim dblMultiplyBy As Double = CadScale(objPartCI, CadUnits.ciIN)
         Dim objSketch As Sketch = Nothing
 
         Try
@@ -133,10 +133,10 @@ Partial Public Class frmCadEditModels
 
         For intK As Short = 1 To objSketch.DimensionConstraints.Count
             objDimension = objSketch.DimensionConstraints.Item(intK)
-            ' Each entity is read as a CircleCI. The first circle whose DimensionName(1) matches
+            ' Each entity is read as a CircleCI. The first circle whose DimensionName(0) matches
             ' the dimension sets it to that circle's diameter, for example 2.0 becomes 5.08.
             For Each objCircle1 In objAux.SketchCI.Entities
-                If objDimension.Parameter.Name = objCircle1.DimensionName(1) Then
+                If objDimension.Parameter.Name = objCircle1.DimensionName(0) Then
                     objDimension.Parameter.Value = (objCircle1.Diameter * dblMultiplyBy)
                     Exit For
                 End If

@@ -9,7 +9,7 @@ Partial Public Class frmCadEditModels
     Public Function UpdateKeyway(objCad As Object, objCadPart As Object, objPartCI As Object) As String
 
         'change 06-04-2015
-        Dim sngConversion As Double = 2.54
+        Dim sngConversion As Double = CadScale(objPartCI, CadUnits.ciIN)
         Dim objSketch As Inventor.Sketch = Nothing
 
         Try
@@ -50,11 +50,11 @@ Partial Public Class frmCadEditModels
                 ' written as 0.3175.
                 Case "KeyWidth1"
                     'change 11-18-2016
-                    objConstraint.Parameter.Value = objPartCI.dblKeyWidth(objPartCI.Keyway, objPartCI.dblBore, objPartCI.Inch) / 2 * sngConversion
+                    objConstraint.Parameter.Value = objPartCI.dblKeyWidth(objPartCI.Keyway, objPartCI.dblBore(objPartCI), objPartCI.Inch) / 2 * sngConversion
 
                 Case "KeyWidth2"
                     'change 11-18-2016
-                    objConstraint.Parameter.Value = objPartCI.dblKeyWidth(objPartCI.Keyway, objPartCI.dblBore, objPartCI.Inch) / 2 * sngConversion
+                    objConstraint.Parameter.Value = objPartCI.dblKeyWidth(objPartCI.Keyway, objPartCI.dblBore(objPartCI), objPartCI.Inch) / 2 * sngConversion
 
             End Select
 

@@ -261,12 +261,12 @@ Partial Public Class frmCadEditModels
     End Function
 
     Public Function UpdateSplineInternalBase(ByVal objCad As Object, ByVal objCadPart As Object, ByVal objPartCI As Object, ByVal strSketchName As String) As String
-        ' Inventor parameter values are in centimeters, so 2.54 converts inch values; for example,
-        ' 1.5 becomes 3.81.
-        Dim Multiplier As Double = 2.54
+        ' Inventor parameter values are in centimeters, so CadScale converts the part's values; for
+        ' example, 1.5 in becomes 3.81.
+        Dim Multiplier As Double = CadScale(objPartCI, CadUnits.ciIN)
         ' This line is outside the Try, so an error reading the line entity propagates instead of
         ' returning a message.
-        Dim objLine As LineCI = CType(objPartCI.PartCAD(Nothing, False).SketchRevolveBase.SketchCI.Entities(2), LineCI)
+        Dim objLine As LineCI = CType(objPartCI.PartCAD(Nothing, False).SketchRevolveBase.SketchCI.Entities(1), LineCI)
 
         Dim objSketch As Inventor.Sketch = Nothing
         Dim intCount As Short

@@ -86,7 +86,9 @@ Public Class CadTests
         edit()
         Dim texts As List(Of String) = UpdatePart(obj)
         Dim created As Dictionary(Of String, Double) = Lengths(CreatePart(obj).ComponentDefinition)
-        Assert.Empty(From kv In Lengths(updated) Where Math.Abs(kv.Value - created(kv.Key)) > 0.000001 Select $"{kv.Key}: {kv.Value} updated, {created(kv.Key)} created")
+        ' Create Part dimensions the keyway from the origin to each corner, the update by the key's half width and
+        ' depths, so the keyway is left to the caller.
+        Assert.Empty(From kv In Lengths(updated) Where Not kv.Key.StartsWith("KeywaySketch/") AndAlso Math.Abs(kv.Value - created(kv.Key)) > 0.000001 Select $"{kv.Key}: {kv.Value} updated, {created(kv.Key)} created")
         Return texts
     End Function
 
@@ -245,6 +247,23 @@ Public Class CadTests
         Assert.Equal(1.905, CDbl(def.Features.ExtrudeFeatures.Item("ToothExtrudeCutSpur01").Parameters(1).Value), 6)
         Dim blank As DimensionConstraints = def.Sketches.Item("SketchRevolveSpur01").DimensionConstraints
         Assert.Equal(3.8, CDbl(blank.Cast(Of DimensionConstraint).Single(Function(d) d.Parameter.Name = "OutsideRadius").Parameter.Value), 6)
+        ' A helical spur with a bore and keyway, an external and an internal spline: each updated part is the part Create Part makes.
+        Dim h As New Spur("Helical01") With {.Units = ciUnits.Metric, .Number_of_teeth = 30, .Pitch_Diametral = "2M", .Helix_Angle = "20", .Keyway = HubBore.BoreKeyway.DIN_6885_Keyway}
+        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apHelical01"}, h, True)
+        Dim texts As List(Of String) = AssertUpdateGivesTheCreatedPart(h, Sub() h.Helix_Angle = "25")
+        UpdatePart(h)
+        ' The 13.2 mm bore's 5 mm key: half its width, and the seat's outer face 8.34 mm from the axis, in cm.
+        Dim key As Dictionary(Of String, Double) = CType(cad.ActiveDocument, PartDocument).ComponentDefinition.Sketches.Item("KeywaySketch").DimensionConstraints.Cast(Of DimensionConstraint).ToDictionary(Function(d) d.Parameter.Name, Function(d) CDbl(d.Parameter.Value))
+        Assert.Equal(0.25, key("KeyWidth1"), 6)
+        Assert.Equal(h.dblKeyOutside / 10, key("KeyOutside"), 6)
+        Dim e As New SplineExternal("Shaft01") With {.Standard = SplineInherit.InternationalStandard.DIN_5480}
+        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apShaft01"}, e, True)
+        texts.AddRange(AssertUpdateGivesTheCreatedPart(e, Sub() e.Face_Width = "30"))
+        Dim i As New SplineInternal("Hub01") With {.Standard = SplineInherit.InternationalStandard.DIN_5480}
+        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apHub01"}, i, True)
+        texts.AddRange(AssertUpdateGivesTheCreatedPart(i, Sub() i.Face_Width = "30"))
+        ' A helical gear has no tooth extrusion, a spline no keyway sketch; the update says so.
+        Assert.Equal({"Could not update the tooth extrusion", "Could not locate KeywaySketch sketch.  The CAD part will not be updated.", "Could not locate KeywaySketch sketch.  The CAD part will not be updated."}, texts.Select(Function(t) t.Trim()))
     End Sub
 
     <Fact>
