@@ -109,17 +109,26 @@ Partial Module CadRoutines
     End Sub
 
     ''' <summary>
-    ''' A dimension along the entity's own angle: the angle to a partner line, otherwise the aligned
-    ''' distance from the partner (or the origin) to the entity.
+    ''' A dimension at the entity line's own angle: the angle to a partner line that is not parallel to it, otherwise the
+    ''' offset, measured square to the line, from the parallel partner line or the partner point (or the origin). Any
+    ''' other entity takes the aligned distance from the partner.
     ''' </summary>
     Private Sub ciAddDimensionAtAngle(ByVal objPart As Object, ByVal objSketch As Object, ByVal objEntity As Object, ByVal objPartner As Object, ByVal blnPartnerIsEntity As Boolean, ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal strName As String)
         If objEntity Is Nothing Or objPartner Is Nothing Then Exit Sub
-        If TypeOf objEntity Is SketchLine And TypeOf objPartner Is SketchLine Then
+        If TypeOf objEntity Is SketchLine And TypeOf objPartner Is SketchLine AndAlso Not ciParallel(objEntity, objPartner) Then
             ciNameDimension(objSketch.DimensionConstraints.AddTwoLineAngle(objEntity, objPartner, ciTextPoint(X, Y)), strName)
+        ElseIf TypeOf objEntity Is SketchLine Then
+            ciNameDimension(objSketch.DimensionConstraints.AddOffset(objEntity, If(TypeOf objPartner Is SketchLine, objPartner, ciDimensionPoint(objSketch, objPartner)), ciTextPoint(X, Y), False), strName)
         Else
             ciNameDimension(objSketch.DimensionConstraints.AddTwoPointDistance(ciDimensionPoint(objSketch, objPartner), ciDimensionPoint(objSketch, objEntity), DimensionOrientationEnum.kAlignedDim, ciTextPoint(X, Y)), strName)
         End If
     End Sub
+
+    Private Function ciParallel(ByVal objLine1 As Object, ByVal objLine2 As Object) As Boolean
+        Dim s1 As Point2d = objLine1.StartSketchPoint.Geometry, e1 As Point2d = objLine1.EndSketchPoint.Geometry
+        Dim s2 As Point2d = objLine2.StartSketchPoint.Geometry, e2 As Point2d = objLine2.EndSketchPoint.Geometry
+        Return Math.Abs((e1.X - s1.X) * (e2.Y - s2.Y) - (e1.Y - s1.Y) * (e2.X - s2.X)) < 0.000001 * objLine1.Length * objLine2.Length
+    End Function
 
     Private Sub ciAddDimensionTwoLineAngle(ByVal objPart As Object, ByVal objSketch As Object, ByVal objEntity As Object, ByVal objPartner As Object, ByVal X As Double, ByVal Y As Double, ByVal Z As Double, ByVal strName As String)
         If objEntity Is Nothing Or objPartner Is Nothing Then Exit Sub

@@ -600,6 +600,12 @@ Namespace Inventor
             End Select
             Return Added(v, Driven, a, b)
         End Function
+        ''' <summary>The distance from a point, or from a parallel line, to the line, measured square to the line.</summary>
+        Public Function AddOffset(Line As SketchLine, Entity As Object, TextPoint As Point2d, LinearDiameter As Boolean, Optional Driven As Boolean = False) As DimensionConstraint
+            Dim p As SketchPoint = If(TypeOf Entity Is SketchLine, CType(Entity, SketchLine).StartSketchPoint, Pt(Entity))
+            Dim s As SketchPoint = Line.StartSketchPoint, e As SketchPoint = Line.EndSketchPoint
+            Return Added(Math.Abs((e.X - s.X) * (p.Y - s.Y) - (e.Y - s.Y) * (p.X - s.X)) / Line.Length, Driven, Line, Entity)
+        End Function
         Public Function AddDiameter(Curve As Object, TextPoint As Point2d, Optional Driven As Boolean = False) As DimensionConstraint
             If Not (TypeOf Curve Is SketchCircle OrElse TypeOf Curve Is SketchArc) Then Throw New ArgumentException("A circle or an arc is needed.")
             Return Added(2 * Curve.Radius, Driven, Curve)

@@ -86,9 +86,7 @@ Public Class CadTests
         edit()
         Dim texts As List(Of String) = UpdatePart(obj)
         Dim created As Dictionary(Of String, Double) = Lengths(CreatePart(obj).ComponentDefinition)
-        ' Create Part dimensions the keyway from the origin to each corner, the update by the key's half width and
-        ' depths, so the keyway is left to the caller.
-        Assert.Empty(From kv In Lengths(updated) Where Not kv.Key.StartsWith("KeywaySketch/") AndAlso Math.Abs(kv.Value - created(kv.Key)) > 0.000001 Select $"{kv.Key}: {kv.Value} updated, {created(kv.Key)} created")
+        Assert.Empty(From kv In Lengths(updated) Where Math.Abs(kv.Value - created(kv.Key)) > 0.000001 Select $"{kv.Key}: {kv.Value} updated, {created(kv.Key)} created")
         Return texts
     End Function
 
