@@ -526,7 +526,7 @@ Partial Public Class frmCadEditModels
         ' For example, 0.3 in gives 1.524 cm.
         Dim dblFaceWidth As Double = objPartCI.dblSprocketThickness
         Dim strExtrude As String = objPartCI.PartCAD(myAP, False).SketchExtrudeTooth.Name
-        Dim dblLengthUnits As Double = 2.54
+        Dim dblLengthUnits As Double = CadScale(objPartCI, CadUnits.ciIN)
 
         Dim myLine As LineCI = CType(objPartCI.PartCAD(Nothing, False).SketchRevolveBase.SketchCI.Entities(2), LineCI)
 

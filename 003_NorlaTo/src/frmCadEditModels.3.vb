@@ -11,9 +11,9 @@ Partial Public Class frmCadEditModels
         Dim lngError As Short
         Dim blnFailed As Boolean = False
         Dim uGear As Bevel = CType(objPartCI, Bevel)
-        ' Design values are in inches and are multiplied by 2.54 to give the centimeters that
-        ' Inventor parameters take; angles are converted to radians instead.
-        Dim lngConversion As Double = 2.54
+        ' Design values are in the part's units (inches or millimetres) and are scaled to the
+        ' centimeters that Inventor parameters take; angles are converted to radians instead.
+        Dim lngConversion As Double = CadScale(objPartCI, CadUnits.ciIN)
         Dim objSketch As Inventor.Sketch = Nothing
         Dim sngLines As Short
         Dim sngCurves As Short
@@ -182,9 +182,9 @@ Partial Public Class frmCadEditModels
         Dim strName As String = objPartCI.PartCAD(myAP, False).SketchExtrudeTooth.Name
         ' The tooth width is halved here and doubled again below, so the extrusion distance is the
         ' full width. For example, 0.5 in gives 0.25 * 2.54 * 2 = 1.27 cm, spread symmetrically
-        ' about the sketch plane.
+        ' about the sketch plane; 12.7 mm gives 6.35 * 0.1 * 2 = 1.27 cm.
         Dim dblToothWidth As Double = objPartCI.dblToothWidth / 2
-        Dim lngConversion As Double = 2.54
+        Dim lngConversion As Double = CadScale(objPartCI, CadUnits.ciIN)
         Dim objLine As LineCI = CType(objPartCI.PartCAD(Nothing, False).SketchRevolveBase.SketchCI.Entities(2), LineCI)
         Dim objExtrusion As Inventor.ExtrudeFeature = Nothing
         Dim objDrawing As Inventor.PartDocument = CType(objCadPart, Inventor.PartDocument)
@@ -207,7 +207,7 @@ Partial Public Class frmCadEditModels
             Try
                 objExtrusion.SetDistanceExtent(dblToothWidth * lngConversion * 2, Inventor.PartFeatureExtentDirectionEnum.kSymmetricExtentDirection)
             Catch e As Exception
-                ' The message shows the width in inches with four decimals, for example 0.5000.
+                ' The message shows the width in the part's units with four decimals, for example 0.5000.
                 UpdateGearBeltToothExtrusion = "Could not change the tooth extrusion distance to " & Format(dblToothWidth * 2, "0.0000")
                 Exit Function
             End Try
@@ -220,7 +220,7 @@ Partial Public Class frmCadEditModels
     Public Function UpdateGearBeltToothSketch(ByVal objCad As Object, ByVal objCadPart As Object, ByVal objPartCI As GearBelt, ByVal myAP As AssyPosition) As String
         Dim typBeltBase As PartFeaturesALL = objPartCI.PartCAD(myAP, False)
         Dim strName As String = typBeltBase.SketchExtrudeTooth.SketchCI.SketchName
-        Dim lngConversion As Double = 2.54
+        Dim lngConversion As Double = CadScale(objPartCI, CadUnits.ciIN)
         Dim objSketch As Inventor.Sketch = Nothing
         Dim blnFailed As Boolean = False
 

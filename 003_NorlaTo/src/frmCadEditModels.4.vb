@@ -39,9 +39,10 @@ Partial Public Class frmCadEditModels
                 intSketchItems = 16
                 intNumFlanges = 0
         End Select
-        ' Inventor stores lengths internally in centimetres, and the computed geometry is read as
-        ' inches, so every length is multiplied by 2.54. For example, 1.5 in becomes 3.81 cm.
-        Dim dblFactor As Double = 2.54
+        ' Inventor stores lengths internally in centimetres, and the computed geometry is in the
+        ' part's units, so every length is multiplied by 2.54 for inches or 0.1 for millimetres.
+        ' For example, 1.5 in becomes 3.81 cm.
+        Dim dblFactor As Double = CadScale(objPartCI, CadUnits.ciIN)
         Dim intMatePartLines As Int16 = 0, oSketch As Sketch, blnError As Boolean = False
 
         ' Item throws when no sketch has this name. The user is told, and the part is left

@@ -88,9 +88,9 @@ Partial Public Class frmCadEditModels
 
         If TypeOf objPartCI IsNot Sprocket Then Return ""
 
-        ' Converts inch geometry to centimetres, the unit Inventor parameters take through the
-        ' API. For example, 1.5 in becomes 3.81.
-        Dim sngMult As Single = 2.54
+        ' Converts the part's inch or millimetre geometry to centimetres, the unit Inventor
+        ' parameters take through the API. For example, 1.5 in becomes 3.81.
+        Dim sngMult As Single = CadScale(objPartCI, CadUnits.ciIN)
         Dim objSprocketCI As Sprocket
         objSprocketCI = objPartCI
 
@@ -384,7 +384,7 @@ Partial Public Class frmCadEditModels
     ''' </summary>
     Public Function UpdateSprocketToothSketch(ByVal objCad As Object, ByVal objCadPart As Object, ByVal objPartCI As Sprocket, ByVal myAP As AssyPosition, ByVal strSketchName As String) As String
 
-        Dim sngMult As Single = 2.54
+        Dim sngMult As Single = CadScale(objPartCI, CadUnits.ciIN)
         Dim objSprocketCI As Sprocket
         objSprocketCI = objPartCI
         ' Geometry is computed before the sketch lookup, so it is built even when the sketch is

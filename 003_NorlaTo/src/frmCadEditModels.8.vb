@@ -17,8 +17,8 @@ Partial Public Class frmCadEditModels
     ''' </summary>
     Public Function UpdateBeltPulleyBase(objCad As Object, objCadPart As Object, objPartCI As Object, myAP As AssyPosition, strSketchName As String) As String
         If TypeOf objPartCI IsNot BeltPulley Then Return ""
-        ' Lengths are inches in the design and centimetres in Inventor.
-        Dim dblFactor As Double = 2.54
+        ' Lengths are in the part's units (inches or millimetres) in the design and centimetres in Inventor.
+        Dim dblFactor As Double = CadScale(objPartCI, CadUnits.ciIN)
         Dim oSketch As Sketch = Nothing
         Try
             oSketch = objCadPart.ComponentDefinition.Sketches.Item(strSketchName)

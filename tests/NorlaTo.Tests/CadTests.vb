@@ -77,6 +77,12 @@ Public Class CadTests
         Return d
     End Function
 
+    ''' <summary>A sketch's lines as their rounded end points (cm).</summary>
+    Private Shared Function Ends(sk As PlanarSketch) As HashSet(Of String)
+        Return New HashSet(Of String)(From l In sk.SketchLines.Cast(Of SketchLine) Let a = l.StartSketchPoint.Geometry, e = l.EndSketchPoint.Geometry
+                                      Select $"{a.X:F5} {a.Y:F5} {e.X:F5} {e.Y:F5}")
+    End Function
+
     ''' <summary>
     ''' Builds the component's part, edits the component and updates the part through Edit CAD Models; the updated part's
     ''' lengths must be those of the part Create Part makes from the edited values. Returns the update's messages.
@@ -245,6 +251,31 @@ Public Class CadTests
         Assert.Equal(1.905, CDbl(def.Features.ExtrudeFeatures.Item("ToothExtrudeCutSpur01").Parameters(1).Value), 6)
         Dim blank As DimensionConstraints = def.Sketches.Item("SketchRevolveSpur01").DimensionConstraints
         Assert.Equal(3.8, CDbl(blank.Cast(Of DimensionConstraint).Single(Function(d) d.Parameter.Name = "OutsideRadius").Parameter.Value), 6)
+        ' A metric sprocket and timing pulley, updated to more teeth, are the parts Create Part makes; the sprocket's
+        ' thickness is set when the main window draws it after the edit.
+        Dim k As New Sprocket("Sprocket01") With {.Chain_Number = Sprocket.ChainNumber.ANSI_40__ISO_08A_Chain, .Number_of_Teeth = 20, .Units = ciUnits.Metric}
+        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apSprocket01"}, k, True)
+        AssertUpdateGivesTheCreatedPart(k, Sub()
+                                               k.Number_of_Teeth = 24
+                                               Run(f, "DrawAssembly", Drawing.Graphics.FromImage(New Drawing.Bitmap(10, 10)))
+                                           End Sub)
+        Dim gb As New GearBelt("Timing01") With {.Units = ciUnits.Metric}
+        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apTiming01"}, gb, True)
+        AssertUpdateGivesTheCreatedPart(gb, Sub() gb.Number_of_Teeth = 30)
+        ' A metric V-belt pulley and bevel redraw their profile (the bevel into a new, last sketch): each of its lines
+        ' is one Create Part draws.
+        Dim p As New BeltPulley("Pulley01") With {.Units = ciUnits.Metric}
+        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apPulley01"}, p, True)
+        def = CreatePart(p).ComponentDefinition
+        p.Pulley_OD = "150"
+        UpdatePart(p)
+        Assert.Subset(Ends(CreatePart(p).ComponentDefinition.Sketches.Item("SketchRevolvePulley01")), Ends(def.Sketches.Item("SketchRevolvePulley01")))
+        Dim b As New Bevel("Bevel01") With {.Units = ciUnits.Metric}
+        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apBevel01"}, b, True)
+        def = CreatePart(b).ComponentDefinition
+        b.Number_of_teeth = 30
+        UpdatePart(b)
+        Assert.Subset(Ends(CreatePart(b).ComponentDefinition.Sketches.Item("SketchRevolveBevel01")), Ends(def.Sketches(def.Sketches.Count)))
     End Sub
 
     <Fact>
