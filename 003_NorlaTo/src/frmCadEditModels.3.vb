@@ -238,7 +238,7 @@ Partial Public Class frmCadEditModels
             ' having its dimensions edited, and it is drawn with no axis.
             DeleteSketchEntities(objCadPart, objSketch, True)
             Dim objNewEntity1 As Object
-            objNewEntity1 = CadRoutines.DrawSketch(objCadPart, typBeltBase.SketchExtrudeTooth.SketchCI.Entities, PartFeaturesALL.PlanesCI.kYZPlane, objSketch, Nothing, strName, Nothing, lngConversion, 0, False)
+            objNewEntity1 = CadRoutines.DrawSketch(objCadPart, typBeltBase.SketchExtrudeTooth.SketchCI.Entities, PartFeaturesALL.PlanesCI.ActiveSketch, objSketch, Nothing, strName, Nothing, lngConversion, 0, False)
             objSketch = Nothing
             UpdateGearBeltToothSketch = ""
         End If

@@ -306,9 +306,9 @@ Partial Public Class frmCadEditModels
             Dim thisPFA As PartFeaturesALL = myGearBelt(myAP, False)
 
 
-            ' The profile is drawn on the revolve-base side plane and scaled by the same factor,
-            ' so redrawn and updated sketches use the same units.
-            CadRoutines.DrawSketch(objCadPart, thisPFA.SketchRevolveBase.SketchCI.Entities, PartFeaturesALL.PlanesCI.RevolveBase_SidePlane,
+            ' The profile is drawn into the emptied sketch and scaled by the same factor, so
+            ' redrawn and updated sketches use the same units.
+            CadRoutines.DrawSketch(objCadPart, thisPFA.SketchRevolveBase.SketchCI.Entities, PartFeaturesALL.PlanesCI.ActiveSketch,
                                                            oSketch, Nothing,
                                                            strSketchName, thisPFA.SketchRevolveBase.Axis, dblFactor, 0.0F, False)
         End If
