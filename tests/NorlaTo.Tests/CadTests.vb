@@ -58,19 +58,19 @@ Public Class CadTests
         End Using
     End Function
 
-    ''' <summary>The part's sketch dimensions and feature parameters, keyed by sketch or feature name and their order.</summary>
+    ''' <summary>The part's sketch dimensions and feature parameters, keyed by sketch or feature name and their order in it.</summary>
     Private Shared Function Lengths(def As PartComponentDefinition) As Dictionary(Of String, Double)
         Dim d As New Dictionary(Of String, Double)
         For Each sk As PlanarSketch In def.Sketches
-            For Each c As DimensionConstraint In sk.DimensionConstraints
-                d(sk.Name & "/" & d.Count) = CDbl(c.Parameter.Value)
+            For i As Integer = 1 To sk.DimensionConstraints.Count
+                d(sk.Name & "/" & i) = CDbl(sk.DimensionConstraints(i).Parameter.Value)
             Next
         Next
         Dim fs As PartFeatures = def.Features
         For Each features As IEnumerable In New IEnumerable() {fs.ExtrudeFeatures, fs.RevolveFeatures, fs.CoilFeatures, fs.CircularPatternFeatures, fs.RectangularPatternFeatures}
             For Each feature As PartFeature In features
-                For Each p As Parameter In feature.Parameters
-                    d(feature.Name & "/" & d.Count) = CDbl(p.Value)
+                For i As Integer = 1 To feature.Parameters.Count
+                    d(feature.Name & "/" & i) = CDbl(feature.Parameters(i).Value)
                 Next
             Next
         Next
