@@ -138,6 +138,16 @@ Partial Public Class Sprocket
     Private Sub SetAllMateChainNumbers(objMe As Object)
         Dim colSrpkts As New Microsoft.VisualBasic.Collection
         If AddingNewComponent = False Then
+            For Each myAP As AssyPosition In objAssemblyDraleLor.colAssyPositions
+                If myAP.intMateType = MateType.Belt_or_Chain Then
+                    If myAP.objComponent Is objMe And TypeOf myAP.objComponentParent Is Sprocket Then colSrpkts.Add(myAP.objComponentParent)
+                    If myAP.objComponentParent Is objMe And TypeOf myAP.objComponent Is Sprocket Then colSrpkts.Add(myAP.objComponent)
+                End If
+            Next
+            For Each mate As Sprocket In colSrpkts
+                mate.m_intChainNumber = objMe.Chain_Number
+                mate.IsDirty = True
+            Next
         End If
     End Sub
 

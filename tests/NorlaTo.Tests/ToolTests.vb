@@ -206,5 +206,12 @@ Public Class ToolTests
         Assert.Equal(37.5, shaft.dblPressureAngle)
         shaft.Pressure_Angle = "45"
         Assert.Equal(45.0, hub.dblPressureAngle)
+        Add("frmAddSprocket", "btnAdccept_Click")
+        Add("frmAddSprocket", "btnAdccept_Click") ' chain-mated to the first
+        Dim k() As Sprocket = {colGears(5), colGears(6)}
+        k(1).Chain_Number = Sprocket.ChainNumber.ANSI_60__ISO_12A_Chain
+        Assert.Equal({"ANSI_60__ISO_12A_Chain", "4.7943", "5.2700"}, {k(0).Chain_Number.ToString, k(0).dblPitchDiameter.ToString("0.0000"), k(1).dblPitchDiameter.ToString("0.0000")})
+        k(0).Chain_Number = Sprocket.ChainNumber.ANSI_25__ISO_04C_Chain
+        Assert.Equal({"ANSI_25__ISO_04C_Chain", "1.5981", "1.7567"}, {k(1).Chain_Number.ToString, k(0).dblPitchDiameter.ToString("0.0000"), k(1).dblPitchDiameter.ToString("0.0000")})
     End Sub
 End Class
