@@ -338,9 +338,9 @@ Public Class frmDraleLor
                 dblDia = obj.dblPitchDiameter / obj.Inch
             Catch
             End Try
-            ' The worm wheel is drawn a centre distance from the position, the screw and nut reach half their length along it, a rack its length.
+            ' The worm wheel is drawn a centre distance from the position, the screw and nut reach half their length along it, a rack its length, which also sizes its margin (it has no pitch diameter).
             If TypeOf obj Is WormGearSet Then dblOffset = obj.dblCenterDistance / obj.Inch
-            If TypeOf obj Is Spur AndAlso obj.External_Internal_Rack = Spur.ExternalInternalRack.Rack Then dblOffset = obj.dblCirclePitch * (obj.intNumberOfTeeth - 0.5) / obj.Inch
+            If TypeOf obj Is Spur AndAlso obj.External_Internal_Rack = Spur.ExternalInternalRack.Rack Then dblOffset = obj.dblCirclePitch * (obj.intNumberOfTeeth - 0.5) / obj.Inch : dblDia = dblOffset
             If TypeOf obj Is ACMEScrewThreadSet Then dblOffset = Math.Max(obj.dblScrewLength, obj.dblNutLength) / 2 / obj.Inch
             dblExtent = Math.Max(dblExtent, Math.Max(Math.Abs(ap.dblX), Math.Abs(ap.dblY)) / obj.Inch + dblOffset + dblDia * 0.75)
         Next
@@ -456,10 +456,10 @@ Public Class frmDraleLor
 
     ''' <summary>
     ''' Opens a .gtc (one component, as frmAddExisting reads it) as a new position. A file that
-    ''' cannot be read gives a message and leaves the design as it is.
+    ''' cannot be read or holds no component gives a message and leaves the design as it is.
     ''' </summary>
     Public Sub OpenComponent(ByVal strFile As String)
-        Dim obj As Object
+        Dim obj As Mating
         Try
             Default1.ConvertFile(strFile)
             Using fs As New IO.FileStream(strFile, IO.FileMode.Open)

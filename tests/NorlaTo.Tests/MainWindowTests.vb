@@ -207,8 +207,10 @@ Public Class MainWindowTests
         AddSpurPair()
         Dim strText As String = IO.Path.Combine(TestFiles.Folder, "Text.gtc"), strAsm As String = IO.Path.Combine(TestFiles.Folder, "Text.gtqasm")
         Dim strAsmGtc As String = IO.Path.Combine(TestFiles.Folder, "Assembly.gtc"), strSpur As String = IO.Path.Combine(TestFiles.Folder, "Second.gtc")
+        Dim strYgiGtc As String = IO.Path.Combine(TestFiles.Folder, "YourGear.gtc")
         IO.File.WriteAllText(strText, "not a design")
         IO.File.Copy(strText, strAsm, True)
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Documents", "YGI", "DiameterSample01.ygi"), strYgiGtc, True)
         Run(f, "SaveAssembly", strAsmGtc)
         f.PartTree.SelectedNode = f.PartTree.Nodes(0).Nodes(0).Nodes(0)
         Run(f, "SaveComponent", strSpur)
@@ -217,10 +219,11 @@ Public Class MainWindowTests
             f.OpenComponent(IO.Path.Combine(TestFiles.Folder, "Missing.gtc"))
             Run(f, "OpenFile", strAsm)
             Run(f, "OpenFile", strAsmGtc)
+            Run(f, "OpenFile", strYgiGtc)
             Run(f, "OpenFile", strSpur)
-            Assert.Equal(5, answerer.Texts.Count)
-            Assert.All(answerer.Texts.Take(4), Sub(t) Assert.Contains(" could not be opened.", t))
-            Assert.StartsWith("A component with the proposed name for the new component already exists", answerer.Texts(4))
+            Assert.Equal(6, answerer.Texts.Count)
+            Assert.All(answerer.Texts.Take(5), Sub(t) Assert.Contains(" could not be opened.", t))
+            Assert.StartsWith("A component with the proposed name for the new component already exists", answerer.Texts(5))
         End Using
         Assert.Equal({"Spur01", "Spur02"}, colGears.Cast(Of Object).Select(Function(o) CStr(o.strName)))
         Assert.Equal(2, objAssemblyDraleLor.colAssyPositions.Count)
@@ -301,18 +304,21 @@ Public Class MainWindowTests
     <Fact>
     Public Sub ZoomToFitShowsTheWholeWormSetAndRack()
         Add(New frmAddWormGearSet, "btnAccept_Click")
-        For Each blnRack In {False, True}
-            If blnRack Then
-                ' A 12T 10DP rack (3.6 in long) mated to a spur.
+        For Each intCase In {0, 1, 2}
+            If intCase > 0 Then
+                ' A 12T 10DP rack (3.6 in long) mated to a spur, then on its own as Insert > Spur adds it, seen from the front.
                 f.DraleLorNew(False)
-                Dim s() As Spur = AddSpurPair()
-                s(1).External_Internal_Rack = Spur.ExternalInternalRack.Rack
-                s(1).Number_of_teeth = 12 : s(1).Pitch_Diametral = "10"
+                If intCase = 1 Then AddSpurPair() Else Add(New frmAddSpur, "btnAccept_Click")
+                Dim s As Spur = colGears(colGears.Count)
+                s.External_Internal_Rack = Spur.ExternalInternalRack.Rack
+                s.Number_of_teeth = 12 : s.Pitch_Diametral = "10"
             End If
+            If intCase = 2 Then Run(f, "mnuViewFront_Click", f, EventArgs.Empty)
             Run(f, "mnuViewZoomToFit_Click", f, EventArgs.Empty)
             Using bmp As New Bitmap(New IO.MemoryStream(Picture()))
-                Dim edge = Enumerable.Range(0, bmp.Width).SelectMany(Function(x) {bmp.GetPixel(x, 0), bmp.GetPixel(x, bmp.Height - 1)}).Concat(
-                    Enumerable.Range(0, bmp.Height).SelectMany(Function(y) {bmp.GetPixel(0, y), bmp.GetPixel(bmp.Width - 1, y)}))
+                ' A margin of 4 pixels on every side stays background.
+                Dim edge = Enumerable.Range(0, 4).SelectMany(Function(i) Enumerable.Range(0, bmp.Width).SelectMany(Function(x) {bmp.GetPixel(x, i), bmp.GetPixel(x, bmp.Height - 1 - i)}).Concat(
+                    Enumerable.Range(0, bmp.Height).SelectMany(Function(y) {bmp.GetPixel(i, y), bmp.GetPixel(bmp.Width - 1 - i, y)})))
                 Assert.All(edge, Sub(c) Assert.Equal(objOptions.Color_Back_Ground.ToArgb, c.ToArgb))
             End Using
         Next
