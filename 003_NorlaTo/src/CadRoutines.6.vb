@@ -199,7 +199,12 @@ Partial Module CadRoutines
                 Else
                     oSketchPtA = objArc.EndSketchPoint
                 End If
+                ' B is the end that matches the third point's X, as for the later arcs.
                 oSketchPtB = objArc.StartSketchPoint
+                If Math.Round(oSketchPtB.Geometry.X, 5) = Math.Round(myJ3 * mUnits, 5) Then
+                Else
+                    oSketchPtB = objArc.EndSketchPoint
+                End If
             Else
                 myPt2 = objCAD.TransientGeometry.CreatePoint2d(myJ2 * mUnits, myI2 * mUnits)
                 myPt3 = objCAD.TransientGeometry.CreatePoint2d(myJ3 * mUnits, myI3 * mUnits)

@@ -28,9 +28,9 @@ Partial Public Class frmCadEditModels
 
         DeleteSketchEntities(objCadPart, oSketch, True)
         Dim thisPFA As PartFeaturesALL = objPartCI.PartCAD(myAP, False)
-        ' The kept axis line serves as the axis, so no new one is drawn.
+        ' The revolve axis is drawn, as in the timing pulley update, so dimensions measured to it (VeeOutsideDiameter) are placed.
         CadRoutines.DrawSketch(objCadPart, thisPFA.SketchRevolveBase.SketchCI.Entities, PartFeaturesALL.PlanesCI.ActiveSketch,
-                               oSketch, Nothing, strSketchName, Nothing, dblFactor, 0.0F, False)
+                               oSketch, Nothing, strSketchName, thisPFA.SketchRevolveBase.Axis, dblFactor, 0.0F, False)
         Return ""
     End Function
 End Class

@@ -218,6 +218,13 @@ Public Class CadTests
             Run(frm, "OK_Button_Click", frm, EventArgs.Empty)
             frm.cboLineType.SelectedIndex = 2
             Run(frm, "OK_Button_Click", frm, EventArgs.Empty)
+            ' Series of Arcs in mm: five rows turning left, then the same rows mirrored, turning right.
+            frm.cboUnits.SelectedIndex = 1
+            frm.cboLineType.SelectedIndex = 1
+            For Each strRows As String In {"10 2|20 5|30 9|40 10|50 9.5", "10 -2|20 -5|30 -9|40 -10|50 -9.5"}
+                frm.txtUserPoints.Text = strRows.Replace("|", vbCrLf)
+                Run(frm, "OK_Button_Click", frm, EventArgs.Empty)
+            Next
             Assert.Empty(answerer.Texts)
         End Using
         Dim spline As Inventor.SketchSpline = sk.SketchSplines(1)
@@ -230,6 +237,14 @@ Public Class CadTests
         Next
         Assert.Equal({0.5 * 2.54, 0}, {sk.SketchLines(1).StartSketchPoint.Geometry.X, sk.SketchLines(1).StartSketchPoint.Geometry.Y})
         Assert.Equal({2.5 * 2.54, 1 * 2.54}, {sk.SketchLines(4).EndSketchPoint.Geometry.X, sk.SketchLines(4).EndSketchPoint.Geometry.Y})
+        ' Each Series of Arcs is two arcs through the rows and one closing them; the second arc starts on the first
+        ' one's end, at row 3 (cm).
+        Assert.Equal(6, sk.SketchArcs.Count)
+        For Each i As Integer In {1, 4}
+            Dim a1 As SketchArc = sk.SketchArcs(i), a2 As SketchArc = sk.SketchArcs(i + 1)
+            Dim joint As SketchPoint = {a1.StartSketchPoint, a1.EndSketchPoint}.Intersect({a2.StartSketchPoint, a2.EndSketchPoint}).Single()
+            Assert.Equal({3, If(i = 1, 0.9, -0.9)}, {Math.Round(joint.Geometry.X, 6), Math.Round(joint.Geometry.Y, 6)})
+        Next
     End Sub
 
     <Fact>
@@ -288,14 +303,20 @@ Public Class CadTests
         Dim gb As New GearBelt("Timing01") With {.Units = ciUnits.Metric}
         f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apTiming01"}, gb, True)
         AssertUpdateGivesTheCreatedPart(gb, Sub() gb.Number_of_Teeth = 30)
-        ' A metric V-belt pulley and bevel redraw their profile (the bevel into a new, last sketch): each of its lines
-        ' is one Create Part draws.
-        Dim p As New BeltPulley("Pulley01") With {.Units = ciUnits.Metric}
-        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apPulley01"}, p, True)
-        def = CreatePart(p).ComponentDefinition
-        p.Pulley_OD = "150"
-        UpdatePart(p)
-        Assert.Subset(Ends(CreatePart(p).ComponentDefinition.Sketches.Item("SketchRevolvePulley01")), Ends(def.Sketches.Item("SketchRevolvePulley01")))
+        ' A V-belt pulley (metric, then inch) and a metric bevel redraw their profile (the bevel into a new, last sketch):
+        ' each of its lines is one Create Part draws; the pulley's dimensions, by name, are Create Part's, the outside
+        ' diameter measured to the revolve axis included.
+        For Each strOD As String In {"150", "6"}
+            Dim p As New BeltPulley("Pulley" & strOD) With {.Units = If(strOD = "150", ciUnits.Metric, ciUnits.Inches)}
+            f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apPulley" & strOD}, p, True)
+            def = CreatePart(p).ComponentDefinition
+            p.Pulley_OD = strOD
+            UpdatePart(p)
+            Dim created As PlanarSketch = CreatePart(p).ComponentDefinition.Sketches.Item("SketchRevolvePulley" & strOD), sk As PlanarSketch = def.Sketches.Item("SketchRevolvePulley" & strOD)
+            Assert.Subset(Ends(created), Ends(sk))
+            Dim named As Func(Of PlanarSketch, Object) = Function(x) x.DimensionConstraints.Cast(Of DimensionConstraint).ToDictionary(Function(d) d.Parameter.Name, Function(d) Math.Round(CDbl(d.Parameter.Value), 6))
+            Assert.Equal(named(created), named(sk))
+        Next
         Dim b As New Bevel("Bevel01") With {.Units = ciUnits.Metric}
         f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apBevel01"}, b, True)
         def = CreatePart(b).ComponentDefinition
