@@ -568,7 +568,7 @@ Partial Public Class AssyPosition
                 ' Both modification coefficients are measured against the larger gear's nominal
                 ' addendum.
                 objBLarge.dblAddModCoef = objBLarge.dblAddendum / dblOriginalAddendum - 1
-                objBSmall.dblAddModCoef = objBSmall.dblAddendum / dblOriginalAddendum - 1
+                objBSmall.dblAddModCoef = objBSmall.dblAddendum / objBSmall.Inch * objBLarge.Inch / dblOriginalAddendum - 1
             Else
 
                 Dim dblAd1 As Double
@@ -595,7 +595,7 @@ Partial Public Class AssyPosition
 
 
                 objBLarge.dblAddModCoef = objBLarge.dblAddendum / dblOriginalAddendum - 1
-                objBSmall.dblAddModCoef = objBSmall.dblAddendum / dblOriginalAddendum - 1
+                objBSmall.dblAddModCoef = objBSmall.dblAddendum / objBSmall.Inch * objBLarge.Inch / dblOriginalAddendum - 1
 
             End If
 

@@ -2501,10 +2501,10 @@ Imports NorlaTo.PartFeaturesALL
         Dim sngPinionThickness As Single
         If objP.dblPressureAngle < 15 Then
             sngGearThickness = (0.238 * (objP.intNumberOfTeeth / objG.intNumberOfTeeth) ^ 2 + 1.333 - objP.dblKFactor) / objP.dblDiametralPitch * objG.Inch
-            sngPinionThickness = objP.dblCirclePitch - sngGearThickness
+            sngPinionThickness = objP.dblCirclePitch - sngGearThickness / objG.Inch * objP.Inch
         Else
             sngGearThickness = (0.335 * (objP.intNumberOfTeeth / objG.intNumberOfTeeth) ^ 2 + 1.236 - objP.dblKFactor) / objP.dblDiametralPitch * objG.Inch
-            sngPinionThickness = objP.dblCirclePitch - sngGearThickness
+            sngPinionThickness = objP.dblCirclePitch - sngGearThickness / objG.Inch * objP.Inch
         End If
         objG.dblToothThickness = sngGearThickness - objG.dblBacklash
         objP.dblToothThickness = sngPinionThickness - objP.dblBacklash

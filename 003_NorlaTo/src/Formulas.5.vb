@@ -154,7 +154,7 @@ Here:
 
         ' A runtime error here jumps to L2, which leaves without filling Involute.
         On Error GoTo L2
-        dblAng = Atan(Sqrt(Pow(dblOD + ODadder * B.Inch, 2.0#) - Pow(B.dblFormativeBaseDiameter, 2.0#)) / (B.dblFormativeBaseDiameter)) / 0.01745329251994444
+        dblAng = Atan(Sqrt(Pow(dblOD + ODadder, 2.0#) - Pow(B.dblFormativeBaseDiameter, 2.0#)) / (B.dblFormativeBaseDiameter)) / 0.01745329251994444
         On Error GoTo 0
         dblL = (Sin(dblAng * 0.01745329251994444)) * dblOD / 2.0#
 

@@ -302,6 +302,14 @@ Public Class CadTests
         b.Number_of_teeth = 30
         UpdatePart(b)
         Assert.Subset(Ends(CreatePart(b).ComponentDefinition.Sketches.Item("SketchRevolveBevel01")), Ends(def.Sketches(def.Sketches.Count)))
+        ' An inch bevel switched to mm: Create Part draws the inch part's loft tooth sections (their fit points, cm).
+        Dim bi As New Bevel("Bevel02") With {.Units = ciUnits.Inches}
+        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apBevel02"}, bi, True)
+        Dim sections = Function() String.Join(" ", From sk In CreatePart(bi).ComponentDefinition.Sketches.Cast(Of PlanarSketch) Where sk.Name.StartsWith("ToothSketch")
+                                                   Let sp = sk.SketchSplines(1) From n In Enumerable.Range(1, sp.FitPointCount) Select $"{sp(n).Geometry.X:F4},{sp(n).Geometry.Y:F4}")
+        Dim strInch As String = sections()
+        bi.Units = ciUnits.Metric
+        Assert.Equal(strInch, sections())
     End Sub
 
     <Fact>

@@ -19,6 +19,18 @@ Public Class GearFamilyTests
         Assert.Equal("2.5000in", b1.Diameter_Pitch)
         Assert.Equal(90.0, ap2.dblSumofPitchAngles, 4)
         Assert.Equal(63.4349, b2.dblPitchAngle, 4)
+        ' The pair recomputed with the pinion in mm, then both: the all-inch pair's tooth thicknesses, addenda (in inches)
+        ' and addendum modification coefficients, for a spiral and a straight pair.
+        Dim pair = Function() String.Join(" ", {ap2.dblSumofPitchAngles, b1.dblToothThickness / b1.Inch, b2.dblToothThickness / b2.Inch, b1.dblAddendum / b1.Inch, b2.dblAddendum / b2.Inch, b1.dblAddModCoef, b2.dblAddModCoef}.Select(Function(v) v.ToString("F4")))
+        For Each t As Bevel.BevelType In {Bevel.BevelType.Spiral, Bevel.BevelType.Straight}
+            b1.Bevel_Type = t : b2.Bevel_Type = t
+            Dim strInch As String = pair()
+            b1.Units = ciUnits.Metric
+            Assert.Equal(strInch, pair())
+            b2.Units = ciUnits.Metric
+            Assert.Equal(strInch, pair())
+            b1.Units = ciUnits.Inches : b2.Units = ciUnits.Inches
+        Next
         b1.Units = ciUnits.Metric
         Assert.Equal("63.500mm", b1.Diameter_Pitch)
         b1.Bevel_Type = Bevel.BevelType.Spiral
