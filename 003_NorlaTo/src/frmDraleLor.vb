@@ -338,9 +338,9 @@ Public Class frmDraleLor
                 dblDia = obj.dblPitchDiameter / obj.Inch
             Catch
             End Try
-            ' The worm wheel is drawn a centre distance from the position, the screw and nut reach half their length along it, a rack its length, which also sizes its margin (it has no pitch diameter).
+            ' The worm wheel is drawn a centre distance from the position, the screw and nut reach half their length along it, a rack reaches its length, which takes the margin of a gear of that radius (a rack has no pitch diameter).
             If TypeOf obj Is WormGearSet Then dblOffset = obj.dblCenterDistance / obj.Inch
-            If TypeOf obj Is Spur AndAlso obj.External_Internal_Rack = Spur.ExternalInternalRack.Rack Then dblOffset = obj.dblCirclePitch * (obj.intNumberOfTeeth - 0.5) / obj.Inch : dblDia = dblOffset
+            If TypeOf obj Is Spur AndAlso obj.External_Internal_Rack = Spur.ExternalInternalRack.Rack Then dblDia = 2 * obj.dblCirclePitch * (obj.intNumberOfTeeth - 0.5) / obj.Inch
             If TypeOf obj Is ACMEScrewThreadSet Then dblOffset = Math.Max(obj.dblScrewLength, obj.dblNutLength) / 2 / obj.Inch
             dblExtent = Math.Max(dblExtent, Math.Max(Math.Abs(ap.dblX), Math.Abs(ap.dblY)) / obj.Inch + dblOffset + dblDia * 0.75)
         Next
