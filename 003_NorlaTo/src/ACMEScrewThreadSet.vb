@@ -489,9 +489,9 @@ Public Class ACMEScrewThreadSet
     Public ReadOnly Property dblMajorDiameterMinInt() As Double
         Get
             If dblThreadsPerInch <= 10 Then
-                Return dblPitchDiameter + 0.02
+                Return dblBasicMajorDiameterMax + 0.02
             Else
-                Return dblPitchDiameter + 0.01
+                Return dblBasicMajorDiameterMax + 0.01
             End If
         End Get
     End Property
@@ -506,7 +506,7 @@ Public Class ACMEScrewThreadSet
     <System.ComponentModel.Browsable(False)>
     Public ReadOnly Property dblMajorDiameterMaxInt() As Double
         Get
-            ' Plain ACME adds the allowance step again, taking 1.02 to 1.04 at 5 per inch.
+            ' Plain ACME adds the allowance step again, taking 1.12 to 1.14 at 5 per inch.
             ' Stub adds the 2G pitch diameter tolerance instead.
             If ACME_Standard() = Standards.ACME_Threads_B1_5_1977 Then
                 If dblThreadsPerInch <= 10 Then
@@ -694,12 +694,10 @@ Public Class ACMEScrewThreadSet
     <System.ComponentModel.Browsable(False)>
     Public ReadOnly Property dblThreadsPerInch() As Double
         Get
-            ' This evaluates as (1 / pitch) × starts, so the start count raises it: pitch 0.2
-            ' with 1 start gives 5, and with 3 starts gives 15. Every 0.02 / 0.01 allowance
-            ' choice keys on the 10 threshold here, so adding starts can move a thread into
-            ' the finer allowance band. A zero pitch gives an infinite Double, which falls
-            ' into the 0.01 branches.
-            Return 1 / dblPitch * intStarts
+            ' This evaluates as 1 / pitch, so pitch 0.2 gives 5 whatever the start count.
+            ' Every 0.02 / 0.01 allowance choice keys on the 10 threshold here. A zero pitch
+            ' gives an infinite Double, which falls into the 0.01 branches.
+            Return 1 / dblPitch
         End Get
     End Property
     <System.ComponentModel.Browsable(False)>
@@ -917,8 +915,8 @@ Public Class ACMEScrewThreadSet
             cicCircle.DimX(0) = dblPitchDiameter
             cicCircle.DimY(0) = dblPitchDiameter
             cicCircle.Construction = True
-            cicCircle(0) = EntitiesCI.DimensionOrient.Concentric
-            cicCircle.DimensionPartner(0) = 0
+            cicCircle(1) = EntitiesCI.DimensionOrient.Concentric
+            cicCircle.DimensionPartner(1) = 0
             Return colAC
         End Get
         Set(ByVal Value As Collection)
