@@ -343,6 +343,15 @@ Public Class AnnotationBevel
         If (Angle_Shaft) Then
             strAnnotation = strAnnotation & CadCase(("Shaft Angle:").PadRight(CInt(lngPadCount))) & strHeader & """Shaft Angle""" & vbNewLine
         End If
+        If (Mounting_Distance) Then
+            strAnnotation = strAnnotation & CadCase(("Mounting Distance:").PadRight(CInt(lngPadCount))) & strHeader & """Mounting Distance""" & vbNewLine
+        End If
+        If (Outer_Cone_Distance) Then
+            strAnnotation = strAnnotation & CadCase(("Outer Cone Distance:").PadRight(CInt(lngPadCount))) & strHeader & """Outer Cone Distance""" & vbNewLine
+        End If
+        If (Pitch_Apex_to_Crown) Then
+            strAnnotation = strAnnotation & CadCase(("Pitch Apex to Crown:").PadRight(CInt(lngPadCount))) & strHeader & """Pitch Apex to Crown""" & vbNewLine
+        End If
 
         If (Pressure_Angle) Then
             strAnnotation = strAnnotation & CadCase(("Pressure Angle:").PadRight(CInt(lngPadCount))) & strHeader & """Pressure Angle""" & vbNewLine
