@@ -268,6 +268,8 @@ Public Class AnnotationSplineInternal
             strAnnotations &= CadCase("Root and Fit:".PadRight(intSpacingLeft)) & strHeader & """Root and Fit""" & vbCrLf
         End If
 
+        If Manufacturing_Method_DIN Then strAnnotations &= CadCase("Manufacturing Method:".PadRight(intSpacingLeft)) & strHeader & """Manufacturing Method""" & vbCrLf
+
         ' The output order follows the order of these If blocks, not PropertyOrder. For example,
         ' Module (412) is written after Pitch Circular (413), and Fillet Radius Minimum (444) is
         ' written after the inspection items (461, 465).
