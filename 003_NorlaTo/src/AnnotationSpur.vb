@@ -456,12 +456,12 @@ Public Class AnnotationSpur
         If Addendum Then strReturnValue += CadCase("Addendum:".PadRight(shtPad)) + strHeader + Chr(34) & "Addendum" & Chr(34) & vbCrLf
         If Dedendum Then strReturnValue += CadCase("Dedendum:".PadRight(shtPad)) + strHeader + Chr(34) & "Dedendum" & Chr(34) & vbCrLf
         If Whole_Depth Then strReturnValue += CadCase("Whole Depth:".PadRight(shtPad)) + strHeader + Chr(34) & "Whole Depth" & Chr(34) & vbCrLf
-        ' Both tooth thickness lines, plain and normal, are written together and depend on
-        ' Tooth_Thickness alone.
+        ' The plain tooth thickness line depends on Tooth_Thickness and the normal line on
+        ' Tooth_Thickness_Normal.
         If Tooth_Thickness Then
             strReturnValue += CadCase("Tooth Thickness:".PadRight(shtPad)) + strHeader + Chr(34) & "Tooth Thickness" & Chr(34) & vbCrLf
-            strReturnValue += CadCase("Tooth Thickness Normal:".PadRight(shtPad)) + strHeader + Chr(34) & "Tooth Thickness Normal" & Chr(34) & vbCrLf
         End If
+        If Tooth_Thickness_Normal Then strReturnValue += CadCase("Tooth Thickness Normal:".PadRight(shtPad)) + strHeader + Chr(34) & "Tooth Thickness Normal" & Chr(34) & vbCrLf
         If Hob_Protuberance Then strReturnValue += CadCase("Hob Protuberance:".PadRight(shtPad)) + strHeader + Chr(34) & "Hob Protuberance" & Chr(34) & vbCrLf
         If Fillet_Radius Then strReturnValue += CadCase("Fillet Radius:".PadRight(shtPad)) + strHeader + Chr(34) & "Fillet Radius" & Chr(34) & vbCrLf
         If Circular_Pitch Then strReturnValue += CadCase("Circular Pitch:".PadRight(shtPad)) + strHeader + Chr(34) & "Circular Pitch" & Chr(34) & vbCrLf
