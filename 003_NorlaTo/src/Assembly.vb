@@ -45,7 +45,7 @@ Public Property strFullName() As String
         Return m_strAssyName
     End Get
     Set(ByVal Value As String)
-        m_strAssyName = System.Text.RegularExpressions.Regex.Replace(Value, " \[].*/$&", "")
+        m_strAssyName = System.Text.RegularExpressions.Regex.Replace(Value, " \[.*\]$", "")
     End Set
 End Property
 
