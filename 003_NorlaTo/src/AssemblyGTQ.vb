@@ -719,6 +719,7 @@ Imports System.ComponentModel
                         If pos.GearType = Spur.GearType.Sun_Fixed Or pos.GearType = Spur.GearType.Sun_Driver Or pos.GearType = Spur.GearType.Sun_Follower Then pS = pos.objComponent
                         If pos.GearType = Spur.GearType.Ring_Gear_Driver Or pos.GearType = Spur.GearType.Ring_Gear_Fixed Or pos.GearType = Spur.GearType.Ring_Gear_Follower Then pR = pos.objComponent
                     Next
+                    If pS Is Nothing Or pR Is Nothing Then Return dblPos
                     Dim intTs As Integer = pS.intNumberOfTeeth, intTr As Integer = pR.intNumberOfTeeth
                     ' Example: Ts 20 and Tr 60 give dblM = 80.
                     dblM = intTs + intTr
@@ -732,7 +733,10 @@ Imports System.ComponentModel
                     dblPos(sht) = dblN
                 Next
             ElseIf Default1.objAssemblyDraleLor.PlanetMode > 0 And Default1.objAssemblyDraleLor.PlanetMode < Options.PlanetMode.Figure_30 Then  'For the rotating gear and all others, find each of the relative positions in 360/total planets
-                If Me.intPlanets = 0 Then Me.intPlanets = 1
+                If Me.intPlanets = 0 Then
+                    Me.intPlanets = 1
+                    ReDim dblPos(0)
+                End If
                 dblN = 360 / CDbl(Me.intPlanets)
                 ' The 0.00001 allowance stops accumulated rounding in the Double step from
                 ' dropping the last angle. With 7 planets the step is 51.428...
@@ -776,7 +780,6 @@ Imports System.ComponentModel
                 ' carrier angle. For example, center distance 2.5 at π/2 gives (0, 2.5).
                 apP1.dblX = apP1.dblCenterDistanceActual * Math.Cos(apCarrier.sngMateCompensateAngle)
                 apP1.dblY = apP1.dblCenterDistanceActual * Math.Sin(apCarrier.sngMateCompensateAngle)
-                apP1.dblZ = apS.dblZ + apP1.dblZ
                 ' The planet turns (1 + Ts / Tp) times the carrier angle. For example, Ts 40, Tp
                 ' 20 and a carrier angle of 0.1 rad give 0.3 rad.
                 Dim dblN As Double = apCarrier.sngMateCompensateAngle * sngRat
