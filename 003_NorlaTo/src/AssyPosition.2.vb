@@ -51,10 +51,10 @@ Partial Public Class AssyPosition
                                 ' part's own angle.
                                 Return (Me.dblCenterDistanceActual) * Cos((Me.objParentAssyPosition.sngMateAngle + 180.0F) * (PI / 180)) + Me.objParentAssyPosition.dblX
                             ElseIf objParantCompoent.External_Internal_Rack = ExternalInternalRack.Face Then
-                                ' This is not added to the parent's X. It is rescaled by this
-                                ' part's inch over the parent's inch; with parent inch 1 and child
-                                ' inch 2, the value doubles.
-                                Return (objParantCompoent.dblpitchdiameter / 2 + objParantCompoent.dblfacewidth / 2) / objParantCompoent.inch * objChildComponent.inch
+                                ' This offset is rescaled by this part's inch over the parent's
+                                ' inch and added to the parent's X; with parent inch 1 and child
+                                ' inch 2, the offset doubles.
+                                Return (objParantCompoent.dblpitchdiameter / 2 + objParantCompoent.dblfacewidth / 2) / objParantCompoent.inch * objChildComponent.inch + Me.objParentAssyPosition.dblX
                             Else
                                 ' Net X is center distance times cos(angle), plus the parent's X
                                 ' times child inch over parent inch. Only the parent's X is
@@ -134,7 +134,7 @@ Partial Public Class AssyPosition
                 ' Atan gives -90..90 deg, and the adjustment moves the result into 0..360. For
                 ' example, X -3, Y 4 gives -53.13 + 180 = 126.87; X 3, Y -4 gives -53.13 + 360 =
                 ' 306.87.
-                If dblX < 0 And dblY > 0 Then
+                If dblX < 0 And dblY >= 0 Then
                     sngAngleAdjustment = 180
                 ElseIf dblX < 0 And dblY < 0 Then
                     sngAngleAdjustment = 180
@@ -152,11 +152,15 @@ Partial Public Class AssyPosition
                 ' X is kept out of Atan.
                 If value <> 0 Then
                     Me.sngMateAngle = ATan(dblY / dblX) / (PI / 180) + sngAngleAdjustment
+                ElseIf dblY > 0 Then
+                    sngMateAngle = 90
+                ElseIf dblY < 0 Then
+                    sngMateAngle = 270
                 Else
                     sngMateAngle = 0
                 End If
             ElseIf Me.intMateType = MateType.Gear Then
-                Dim dblY = Me.dblY
+                Dim dblY = Me.dblYdelta
                 If TypeOf Me.objComponent Is Spur Then
                     Me.dblCenterDistanceSpur = Sqrt(value ^ 2 + dblY ^ 2)
                 End If
@@ -180,7 +184,11 @@ Partial Public Class AssyPosition
         Set(value As Double)
             ' This goes through the dblX setter, whose belt branch already reads the value as an
             ' offset from the parent.
-            dblX = value
+            If Me.intMateType <> MateType.Belt_or_Chain And Me.intMateType <> MateType.Gear And Me.objParentAssyPosition IsNot Nothing Then
+                dblX = value + Me.objParentAssyPosition.dblX
+            Else
+                dblX = value
+            End If
         End Set
     End Property
     <Browsable(False)>
@@ -210,12 +218,12 @@ Partial Public Class AssyPosition
                         ElseIf objChildComponent.External_Internal_Rack = ExternalInternalRack.Rack Then
                             Return Me.dblCenterDistanceActual * Sin(sngMateAngle * (PI / 180)) + Me.objParentAssyPosition.dblY + intRackTeethOffset * objChildComponent.dblCirclePitch * Cos(sngMateAngle * (PI / 180))
                         ElseIf objParantCompoent.External_Internal_Rack = ExternalInternalRack.Rack And objChildComponent.External_Internal_Rack = ExternalInternalRack.External Then
-                            Return Me.dblCenterDistanceActual * Sin(sngMateAngle * (PI / 180)) + Me.objParentAssyPosition.dblY - intRackTeethOffset * objChildComponent.dblCirclePitch * Cos(sngMateAngle * (PI / 180))
+                            Return (Me.dblCenterDistanceActual) * Sin((Me.objParentAssyPosition.sngMateAngle + 180.0F) * (PI / 180)) + Me.objParentAssyPosition.dblY
                         ElseIf objParantCompoent.External_Internal_Rack = ExternalInternalRack.Rack Then
                             Return (Me.dblCenterDistanceActual) * Sin((Me.objParentAssyPosition.sngMateAngle + 180.0F) * (PI / 180)) + Me.objParentAssyPosition.dblY
                         ElseIf objParantCompoent.External_Internal_Rack = ExternalInternalRack.Face Then
-                            ' This is 0 in absolute terms, not the parent's Y.
-                            Return 0 'For finsie face gear dblY is always zero relative to parent
+                            ' This is the parent's Y.
+                            Return Me.objParentAssyPosition.dblY 'For finsie face gear dblY is always zero relative to parent
                         Else
                             Dim dblRatio As Double = (Me.dblCenterDistanceActual * Sin(sngMateAngle * (PI / 180)) / objChildComponent.inch + Me.objParentAssyPosition.dblY / objParantCompoent.inch)
                             Return dblRatio * objChildComponent.inch
@@ -244,6 +252,8 @@ Partial Public Class AssyPosition
                 ElseIf TypeOf objParantCompoent Is GearBelt Then
                     If Me.intMateType = MateType.Belt_or_Chain Then
                         Return Me.dblCenterDistanceGearBelt * Sin(sngMateAngle * (PI / 180)) + Me.objParentAssyPosition.dblY
+                    ElseIf Me.intMateType = MateType.Shaft Then
+                        Return Me.objParentAssyPosition.dblY
                     Else
                         Return m_dblY
                     End If
@@ -297,12 +307,11 @@ Partial Public Class AssyPosition
         End Get
         Set(value As Double)
             If Me.intMateType = MateType.Belt_or_Chain Then
-                ' This uses the X offset from the parent, while the gear branch below uses
-                ' absolute X.
+                ' This uses the X offset from the parent, as the gear branch below does.
                 Dim dblX = Me.dblXdelta
                 Dim dblY As Double = value
                 Dim sngAngleAdjustment As Single = 0
-                If dblX < 0 And dblY > 0 Then
+                If dblX < 0 And dblY >= 0 Then
                     sngAngleAdjustment = 180
                 ElseIf dblX < 0 And dblY < 0 Then
                     sngAngleAdjustment = 180
@@ -316,13 +325,17 @@ Partial Public Class AssyPosition
                 ElseIf TypeOf Me.objComponent Is GearBelt Then
                     Me.dblCenterDistanceGearBelt = Sqrt(value ^ 2 + dblX ^ 2)
                 End If
-                If value <> 0 Then
+                If dblX <> 0 Then
                     Me.sngMateAngle = ATan(dblY / dblX) / (PI / 180) + sngAngleAdjustment
+                ElseIf dblY > 0 Then
+                    sngMateAngle = 90
+                ElseIf dblY < 0 Then
+                    sngMateAngle = 270
                 Else
                     sngMateAngle = 0
                 End If
             ElseIf intMateType = MateType.Gear Then
-                Dim dblX = Me.dblX
+                Dim dblX = Me.dblXdelta
                 If TypeOf Me.objComponent Is Spur Then
                     Me.dblCenterDistanceSpur = Math.Sqrt((value ^ 2) + (dblX ^ 2))
                 End If
@@ -345,7 +358,11 @@ Partial Public Class AssyPosition
             End If
         End Get
         Set(value As Double)
-            dblY = value
+            If Me.intMateType <> MateType.Belt_or_Chain And Me.intMateType <> MateType.Gear And Me.objParentAssyPosition IsNot Nothing Then
+                dblY = value + Me.objParentAssyPosition.dblY
+            Else
+                dblY = value
+            End If
         End Set
     End Property
     <Browsable(False)>
@@ -373,9 +390,9 @@ Partial Public Class AssyPosition
                             If objParantCompoent.External_Internal_Rack = ExternalInternalRack.Face Then
                                 Dim objRack As Spur = objParantCompoent
                                 ' A gear on a face gear is placed by its own pitch radius,
-                                ' addendum modification and extension, not by adding to the
+                                ' addendum modification and extension, added to the
                                 ' parent's Z.
-                                Return (objChildCompoent.dblpitchdiameter / 2 + objChildCompoent.dblAddendumModification) + Me.dblCenterDistanceExtension
+                                Return Me.objParentAssyPosition.dblZ + (objChildCompoent.dblpitchdiameter / 2 + objChildCompoent.dblAddendumModification) + Me.dblCenterDistanceExtension
                             End If
                         End If
                     End If
