@@ -67,7 +67,7 @@ Partial Public Class AssyPosition
                 Dim objFirst As Spur = CType(myAP2.objComponent, Spur)
                 Dim objSecond As Spur = CType(myAP1.objComponent, Spur)
                 If myAP2.intMateType = MateType.Gear Then
-                    If myAP1.dblCenterDistanceActual / objFirst.Inch = (objFirst.dblPitchDiameter / objFirst.Inch + objSecond.dblPitchDiameter / objSecond.Inch) / 2.0# Then
+                    If myAP2.dblCenterDistanceActual / objFirst.Inch = (objFirst.dblPitchDiameter / objFirst.Inch + objSecond.dblPitchDiameter / objSecond.Inch) / 2.0# Then
                         Return objFirst.dblPressureAngle
                     Else
                         On Error Resume Next
@@ -167,7 +167,7 @@ Partial Public Class AssyPosition
                             ' This assignment comes after the internal-mesh one, so a helix angle
                             ' over 0.001 degrees decides dblTemp for internal meshes too.
                             If objMe.dblHelicalAngle > 0.001 Then
-                                dblA = Math.Atan(radPressureAngleWork) * Math.Cos(objMe.dblHelicalAngle * 0.017453292519943295)
+                                dblA = Math.Atan(Math.Tan(radPressureAngleWork) * Math.Cos(objMe.dblHelicalAngle * 0.017453292519943295))
                                 dblTemp = Math.Cos(dblA) / (Math.Cos(objMe.dblHelicalAngle * 0.017453292519943295) ^ 2)
                             End If
                             If objMe.External_Internal_Rack = Spur.ExternalInternalRack.Internal Then
@@ -567,8 +567,8 @@ Partial Public Class AssyPosition
                         Dim dblW As Double
 
                         dblW = objMe.dblFaceWidth
-                        If dblW > objParent.dblFaceWidth Then
-                            dblW = objParent.dblFaceWidth
+                        If dblW > objParent.dblFaceWidth / objParent.Inch * objMe.Inch Then
+                            dblW = objParent.dblFaceWidth / objParent.Inch * objMe.Inch
                         End If
                         Return dblW * Math.Tan(objMe.dblHelicalAngle * 0.017453292519943295) / objMe.dblCirclePitch
                     End If
