@@ -48,7 +48,7 @@ Partial Public Class AssyPosition
 		Dim ro As Double = objSpurPinion.dblMajorDiameterForLineOfAction / 2
 
 		' Step 1: calculate C3 - not an intersection
-		C3 = rbp * Math.Tan(alpha)
+		C3 = rbp * Math.Tan(omega)
 		' Step 2: calculate C5
 		C5 = Math.Pow(Math.Pow(ro, 2) - Math.Pow(rbp, 2), 0.5)
 		' Step 3: calculate C2
@@ -161,6 +161,7 @@ Partial Public Class AssyPosition
 			Dim dblValue As Double
 			ExtractLinearValue(value, dblValue, 4, LengthUnits, blnIsNumeric)
 			If blnIsNumeric Then
+				Dim dblPreviousActual As Double = dblCenterDistanceActual
 				With objActivePosition
 					' When locked, the actual distance is stored directly and the profile shift is
 					' left alone.
@@ -226,6 +227,7 @@ Partial Public Class AssyPosition
 											End If
 									End Select
 									frm.Close()
+									frm.Dispose()
 								End If
 							End If
 							m_SpurGear.blnUpdatingCenterDistance = False
@@ -233,8 +235,8 @@ Partial Public Class AssyPosition
 					End If
 				End With
 				' The check runs after the updates above, so it compares the resulting actual
-				' distance with the request.
-				If dblCenterDistanceActual <> dblValue Then
+				' distance with the one held before them.
+				If dblCenterDistanceActual <> dblPreviousActual Then
 					IsDirty = True
 				End If
 			End If
@@ -271,12 +273,13 @@ Partial Public Class AssyPosition
 			ExtractLinearValue(value, dblValue, 4, LengthUnits, blnIsNumeric)
 			If blnIsNumeric Then
 				Dim m_Spur As Spur = objComponent
-				If m_dblCenterDistanceExtension <> dblValue Then
-					IsDirty = True
-				End If
 				' Backlash B maps to extension E = B/(2 tan α). For example, B=0.002 at 20° gives
 				' E ≈ 0.002747.
-				dblCenterDistanceExtension = (dblValue / Math.Tan(m_Spur.dblPressureAngle * (Math.PI / 180))) / 2
+				Dim dblNewExtension As Double = (dblValue / Math.Tan(m_Spur.dblPressureAngle * (Math.PI / 180))) / 2
+				If m_dblCenterDistanceExtension <> dblNewExtension Then
+					IsDirty = True
+				End If
+				dblCenterDistanceExtension = dblNewExtension
 			End If
 		End Set
 		Get
