@@ -89,8 +89,8 @@ Partial Public Class AssyPosition
                             TTD1 = (objEvalutedComp.dblToothThickness + objEvalutedComp.dblBacklash) / objEvalutedComp.inch
                             TTD2 = (objCurrentSpur.dblToothThickness + objCurrentSpur.dblBacklash) / objCurrentSpur.Inch
                         End If
-                        InvInvAngle = InvAngle + ((objCurrentSpur.dblDiametralPitch * (TTD1 + TTD2) - pi_) / objEvalutedComp.intNumberOfTeeth)
-                        PCDRatioConst = objEvalutedComp.intNumberOfTeeth / (2 * objEvalutedComp.dblDiametralPitch)
+                        InvInvAngle = InvAngle + ((objCurrentSpur.dblDiametralPitch * (TTD1 + TTD2) - pi_) / objCurrentSpur.intNumberOfTeeth)
+                        PCDRatioConst = objCurrentSpur.intNumberOfTeeth / (2 * objEvalutedComp.dblDiametralPitch)
                         pressureangleInRad = Formulas.Involute(InvInvAngle)
                         dblCenterDistanceSpur = Math.Cos(objEvalutedComp.dblPressureAngle * (pi_ / 180)) / Math.Cos(pressureangleInRad) * PCDRatioConst * objCurrentSpur.inch
                     ElseIf (objEvalutedComp.External_Internal_Rack = Spur.ExternalInternalRack.Internal) Or (objCurrentSpur.External_Internal_Rack = Spur.ExternalInternalRack.Internal) Then
@@ -309,7 +309,7 @@ Partial Public Class AssyPosition
                     End If
                 End If
                 If Not (frme Is Nothing) And Not (target Is Nothing) Then
-                    Return (target.dblMaxEffectiveSpaceWidth / target.inch - frme.dblMinEffectiveToothThickness / frme.inch) * target.inch 'definition from the standard - see under definitions in standard 
+                    Return (target.dblMaxEffectiveSpaceWidth / target.inch - frme.dblMinEffectiveToothThickness / frme.inch) * frme.inch 'definition from the standard - see under definitions in standard 
                 Else
                     'just a mistake if we get here.  Caller will raise error.  Not sure how we got here
                 End If
