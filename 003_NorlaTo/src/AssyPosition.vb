@@ -202,6 +202,7 @@ Partial Public Class AssyPosition
                                                                                 blnLegal = True
                                                                             End If
                                                                         End If
+                                                                    Else
                                                                         blnLegal = True
                                                                     End If
                                                                 End If
@@ -302,7 +303,7 @@ Partial Public Class AssyPosition
             If objComponent Is Nothing = False Then
                 Return objComponent.strDecimals
             Else
-                Return "in"
+                Return "0.0000"
             End If
         End Get
     End Property
@@ -404,7 +405,7 @@ Partial Public Class AssyPosition
         If TypeOf objComponent Is SplineExternal Then
             For Each ap As AssyPosition In objAssemblyDraleLor.colAssyPositions
                 If TypeOf ap.objComponent Is SplineInternal Then
-                    If ap.objParentAssyPosition.objComponent.strName = objComponent.strName Then
+                    If ap.objParentAssyPosition IsNot Nothing AndAlso ap.objParentAssyPosition.objComponent.strName = objComponent.strName Then
                         Return ap
                     End If
                 End If
@@ -412,7 +413,7 @@ Partial Public Class AssyPosition
         ElseIf TypeOf objComponent Is SplineInternal Then
             For Each ap As AssyPosition In objAssemblyDraleLor.colAssyPositions
                 If TypeOf ap.objComponent Is SplineExternal Then
-                    If ap.objParentAssyPosition.objComponent.strName = objComponent.strName Then
+                    If ap.objParentAssyPosition IsNot Nothing AndAlso ap.objParentAssyPosition.objComponent.strName = objComponent.strName Then
                         Return ap
                     End If
                 End If
@@ -474,7 +475,7 @@ Partial Public Class AssyPosition
             ExtractLinearValue(value, dbl, 4, LengthUnits, blnSuccess)
             If blnSuccess = False Then
             Else
-                dblX = dbl 'The dblXdelta is taken care of inside of dblX set command, due to side effects in Y & Z
+                dblXdelta = dbl 'Belt and gear offsets are taken care of inside of dblX set command, due to side effects in Y & Z
             End If
         End Set
     End Property
