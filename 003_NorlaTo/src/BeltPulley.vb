@@ -111,6 +111,7 @@ Imports System.ComponentModel
             If blnLocked Then Exit Property
             If UCase(Mid(Belt_Section.ToString, 3, 4)) = "POLY" Then
                 m_blnDeepGroove = False
+                Exit Property
             End If
             m_blnDeepGroove = Value
         End Set
@@ -178,7 +179,11 @@ Imports System.ComponentModel
                 ' This undoes dblPulleyOD for V-belt sections: entering 5.25 in on an A section
                 ' stores a 5 in pitch diameter. Only the pitch diameter is stored; the OD is
                 ' always derived from it.
-                dblPitchDiameter = dblPulleyOD - Xpulley * 2
+                If UCase(Mid(Belt_Section.ToString, 3, 4)) = "POLY" Then
+                    dblPitchDiameter = dblPulleyOD + DIN7867_DepthStart * 2
+                Else
+                    dblPitchDiameter = dblPulleyOD - Xpulley * 2
+                End If
             End If
         End Set
     End Property
@@ -1112,6 +1117,7 @@ Imports System.ComponentModel
 
             ' The field must change before SwitchUnits is called, because that method exits unless
             ' its argument equals Units.
+            If Value = m_intUnits Then Exit Property
             m_intUnits = Value
             SwitchUnits(m_intUnits)
         End Set
@@ -1313,7 +1319,7 @@ Imports System.ComponentModel
 
         Next intGroove
         'Needed for export access to the overall "Belt Width/Thickness" value
-        V.dblPulleyThickness = V.Epulley * 2 - dblX1
+        V.dblPulleyThickness = V.dblFaceWidth
 
         ' Only this pen is created here. myPen and G belong to the caller and stay open.
         PenTransparent.Dispose()
@@ -1522,6 +1528,8 @@ Imports System.ComponentModel
         ' PenTransparent is disposed here because this method created it. myPen and G belong to
         ' the caller.
         PenTransparent.Dispose()
+        penXSection.Dispose()
+        penSideLine.Dispose()
     End Sub
     Public Sub GetPulleyValuesOLD()
 
