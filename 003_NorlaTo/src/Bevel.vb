@@ -236,6 +236,7 @@ Imports NorlaTo.PartFeaturesALL
         myAP.sngMateCompensateAngle, CSng(myAP.dblBevelShaftAngle), myAP.sngMateAngle, sngEW, sngNS, _
         sngModelCenterX, sngModelCenterY, sngModelCenterZ, B.intNumberOfTeeth, myAP.sngMateCompensateAngle, True, _
         myScale / B.Inch, B.Inch, B)
+        PenPitch.Dispose()
 
         DrawRoutines.DrawHub(G, B, myAP, 0, myAP.sngMateAngle, myAP.dblBevelShaftAngle, _
           sngEW, sngNS, myScale, penSL, 0)
@@ -452,7 +453,7 @@ Imports NorlaTo.PartFeaturesALL
                     If Me.Manufacturing_Method = Bevel.ManuFacturingMethod.Gleason Then
                         MessageBox.Show("The addendum coefficient can not be changed unless the Non-standard manufacturing method is specied.", "NorlaTo")
                     Else
-                        Me.dblAddendumCoef = Value
+                        Me.dblAddendumCoef = sngValue
                     End If
                     blnBevelRecalculate = True
                 End If
@@ -587,7 +588,7 @@ Imports NorlaTo.PartFeaturesALL
             ExtractSimpleValue(Value, sngValue, 5, blnOK)
             If blnOK = True Then
                 Me.blnBevelRecalculate = True
-                Me.dblDiametralPitch = 25.4 / Value
+                Me.dblDiametralPitch = 25.4 / sngValue
                 SetAllMateDPs(Me)
             End If
         End Set
@@ -1128,9 +1129,9 @@ Imports NorlaTo.PartFeaturesALL
                 dblFaceAngle = sngValue
                 blnBevelRecalculate = True
             Else
-                ' Unparsable text stores 0 straight into the field, skipping the computation in
-                ' dblFaceAngle's setter.
-                Me.m_dblFaceAngle = 0
+                ' Unparsable text passes 0 to dblFaceAngle's setter, which recomputes the face
+                ' angle.
+                dblFaceAngle = 0
             End If
 
         End Set
@@ -1370,9 +1371,9 @@ Imports NorlaTo.PartFeaturesALL
                 If blnOK = True Then
                     Me.blnBevelRecalculate = True
                     Me.dblAddendum = sngValue
-                    ' Stored as a ratio to the standard addendum. Example: coefficient 1, DP 10
-                    ' and addendum 0.12 give 0.2.
-                    Me.dblAddModCoef = (sngValue - dblAddendumCoef / dblDiametralPitch * Inch) / (dblAddendumCoef / dblDiametralPitch * Inch)
+                    ' Stored as the excess over the standard addendum, as a ratio to 1 / DP.
+                    ' Example: coefficient 1, DP 10 and addendum 0.12 give 0.2.
+                    Me.dblAddModCoef = (sngValue - dblAddendumCoef / dblDiametralPitch * Inch) / (1 / dblDiametralPitch * Inch)
 
                 End If
             End If
@@ -2109,9 +2110,9 @@ Imports NorlaTo.PartFeaturesALL
         Get
             ' With a side-1 hub of positive diameter and projection, crown-to-back is cut to
             ' dblApexToHubMountMax - dblPitchApexToCrown + projection. This happens once
-            ' apex-to-back exceeds dblApexToHubMountMax plus the hub diameter.
+            ' apex-to-back exceeds dblApexToHubMountMax plus the projection.
             If dblHubProjectionSide(1) > 0 And Me.dblHubDiameterSide(1) > 0 Then
-                If dblPitchApexToCrown + dblCrowntoBack > dblApexToHubMountMax + dblHubDiameterSide(1) Then
+                If dblPitchApexToCrown + dblCrowntoBack > dblApexToHubMountMax + dblHubProjectionSide(1) Then
                     If dblPitchAngle < 90 Then
                         dblCrowntoBack = dblApexToHubMountMax - dblPitchApexToCrown + dblHubProjectionSide(1)
                     End If
