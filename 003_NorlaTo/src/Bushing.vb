@@ -871,7 +871,7 @@ Public Class Bushing
             ElseIf dblSTAPSIZECHANGER = 0.5625 Then '9/16-12
                 Return CSng(0.4844 * Inch)
             ElseIf dblSTAPSIZECHANGER = 0.625 Then '#5/8-11
-                Return CSng(0.5069 * Inch)
+                Return CSng(0.53125 * Inch)
             ElseIf dblSTAPSIZECHANGER = 0.75 Then '#3/4-10  
                 Return CSng(0.6201 * Inch)
             ElseIf dblSTAPSIZECHANGER = 0.875 Then '7/8-9  
