@@ -370,9 +370,9 @@ Partial Module CadRoutines
         If objP.colJoinedObjects IsNot Nothing Then
             frmCreateModels.txtMessage.Text = "Creating the joined component" + objP.PartName
             frmCreateModels.Refresh()
-            ' The loop reuses the myAP parameter as its variable, so after the loop myAP holds the
-            ' last joined object, and the bore spline below calls PartCAD with that value. An
-            ' empty collection leaves myAP unchanged.
+            ' The loop reuses the myAP parameter as its variable, so the given position is kept
+            ' aside and restored after the loop for the bore spline below.
+            Dim myAPGiven As AssyPosition = myAP
             For Each myAP In objP.colJoinedObjects
                 Dim objComp As Object = myAP.objComponent
                 Dim objP1 As PartFeaturesALL = objComp.PartCAD(myAP, False)
@@ -388,12 +388,12 @@ Partial Module CadRoutines
                 'create the cut tooth extrude first
                 Dim ToothOffsetPlane = Nothing
                 Dim JoinedPattern As Object
-                If objP.SketchExtrudeTooth IsNot Nothing Then
+                If objP1.SketchExtrudeTooth IsNot Nothing Then
                     ' A zero offset sketches on the component's own plane. Otherwise an offset
                     ' plane is made from that plane, flipped by the sign of Offset and named after
                     ' the component.
                     If objP1.SketchExtrudeTooth.Offset = 0 Then
-                        tmpSketch = DrawSketch(doc, objP1.SketchExtrudeTooth.SketchCI.Entities, objP1.SketchExtrudeTooth.SketchCI.Plane, Nothing, sketchAxis, objP.SketchExtrudeTooth.SketchCI.SketchName, Nothing, Scaleto_in)
+                        tmpSketch = DrawSketch(doc, objP1.SketchExtrudeTooth.SketchCI.Entities, objP1.SketchExtrudeTooth.SketchCI.Plane, Nothing, sketchAxis, objP1.SketchExtrudeTooth.SketchCI.SketchName, Nothing, Scaleto_in)
                     Else
                         Dim strPlane1 As String
                         strPlane1 = strPlane(doc, objP1.SketchExtrudeTooth.SketchCI.Plane.GetHashCode)
@@ -416,7 +416,7 @@ Partial Module CadRoutines
                             JoinedPattern = PatternCircularCI(objCAD, doc, colObjCutTooth(1).Name, colObjCutTooth, objPlane.Name, objPlane, objP1.Pattern.TeethToPattern, objP1.Pattern.RepeatIncrement, objP1.Pattern.Name, True, objP1.Pattern.dblPatternRadius * Scaleto_in)
                         Catch ex As Exception
                         End Try
-                    ElseIf objP.Pattern.PatternType = EntitiesCI.PatternType.Linear Then
+                    ElseIf objP1.Pattern.PatternType = EntitiesCI.PatternType.Linear Then
                         JoinedPattern = PatternLinearCI(objCAD, doc, colObjCutTooth(1).Name, colObjCutTooth, objPlane.Name, objPlane, objP1.Pattern.TeethToPattern, objP1.Pattern.RepeatIncrement * 0.0254, objP1.Pattern.Name)
                     End If
                 End If
@@ -439,6 +439,7 @@ Partial Module CadRoutines
                 'add  type of part
                 Call ProcessCustomProperty(objComp, doc, "", "", "NEW")
             Next myAP
+            myAP = myAPGiven
         End If
         'create the bore or taperbore feature
         If objP.objBore IsNot Nothing Then
@@ -466,7 +467,7 @@ Partial Module CadRoutines
                     End If
                 End If
                 'create the auxilary sketch
-                If objP.AuxiliarySketch.SketchCI.Entities IsNot Nothing Then
+                If objP1.AuxiliarySketch.SketchCI.Entities IsNot Nothing Then
                     tmpSketch = DrawSketch(doc, objP1.AuxiliarySketch.SketchCI.Entities, objP1.AuxiliarySketch.SketchCI.Plane, Nothing, Nothing, objP1.AuxiliarySketch.SketchCI.SketchName, Nothing, Scaleto_in)
                     tmpSketch.Visible = False
                     DeactivateSketch(doc)
