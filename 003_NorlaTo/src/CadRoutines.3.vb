@@ -135,6 +135,7 @@ Partial Module CadRoutines
 
         CloseCadDoc(objCAD, "InterimAssy.SLDASM")
         CloseCadDoc(objCAD, "Cutter" & strPartExtension)
+        CreateAdvanceWormGearRev1 = True
     End Function
 
     ''' <summary>
@@ -210,6 +211,7 @@ Partial Module CadRoutines
 
         CloseCadDoc(objCAD, "InterimAssy.SLDASM")
         CloseCadDoc(objCAD, "Cutter" & strPartExtension)
+        CreateAdvanceWormGear = True
     End Function
 
     ''' <summary>
@@ -325,9 +327,11 @@ Partial Module CadRoutines
         myMatrix = myTG.CreateMatrix
 
         myMatrix.SetToRotation(sngRotationRAD, myTG.CreateVector(0, 0, 1), myTG.CreatePoint(0, 0, 0))
-        ' The part X axis is turned to (cos a, 0, -sin a). A shaft angle of pi/2 therefore points
-        ' part X along assembly -Z.
-        myMatrix.SetToRotateTo(myTG.CreateVector(1, 0, 0), myTG.CreateVector(Math.Cos(sngShaftAngleRAD), 0.0R, -Math.Sin(sngShaftAngleRAD)), Nothing)
+        ' After the rotation about Z, the X axis is turned to (cos a, 0, -sin a). With no rotation,
+        ' a shaft angle of pi/2 therefore points part X along assembly -Z.
+        Dim myShaftMatrix As Inventor.Matrix = myTG.CreateMatrix
+        myShaftMatrix.SetToRotateTo(myTG.CreateVector(1, 0, 0), myTG.CreateVector(Math.Cos(sngShaftAngleRAD), 0.0R, -Math.Sin(sngShaftAngleRAD)), Nothing)
+        myMatrix.TransformBy(myShaftMatrix)
         ' The translation is built as (Z, Y, X), so the X and Z arguments are swapped relative to
         ' the assembly axes.
         myMatrix.SetTranslation(myTG.CreateVector(Z, Y, X), False)

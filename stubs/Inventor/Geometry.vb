@@ -110,6 +110,16 @@ Namespace Inventor
             End If
             SetToRotation(ang, New Vector(ax(0), ax(1), ax(2)), Nothing)
         End Sub
+        ''' <summary>Applies Matrix after this one: this becomes Matrix × this.</summary>
+        Public Sub TransformBy(Matrix As Matrix)
+            Dim R(3, 3) As Double
+            For i As Integer = 0 To 3
+                For j As Integer = 0 To 3
+                    For k As Integer = 0 To 3 : R(i, j) += Matrix.M(i, k) * M(k, j) : Next
+                Next
+            Next
+            M = R
+        End Sub
         ''' <summary>Sets the translation; when ResetRotation is True the rotation part becomes identity.</summary>
         Public Sub SetTranslation(Translation As Vector, Optional ResetRotation As Boolean = False)
             If ResetRotation Then
