@@ -420,7 +420,9 @@ Partial Module CadRoutines
             ElseIf TypeOf objObject Is SplineCI Then
                 Dim oSplineCI As SplineCI = objObject
                 Dim objSpline As Object = New Object
-                I = 1
+                ' The spline takes the next slot, left empty, so partner offsets count it like any
+                ' other entity.
+                I = I + 1
 
 
                 ' A series of arcs replaces the spline only for 2D splines when the tooth option
@@ -432,7 +434,7 @@ Partial Module CadRoutines
                 End If
 
                 If objSpline IsNot Nothing Then
-                    If X1 = 0 And X1 = 0 And objP1 Is Nothing Then
+                    If X1 = 0 And Y1 = 0 And objP1 Is Nothing Then
                         ' Sketch coordinates are divided by mUnits back into input units so they
                         ' compare with later entity coordinates. The spline becomes the chain
                         ' start only when no start point exists yet.
