@@ -333,7 +333,7 @@ Partial Module CadRoutines
 
             SetCustomInfo(objCadPart, PreString & "Pressure Angle", "str", objWorm.Pressure_Angle.ToString, 0, Action)
             SetCustomInfo(objCadPart, PreString & "Pressure Angle Normal", "str", objWorm.Pressure_Angle_Normal.ToString, 0, Action)
-            SetCustomInfo(objCadPart, PreString & "Pitch Diameter Gear", "str", objWorm.Diametral_Pitch.ToString, 0, Action)
+            SetCustomInfo(objCadPart, PreString & "Pitch Diameter Gear", "str", objWorm.Diameter_Pitch_Gear.ToString, 0, Action)
             SetCustomInfo(objCadPart, PreString & "Pitch Diameter Worm", "str", objWorm.Diameter_Pitch_Worm.ToString, 0, Action)
             SetCustomInfo(objCadPart, PreString & "Lead Gear", "str", objWorm.Lead_Gear.ToString, 0, Action)
             SetCustomInfo(objCadPart, PreString & "Lead Worm", "str", objWorm.Lead_Worm.ToString, 0, Action)
@@ -344,9 +344,9 @@ Partial Module CadRoutines
             SetCustomInfo(objCadPart, PreString & "Dedendum Worm", "str", objWorm.Dedendum_Worm.ToString, 0, Action)
             SetCustomInfo(objCadPart, PreString & "Whole Depth", "str", objWorm.Whole_Depth.ToString, 0, Action)
 
-            SetCustomInfo(objCadPart, PreString & "Addendum Modification Wheel", "str", objWorm.Addendum_Modification_Coefficient_Wheel.ToString, 0, Action)
+            SetCustomInfo(objCadPart, PreString & "Addendum Modification Wheel", "str", objWorm.Addendum_Modification_Wheel.ToString, 0, Action)
             SetCustomInfo(objCadPart, PreString & "Addendum Modification Coefficient Wheel", "str", objWorm.Addendum_Modification_Coefficient_Wheel.ToString, 0, Action)
-            SetCustomInfo(objCadPart, PreString & "Addendum Modification Worm", "str", objWorm.Addendum_Modification_Coefficient_Worm.ToString, 0, Action)
+            SetCustomInfo(objCadPart, PreString & "Addendum Modification Worm", "str", objWorm.Addendum_Modification_Worm.ToString, 0, Action)
             SetCustomInfo(objCadPart, PreString & "Addendum Modification Coefficient Worm", "str", objWorm.Addendum_Modification_Coefficient_Worm.ToString, 0, Action)
 
             SetCustomInfo(objCadPart, PreString & "Fillet Radius", "str", objWorm.Fillet_Radius.ToString, 0, Action)
