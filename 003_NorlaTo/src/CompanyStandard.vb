@@ -229,7 +229,7 @@ Public Class CompanyStandard
             theStream = New FileStream(strFileNameLocation, FileMode.Open)
         Else
             MessageBox.Show("The company standard file could not be located.", "NorlaTo", MessageBoxButtons.OK, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1, MessageBoxOptions.DefaultDesktopOnly)
-            theStream = New FileStream(strFileNameLocation, FileMode.Open)
+            theStream = Nothing
             If theStream IsNot Nothing Then theStream.Close()
             Exit Sub
         End If
