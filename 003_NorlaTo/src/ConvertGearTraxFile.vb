@@ -287,10 +287,12 @@ Module ConvertGearTraxFile
                 If intPos > 0 Then
                     Dim strLine As String = Mid(strGTXFile(intI), intPos + 2, strGTXFile(intI).Length - intPos - 2)
                     ExtractSimpleValue(strLine, dblValue, 4, boolValueisValid)
-                    If boolConvertToPinion Then
-                        myGear.dblAddModCoef = dblValue
-                    Else
-                        mySpur.dblAddModCoef = dblValue
+                    If boolValueisValid Then
+                        If boolConvertToPinion Then
+                            myGear.dblAddModCoef = dblValue
+                        Else
+                            mySpur.dblAddModCoef = dblValue
+                        End If
                     End If
                 End If
                 Exit For
