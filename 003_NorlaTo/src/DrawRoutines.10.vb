@@ -292,7 +292,7 @@ Partial Module DrawRoutines
 
             sngRackY1W = sngY2W + Math.Sin(dblPr) * myC2.dblBaseDiameter / 2 / sngWP1
             sngRackX1W = sngX2W + Math.Cos(dblPr) * myC2.dblBaseDiameter / 2 / sngWP1
-            sngRackX2W = sngX2W + (myAP1.dblCenterDistanceActual / sngWP2 + myC1.dblDedendum) / sngWP2
+            sngRackX2W = sngX2W + (myAP1.dblCenterDistanceActual + myC1.dblDedendum) / sngWP2
             sngRackY2W = sngY2W - myC1.dblDedendum / Math.Tan(dblPr) / sngWP2
 
             ReDim floOD(3)
@@ -313,7 +313,7 @@ Partial Module DrawRoutines
                 sngX1W / sngWP2, sngY1W / sngWP2, sngZ1W / sngWP2, 0, sngEW, sngNS, 0, Scale, 1)
 
             DrawCirclePoint3d(g, pn2, sngX2W / sngWP1 + sngRackX1W, sngY2W / sngWP1 + sngRackY1W, 0.0#, sngX1W / sngWP2, _
-                sngY1W / sngWP2, sngZ1W / sngWP2 * Scale, 0.0#, sngEW, sngNS, Scale)
+                sngY1W / sngWP2, sngZ1W / sngWP2, 0.0#, sngEW, sngNS, Scale)
 
             ' Start of contact from the rack's addendum line: x = pitch radius − addendum, y =
             ' addendum / tan(pressure angle). For example, 0.1 / tan 20° ≈ 0.275.
