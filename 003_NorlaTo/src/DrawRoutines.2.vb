@@ -281,7 +281,7 @@ Partial Module DrawRoutines
                                 objCom.Keyway, objCom.dblKeyWidth(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch), objCom.dblKeyHeight(objCom.Keyway, objCom.dblBore(objCom), objCom.Inch),
                                 -sng + sngOnToothCenter, 0, Yadder, 0, 0, 0,
                                 -myAP.dblZ, dblWest, myAP.dblX,
-                                CType(-myAP.dblBevelShaftAngle, Single), sng + sngOnToothCenter, sngEW, sngNS, dblScale)
+                                CType(-myAP.dblBevelShaftAngle, Single), -sng + sngOnToothCenter, sngEW, sngNS, dblScale)
                     Else
                         With objCom
                             DrawBoreRev2(g, penSL, "X"c, objCom.dblBore(objCom), .dblBoreChamfer,
@@ -347,7 +347,7 @@ Partial Module DrawRoutines
             DrawLine3dRev2(g, penPitchLine,
                        0, 0, ((objCom.dblHubProjectionSide(1) + objCom.dblMidPlane) * 1.3),
                        0, 0, ((-objCom.dblHubProjectionSide(2) - objCom.dblMidPlane) * 1.3),
-                       0, CType(-myAP.dblBevelShaftAngle, Single), myAP.dblX, myAP.dblY, dblNorth,
+                       0, CType(-myAP.dblBevelShaftAngle, Single), myAP.dblX, dblWest, dblNorth,
                        sngEW, sngNS, 0, dblScale, 1)
             DrawCenterPoint2DRev2(g, CType(myAP.dblX, Single), CType(myAP.dblY, Single), CType(myAP.dblZ, Single), 0, sngEW, sngNS, dblScale)
         Else
