@@ -15,11 +15,11 @@ Partial Module DrawRoutines
         ' Face-gear pitch lines run only from +FaceWidth/2 down to 0, and the last flag is set.
         If (c.External_Internal_Rack = Spur.ExternalInternalRack.Internal) Then
             DrawPitchLines(g, myTeethPen, c.dblPitchDiameter / Inch, c.dblFaceWidth / 2 / Inch, -c.dblFaceWidth / 2 / Inch, sngEW, sngNS,
-                           myAP.dblX / Inch, dbl_Y, myAP.dblZ / Inch, c.dblHelicalAngle, c.Helix_Direction,
+                           myAP.dblX / Inch, dbl_Y / Inch, myAP.dblZ / Inch, c.dblHelicalAngle, c.Helix_Direction,
                            CShort(c.intNumberOfTeeth), myAP.sngMateCompensateAngle, True, False, Scale)
         ElseIf (c.External_Internal_Rack = Spur.ExternalInternalRack.Face) Then
             DrawPitchLines(g, myTeethPen, c.dblPitchDiameter / Inch, c.dblFaceWidth / 2 / Inch, 0, sngEW, sngNS,
-                           myAP.dblX / Inch, dbl_Y, myAP.dblZ / Inch, c.dblHelicalAngle, c.Helix_Direction,
+                           myAP.dblX / Inch, dbl_Y / Inch, myAP.dblZ / Inch, c.dblHelicalAngle, c.Helix_Direction,
                            CShort(c.intNumberOfTeeth), myAP.sngMateCompensateAngle, True, True, Scale)
         Else
             ' At a shaft angle of 0, both Y and the mate compensate angle are negated. At any
@@ -44,7 +44,7 @@ Partial Module DrawRoutines
             If myAP.dblSpurShaftAngle = 0 Then
                 DrawCylinderEdges(g, myFacePen, Axis, c.dblMajorDiameter / Inch, c.dblFaceWidth / 2 / Inch,
                                 c.dblMajorDiameter / Inch, -c.dblFaceWidth / 2 / Inch,
-                                myAP.dblX / Inch, dbl_Y, myAP.dblZ / Inch, 0, sngEW, sngNS, Scale)
+                                myAP.dblX / Inch, dbl_Y / Inch, myAP.dblZ / Inch, 0, sngEW, sngNS, Scale)
             Else
                 ' A shaft angle of exactly 90 passes -Y and a mate compensate angle of 0. Other
                 ' angles keep +Y and the real compensate angle. Both negate Z.
@@ -68,6 +68,7 @@ Partial Module DrawRoutines
             DrawRingFace3dRev2(g, ShadePen, c.dblShadingID1stSide(c), c.dblMajorDiameter, 0, 0, -c.dblFaceWidth / 2 _
                                , -c.dblFaceWidth / 2, True, 0, CSng(myAP.dblSpurShaftAngle), CSng(myAP.dblX), CSng(dbl_Y),
                                CSng(myAP.dblZ), sngEW, sngNS, 60, Scale / Inch, 0.25, False, objOptions.Shaded_Display_Near_Side.GetHashCode)
+            ShadePen.Dispose()
 
         ElseIf c.External_Internal_Rack = Spur.ExternalInternalRack.Internal Then
 
@@ -85,7 +86,7 @@ Partial Module DrawRoutines
             End If
 
             DrawCylinderEdges(g, myFacePen, Axis, c.dblBlankOD / Inch, c.dblMidPlane / Inch,
-                            c.dblBlankOD / Inch, -c.dblMidPlane / Inch, myAP.dblX / Inch, dbl_Y, myAP.dblZ / Inch, 0, sngEW, sngNS, Scale)
+                            c.dblBlankOD / Inch, -c.dblMidPlane / Inch, myAP.dblX / Inch, dbl_Y / Inch, myAP.dblZ / Inch, 0, sngEW, sngNS, Scale)
         ElseIf c.External_Internal_Rack = Spur.ExternalInternalRack.Face Then
             ' The face-gear tooth ring runs from the pitch diameter to PitchDiameter + 2 *
             ' FaceWidth, at addendum height. For example, pitch 4 and face width 0.5 give an outer
@@ -323,7 +324,7 @@ Partial Module DrawRoutines
             DrawLine3dRev2(g, myPen120, BaseRotate2, CapScrewY6, Width2, CapScrewRad, CapScrewY4, Width2, sngZX, sngShaftAngle, Xc, Yc, Zc, sngEW, sngNS, 0, Scale, 1)
 
             DrawLine3dRev2(g, myPen120, BaseRotate, CapScrewY, Width1, BaseRotate1, CapScrewY3, Width1, sngZX, sngShaftAngle, Xc, Yc, Zc, sngEW, sngNS, 0, Scale, 1)
-            DrawLine3dRev2(g, myPen120, BaseRotate1, CapScrewY3, Width1, BaseRotate2, CapScrewY6, Width1, sngZY, sngShaftAngle, Xc, Yc, Zc, sngEW, sngNS, 0, Scale, 1)
+            DrawLine3dRev2(g, myPen120, BaseRotate1, CapScrewY3, Width1, BaseRotate2, CapScrewY6, Width1, sngZX, sngShaftAngle, Xc, Yc, Zc, sngEW, sngNS, 0, Scale, 1)
             DrawLine3dRev2(g, myPen120, BaseRotate2, CapScrewY6, Width1, CapScrewRad, CapScrewY4, Width1, sngZX, sngShaftAngle, Xc, Yc, Zc, sngEW, sngNS, 0, Scale, 1)
 
 
