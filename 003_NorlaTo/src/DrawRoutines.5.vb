@@ -112,7 +112,7 @@ Partial Module DrawRoutines
                 ' DRAW the fillet
                 DrawCylinderEdgesRev2(g, penSL, "X", dblOD - dblFillet * 2, dblXc, dblYc, ZTopPLane, _
                                               dblOD, dblXc, dblYc, ZTopPLane - dblFillet * intSides, _
-                                              myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                                              myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, Scale)
                 'DRAw the cylinder part
                 'OuterRing
                 DrawCircle3dRev2(g, penSL, dblOD, dblXc, dblYc, ZTopPLane - dblFlangeThickness + dblFillet * intSides, 0, sngShaftAngle, _
@@ -120,13 +120,13 @@ Partial Module DrawRoutines
                 'Cylinder side of outer ring
                 DrawCylinderEdgesRev2(g, penSL, "X", dblOD, dblXc, dblYc, ZTopPLane - dblFillet * intSides, _
                                     dblOD, dblXc, dblYc, ZTopPLane - dblFlangeThickness + dblFillet * intSides, _
-                                    myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                                    myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, Scale)
                 DrawCircle3dRev2(g, penSL, dblOD - dblFillet * 2, dblXc, dblYc, ZTopPLane - dblFlangeThickness, 0, sngShaftAngle, _
                                  myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, 60, Scale, 0.25, shpMountingFace)
                 ' DRAW the fillet
                 DrawCylinderEdgesRev2(g, penSL, "X", dblOD, dblXc, dblYc, ZTopPLane - dblFlangeThickness + dblFillet * intSides, _
                                                dblOD - dblFillet * 2, dblXc, dblYc, ZTopPLane - dblFlangeThickness, _
-                                              myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                                              myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, Scale)
                 'DRAw the cylinder part
                 DrawCircle3dRev2(g, penSL, dblBore1, dblXc, dblYc, ZTopPLane - dblFlangeThickness, 0, sngShaftAngle, _
                                  myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, 60, Scale, 0.25, shpMountingFace)
@@ -135,7 +135,7 @@ Partial Module DrawRoutines
                      myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, 60, Scale, 0.25, shpMountingFace)
                 DrawCylinderEdgesRev2(g, penSL, "X", dblBore1, dblXc, dblYc, ZTopPLane - dblFlangeThickness, _
                              dblBore1, dblXc, dblYc, ZTopPLane - dblFlangeThickness - dblUC, _
-                             myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                             myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, Scale)
             End If
             ' The taper starts at the inner flange face. The unsigned flange thickness is
             ' subtracted on side +1 and added on side -1.
@@ -147,7 +147,7 @@ Partial Module DrawRoutines
 
                 DrawCylinderEdgesRev2(g, penSL, "X", dblbushingBore, dblXc, dblYc, ZTopPLane - dblUC - B.Bushing.dblFlangeThickness(B.Mounting_Split_Taper_Bushing, B.Inch), _
                                  dblSmallEnd, dblXc, dblYc, ZTopPLane - dblBushingLength, _
-                                  myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                                  myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, Scale)
                 DrawBoreRev2(g, penSL, "X", .dblBore(B), .dblBoreChamfer, ZTopPLane - dblBushingLength, ZTopPLane, .Keyway, _
                             B.dblKeyWidth(.Keyway, .dblBore(B), .Inch), .dblKeyHeight(.Keyway, .dblBore(B), .Inch), myAP.sngMateCompensateAngle, 0, 0, 0, 0, 0, myAP.dblX, myAP.dblY, myAP.dblZ, myAP.dblBevelShaftAngle, myAP.sngMateCompensateAngle, sngEW, sngNS, sngScale)
             Else
@@ -157,7 +157,7 @@ Partial Module DrawRoutines
                                  myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, 60, Scale, 0.25, shpMountingFace)
                 DrawCylinderEdgesRev2(g, penSL, "X", dblbushingBore, dblXc, dblYc, ZTopPLane - dblUC + B.Bushing.dblFlangeThickness(B.Mounting_Split_Taper_Bushing, B.Inch), _
                                  dblSmallEnd, dblXc, dblYc, ZTopPLane - dblBushingLength, _
-                                 myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                                 myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, Scale)
 
                 ' The start and end planes are swapped from the side +1 call, so the bore always
                 ' runs from the top plane toward the small end.
@@ -263,37 +263,37 @@ Partial Module DrawRoutines
                 Next
             Else
                 DrawCircle3dRev2(g, penSL, dblLT1, dblXc, dblYc, ZTopPLane, 0, sngShaftAngle, _
-                            myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg, sngEW, sngNS, 60, sngScale, 0.25, shpMountingFace)
+                            myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, 60, sngScale, 0.25, shpMountingFace)
                 DrawCircle3dRev2(g, penSL, dblbushingBore, dblXc, dblYc, ZTopPLane - dblFillet, 0, sngShaftAngle, _
-                                 myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg, sngEW, sngNS, 60, sngScale, 0.25, shpMountingFace)
+                                 myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, 60, sngScale, 0.25, shpMountingFace)
                 DrawCircle3dRev2(g, penSL, dblLT2, dblXc, dblYc, ZTopPLane - dblFaceWidth, 0, sngShaftAngle, _
-                                 myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg, sngEW, sngNS, 60, sngScale, 0.25, shpMountingFace)
+                                 myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, 60, sngScale, 0.25, shpMountingFace)
                 DrawCircle3dRev2(g, penSL, dblST1, dblXc, dblYc, ZTopPLane - dblFaceWidth + dblFillet, 0, sngShaftAngle, _
-                                      myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg, sngEW, sngNS, 60, sngScale, 0.25, shpMountingFace)
+                                      myAP.dblX, myAP.dblY, myAP.dblZ, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, 60, sngScale, 0.25, shpMountingFace)
             End If
 
             If intSides = 1 Then
 
                 DrawCylinderEdgesRev2(g, penSL, "X", dblLT1, dblXc, dblYc, .dblApextoBack - dblFillet, _
                                             dblbushingBore, dblXc, dblYc, .dblApextoBack - dblFillet, _
-                                            myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                                            myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, Scale)
                 DrawCylinderEdgesRev2(g, penSL, "X", dblLT2, dblXc, dblYc, .dblApexToFace, _
                                            dblST1, dblXc, dblYc, .dblApexToFace + dblFillet, _
-                                           myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                                           myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, Scale)
                 DrawCylinderEdgesRev2(g, penSL, "X", dblST1, dblXc, dblYc, .dblApexToFace + dblFillet, _
                                            dblbushingBore, dblXc, dblYc, .dblApextoBack - dblFillet, _
-                                           myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                                           myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, Scale)
 
             Else
                 DrawCylinderEdgesRev2(g, penSL, "X", dblLT1, dblXc, dblYc, .dblApexToFace, _
                                            dblbushingBore, dblXc, dblYc, .dblApexToFace + dblFillet, _
-                                           myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                                           myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, Scale)
                 DrawCylinderEdgesRev2(g, penSL, "X", dblLT2, dblXc, dblYc, .dblMountingDistance, _
                                            dblST1, dblXc, dblYc, .dblMountingDistance - dblFillet, _
-                                           myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                                           myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, Scale)
                 DrawCylinderEdgesRev2(g, penSL, "X", dblST1, dblXc, dblYc, .dblMountingDistance - dblFillet, _
                                            dblbushingBore, dblXc, dblYc, .dblApexToFace + dblFillet, _
-                                           myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg, sngEW, sngNS, Scale)
+                                           myAP.dblX, myAP.dblY, myAP.dblZ, sngShaftAngle, sngMateAngleDeg * DEG2RAD, sngEW, sngNS, Scale)
             End If
 
             'Draw the tapped holes
