@@ -258,7 +258,7 @@ Partial Module DrawRoutines
                    sngTapDrillDepth, _
                    sngTapDepth, _
                    1.059 + 1, _
-                   dblX, dblY, -dblCenterOfFlange, 0, 0, myAP.dblX, myAP.dblY, myAP.dblZ, dblZ, 0, sngEW, sngNS, sngScaleInch)
+                   dblX, dblY, -dblCenterOfFlange, 0, 0, XPos, YPos, ZPos, dblZ, 0, sngEW, sngNS, sngScaleInch)
             ' Screws are drawn only for the flanged styles that also get a flange above.
             If S.Mounting_Split_Taper_Bushing >= Bushing.MountingStyle.B_Bushing_0_500_to_1_938_Bore Then
                 ' -shortSide makes the screw face opposite to the tapped hole.
