@@ -13,7 +13,7 @@ Partial Module DrawRoutines
         'across flats
         'Corrected the AF to a lowercase hex screw size instead of UNC.  Hex screws are SAE standard.
         Select Case sngScrewSize
-            Case 0.1875, 0.19 '3/16 In
+            Case 0.1875, 0.19F '3/16 In
                 Return CSng(0.3125 * myInch) '5/16 In
             Case 0.25 '1/4 In
                 Return CSng(0.4375 * myInch) '7/16 In
@@ -45,7 +45,7 @@ Partial Module DrawRoutines
 
         sngScrewSize /= myInch  'convert to inches just for the purpose of comparing to table
         Select Case sngScrewSize
-            Case 0.1875, 0.19 '3/16 In
+            Case 0.1875, 0.19F '3/16 In
                 Return CSng(0.12 * myInch)
             Case 0.25 '1/4 In
                 Return CSng(0.156 * myInch)
@@ -148,14 +148,14 @@ Partial Module DrawRoutines
         DrawCylinderEdgesRev2(g, penHJL, Axis, dblDrillDia, sX1, sY1, sZ1, dblDrillDia, sX2, sY2, sZ2, Xc, Yc, Zc, sngShaftAngle, sngMateCompAngleRad, sngEW, sngNS, myScale)
 
         ' An end diameter of 0 makes the edges meet at one point, the drill tip. The offsets for
-        ' this cone are taken along Z from the unrotated X, Y, Z.
-        If blnThruHole Then DrawCylinderEdgesRev2(g, penHJL, Axis, dblDrillDia, X, Y, Z + (dblDrillDepth * TapDirection), 0, X, Y, Z + ((dblDrillDepth + dblTipHeight) * TapDirection), Xc, Yc, Zc, sngShaftAngle, sngMateCompAngleRad, sngEW, sngNS, myScale)
+        ' this cone are taken along the hole axis from the drill end.
+        If blnThruHole Then DrawCylinderEdgesRev2(g, penHJL, Axis, dblDrillDia, sX2, sY2, sZ2, 0, sX2 + If(Axis = "X", dblTipHeight * TapDirection, 0), sY2 + If(Axis = "Y", dblTipHeight * TapDirection, 0), sZ2 + If(Axis = "Z", dblTipHeight * TapDirection, 0), Xc, Yc, Zc, sngShaftAngle, sngMateCompAngleRad, sngEW, sngNS, myScale)
         'draw tip of drill
         Dim penRYT As Pen = New Pen(Color.FromArgb(120, penSL.Color), 1 / g.DpiX)
         Dim dash2() As Single = {8.0F, 4.0F, 2.0F, 4.0F}
         penRYT.DashPattern = dash2
-        ' The centerline runs from the hole top to the drill end, with dblTipHeight added along Z.
-        DrawLine3dRev2(g, penRYT, sX1, sY1, sZ1, sX2, sY2, sZ2 + (dblTipHeight * TapDirection), 0, sngShaftAngle, Xc, Yc, Zc, sngEW, sngNS, sngMateCompAngleRad, myScale, 1)
+        ' The centerline runs from the hole top to the drill end, with dblTipHeight added along the hole axis.
+        DrawLine3dRev2(g, penRYT, sX1, sY1, sZ1, sX2 + If(Axis = "X", dblTipHeight * TapDirection, 0), sY2 + If(Axis = "Y", dblTipHeight * TapDirection, 0), sZ2 + If(Axis = "Z", dblTipHeight * TapDirection, 0), 0, sngShaftAngle, Xc, Yc, Zc, sngEW, sngNS, sngMateCompAngleRad, myScale, 1)
         ' Only the pens made here are disposed. penSL belongs to the caller.
         penRYT.Dispose()
         penHJL.Dispose()
@@ -294,6 +294,7 @@ Partial Module DrawRoutines
             DrawCircle3dRev2(g, penRYT, Pd, 0, 0, Width1, 0, CSng(myShaftAngle), Xc, Yc, Zc, 0, sngEW, sngNS, 150, Scale, 0.25, ptBuf)
             DrawCircle3dRev2(g, penRYT, Pd, 0, 0, Width2, 0, CSng(myShaftAngle), Xc, Yc, Zc, 0, sngEW, sngNS, 150, Scale, 0.25, ptBuf)
         End If
+        penRYT.Dispose()
     End Sub
     Public Sub DrawPitchLines(g As Graphics, myPen As Pen, Pd As Double, Width1 As Single, Width2 As Single,
                               sngEW As Single, sngNS As Single, Xc As Double, Yc As Double, Zc As Double,
@@ -381,6 +382,7 @@ Partial Module DrawRoutines
                 Next i
             End If
         End If
+        penRYT.Dispose()
     End Sub
 
     Public Sub DrawConicalPitchLines(g As Graphics, myPen As Pen, Pd As Double, ApexOffset As Double, Length As Double,
