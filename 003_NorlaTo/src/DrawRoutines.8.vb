@@ -148,13 +148,10 @@ Partial Module DrawRoutines
                 Y1 = myTempY * MyCosYMateAngle - myTempX * MySinYMateAngle
                 Z1 = myTempZ
 
+                'move origin to bevel center
                 X1 += Xc
                 Y1 += Yc
                 Z1 += Zc
-                'move origin to bevel center
-                X1 += Xc * 25.4 / in_mm
-                Y1 += Yc * 25.4 / in_mm
-                Z1 += Zc * 25.4 / in_mm
 
                 RotatePoint3d(X1, Y1, Z1, sngEW, sngNS, 1)
 
@@ -232,14 +229,14 @@ Partial Module DrawRoutines
                   ByVal gYc As Double, ByVal gZc As Double, _
                   ByVal EWd As Double, ByVal NSd As Double, ByVal Scale As Double)
         Dim intN As Int32
-        Dim mySinX As Single
-        Dim myCosX As Single
+        Dim mySinX As Single = Math.Sin(EWd * PI180)
+        Dim myCosX As Single = Math.Cos(EWd * PI180)
 
         Dim myTempX As Single = X * myCosX - gZc * mySinX
         Dim myTempZ As Single = X * mySinX + gZc * myCosX
 
-        Dim myCosYm As Single
-        Dim mySinYm As Single
+        Dim myCosYm As Single = Math.Cos(NSd * PI180)
+        Dim mySinYm As Single = Math.Sin(NSd * PI180)
         myTempZ = Y * myCosYm + mySinYm * myTempZ
         Dim myTempY As Single = Y * mySinYm - myCosYm * myTempZ
 
@@ -474,8 +471,8 @@ Partial Module DrawRoutines
                 myTempZ = Z1
 
                 'Find Gear Center
-                X1 = CSng(myNewPointX + Xc)
-                Y1 = CSng(myNewPointY + Yc)
+                X1 = CSng(myNewPointX + gXc)
+                Y1 = CSng(myNewPointY + gYc)
                 Z1 = myTempZ + 0
 
                 'rotate by EW
@@ -594,7 +591,6 @@ Partial Module DrawRoutines
 
                 Z1 = gZc
                 RotatePoint3d(X1, Y1, Z1, sngEW, sngNS, 1)
-                gZc = Z1
                 AddPoint(myPoints, X1, Y1, Scale)
             Next
             If myPoints IsNot Nothing Then g.DrawCurve(myPen, myPoints, 0.25!)
