@@ -35,10 +35,8 @@ Public Class SweepCI
                 ReDim m_objSketch(0)
             Else
                 If Index > m_objSketch.Length - 1 Then
-                    ' Grows by exactly one slot, so sketches must be added in order. With one
-                    ' slot, setting index 1 gives two slots, but setting index 3 also gives
-                    ' only two slots and the assignment then throws.
-                    ReDim Preserve m_objSketch(m_objSketch.Length)
+                    ' Grows to exactly Index + 1 slots, keeping the sketches already set.
+                    ReDim Preserve m_objSketch(Index)
                 End If
             End If
             m_objSketch(Index) = Value
@@ -233,7 +231,7 @@ Public Class PartFeaturesALL
     <NonSerialized()> Private m_objGuideCurveSet As New GuideCurveSetCI
 
     ''' <summary>
-    ''' Starts with three slots, and the indexer setter resizes it on every write.
+    ''' Starts with three slots, and the indexer setter grows it when a write is past the end.
     ''' </summary>
     <NonSerialized()> Private m_dblPlanetPositions(2) As Double
 
@@ -421,10 +419,11 @@ Public Class PartFeaturesALL
             Return m_dblPlanetPositions(Index)
         End Get
         Set(ByVal Value As Double)
-            ' Resizes the array to exactly Index + 1 on every write and keeps only values up
-            ' to Index. Write positions in ascending order: after setting 0, 1 and 2, setting
-            ' 1 again shrinks the array to two slots and drops position 2.
-            ReDim Preserve m_dblPlanetPositions(Index)
+            ' Grows the array to Index + 1 when Index is past the end, keeping stored values.
+            ' The array never shrinks, so positions may be written in any order.
+            If m_dblPlanetPositions Is Nothing OrElse Index > m_dblPlanetPositions.Length - 1 Then
+                ReDim Preserve m_dblPlanetPositions(Index)
+            End If
             m_dblPlanetPositions(Index) = Value
         End Set
     End Property
