@@ -12,24 +12,24 @@ Partial Module Formulas
         ' in the <= 6 band and H7 gives 12, while 6.01 mm falls in the <= 10 band and gives 15.
         ' Inserting a band out of order would hide every larger band after it.
         Select Case Dia_mm
-            ' Zero, negative and very small diameters all land here and yield zero for every
-            ' grade.
+            ' Zero, negative and very small diameters all land here and get the values of the
+            ' smallest band.
             Case Is <= 3
                 ' The grade must match one of these strings exactly. Any other string leaves the
                 ' function result at its default of zero, because no branch assigns it.
                 Select Case TOL
                     Case "H6"
-                        ISOBoreTolerance = 0
+                        ISOBoreTolerance = 6
                     Case "H7"
-                        ISOBoreTolerance = 0
+                        ISOBoreTolerance = 10
                     Case "H8"
-                        ISOBoreTolerance = 0
+                        ISOBoreTolerance = 14
                     Case "H9"
-                        ISOBoreTolerance = 0
+                        ISOBoreTolerance = 25
                     Case "H10"
-                        ISOBoreTolerance = 0
+                        ISOBoreTolerance = 40
                     Case "H11"
-                        ISOBoreTolerance = 0
+                        ISOBoreTolerance = 60
                 End Select
             ' Each band below lists the six grades in rising order, and the value grows with the
             ' grade. When editing a row, keep that ordering so that H11 stays the widest.
