@@ -560,7 +560,7 @@ Partial Module Formulas
                     Case 12 : aryDINdia(0) = 55
                     Case 13 : ReDim aryDINdia(1) : aryDINdia(0) = 58 : aryDINdia(1) = 60
                     Case 14 : ReDim aryDINdia(1) : aryDINdia(0) = 60 : aryDINdia(1) = 62
-                    Case 15 : ReDim aryDINdia(1) : aryDINdia(0) = 65
+                    Case 15 : aryDINdia(0) = 65
                     Case 16 : ReDim aryDINdia(2) : aryDINdia(0) = 68 : aryDINdia(1) = 70 : aryDINdia(2) = 72
                     Case 17 : aryDINdia(0) = 75
                     Case 18 : ReDim aryDINdia(1) : aryDINdia(0) = 78 : aryDINdia(1) = 80
@@ -599,7 +599,7 @@ Partial Module Formulas
                     Case 12 : ReDim aryDINdia(1) : aryDINdia(0) = 68 : aryDINdia(1) = 70
                     Case 13 : ReDim aryDINdia(1) : aryDINdia(0) = 72 : aryDINdia(1) = 75
                     Case 14 : ReDim aryDINdia(2) : aryDINdia(0) = 75 : aryDINdia(1) = 78 : aryDINdia(2) = 80
-                    Case 15 : ReDim aryDINdia(1) : aryDINdia(0) = 82 : aryDINdia(0) = 82
+                    Case 15 : aryDINdia(0) = 82
                     Case 16 : ReDim aryDINdia(2) : aryDINdia(0) = 85 : aryDINdia(1) = 88 : aryDINdia(2) = 90
                     Case 17 : aryDINdia(0) = 92
                     Case 18 : ReDim aryDINdia(2) : aryDINdia(0) = 95 : aryDINdia(1) = 98 : aryDINdia(2) = 100
