@@ -327,8 +327,8 @@ Partial Module Formulas
             ' With fewer than 2 involute points the routine returns here. myDB then holds flat
             ' involute triples, without back-cone mapping, mirror or spiral twist.
             If intInvolute < 2 Then Exit Sub
-            x1 = dblMasterInvolute(intInvolute - 1, 1)
-            y1 = dblMasterInvolute(intInvolute - 1, 2)
+            x1 = dblMasterInvolute(intInvolute, 1)
+            y1 = dblMasterInvolute(intInvolute, 2)
             lpointl = Math.Sqrt((x1 ^ 2) + (y1 ^ 2))
             alphas = ArcCos((dblSPD / 2) / (lpointl))
 
@@ -345,7 +345,7 @@ Partial Module Formulas
             Dim ra As Double
             Dim sRADID As Double
             sRADID = (S.dblFormativePitchDiameter) - ((S.dblDedendum) * 2)
-            xcIA = FindFilletCenterXforNoTrochoid(x1, y1, dblMasterInvolute(intInvolute - 2, 1), dblMasterInvolute(intInvolute - 2, 2), S.dblFilletRadius, sRADID)
+            xcIA = FindFilletCenterXforNoTrochoid(x1, y1, dblMasterInvolute(intInvolute - 1, 1), dblMasterInvolute(intInvolute - 1, 2), S.dblFilletRadius, sRADID)
 
 
             ' The fillet centre sits at root radius + fillet radius from the origin, so the fillet
