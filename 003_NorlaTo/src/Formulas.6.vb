@@ -320,13 +320,13 @@ Partial Module Formulas
         Dim Clearance As Double
         Dim ClearanceAngle As Double
         Dim p As Double
-        Dim PitchDiameter As Double = S.dblPitchDiameter
-        Dim Addendum As Double = S.dblAddendum
-        Dim Dedendum As Double = S.dblDedendum
-        Dim FilletRadius As Double = S.dblFilletRadius
+        Dim PitchDiameter As Double = S.dblPitchDiameter * (1 + dblShrinkage)
+        Dim Addendum As Double = S.dblAddendum * (1 + dblShrinkage)
+        Dim Dedendum As Double = S.dblDedendum * (1 + dblShrinkage)
+        Dim FilletRadius As Double = S.dblFilletRadius * (1 - dblShrinkage)
         Dim PressureAngle As Double = S.dblPressureAngle
-        Dim BaseDia As Double = S.dblBaseDiameter
-        Dim NormalPitch As Double = S.dblNormalPitch
+        Dim BaseDia As Double = S.dblBaseDiameter * (1 + dblShrinkage)
+        Dim NormalPitch As Double = S.dblNormalPitch / (1 + dblShrinkage)
         Dim pm As Double = 0
         Dim ar1 As Double
         Dim cx As Double
@@ -375,6 +375,7 @@ Partial Module Formulas
                 End If
 
         End Select
+        ra = ra * (1 - dblShrinkage)
         ' pm is still 0 here, so Related_Angle is 0 and only tx2 adjusts the rotation. The value
         ' pm gets below never reaches ProfileRotation.
         Related_Angle = Atan(pm / 1 / PitchDiameter) / RadPerDegree
