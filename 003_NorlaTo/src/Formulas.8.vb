@@ -45,10 +45,12 @@ Partial Module Formulas
             C1 = Y1 - b1 * x1
             '
         Else
+            IntersectionX = x1
             IntersectionY = Y1
             If (x4 - x3 <> 0) Then
                 b2 = (y4 - Y3) / (x4 - x3)
-                IntersectionX = (C2 - C1) / b2
+                C2 = Y3 - b2 * x3
+                IntersectionY = b2 * x1 + C2
             End If
             Exit Sub
         End If
@@ -61,9 +63,9 @@ Partial Module Formulas
             C2 = Y3 - b2 * x3
             '
         Else
-            IntersectionY = (a2 - a1) / (1 / b1)
+            IntersectionX = x3
             C2 = Y3 - b2 * x3
-            IntersectionX = (C2 - C1) / b1
+            IntersectionY = b1 * x3 + C1
 
             Exit Sub
         End If
@@ -71,8 +73,9 @@ Partial Module Formulas
         ' Both slopes are finite here. Example: (0,0)-(2,2) gives b1 = 1, C1 = 0, a1 = 0.
         ' (0,2)-(2,0) gives b2 = -1, C2 = 2, a2 = 2. Both formulas give 1, so the crossing is
         ' (1,1). Parallel segments divide by zero and give Infinity or NaN, not an exception.
-        IntersectionY = (a2 - a1) / (1 / b1 - 1 / b2)
         IntersectionX = (C2 - C1) / (b1 - b2)
+        IntersectionY = b1 * IntersectionX + C1
+        If b2 = 0 Then IntersectionY = C2
 
     End Sub
 
@@ -86,15 +89,15 @@ Partial Module Formulas
 
         LinesIntersect = False
 
-        ' When x1 equals x2 neither branch sets the flag, so a segment with no x extent never
-        ' reports an intersection. The same holds for equal y values and for the second segment.
+        ' When x1 equals x2 the second branch accepts only IntX equal to x1. The same holds for
+        ' equal y values and for the second segment.
         If x1 > x2 Then
 
             If IntX >= x2 And IntX <= x1 Then
                 LinesIntersectX = True
             End If
 
-        ElseIf x1 < x2 Then
+        Else
 
             If IntX <= x2 And IntX >= x1 Then
                 LinesIntersectX = True
@@ -112,7 +115,7 @@ Partial Module Formulas
                 LinesIntersectY = True
             End If
 
-        ElseIf Y1 < Y2 Then
+        Else
 
             If IntY <= Y2 And IntY >= Y1 Then
                 LinesIntersectY = True
@@ -131,7 +134,7 @@ Partial Module Formulas
                 LinesIntersectSlopeX = True
             End If
 
-        ElseIf x3 < x4 Then
+        Else
 
             If IntX <= x4 And IntX >= x3 Then
                 LinesIntersectSlopeX = True
@@ -150,7 +153,7 @@ Partial Module Formulas
                 LinesIntersectSlopeY = True
             End If
 
-        ElseIf Y3 < y4 Then
+        Else
 
             If IntY <= y4 And IntY >= Y3 Then
                 LinesIntersectSlopeY = True
