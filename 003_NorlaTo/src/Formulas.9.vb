@@ -761,9 +761,9 @@ Partial Module Formulas
                                            BetweenTeeth As Integer) As Double
 
         Dim shrtN As Integer = BetweenTeeth - 1
-        ' Teeth / NormalDP gives the pitch diameter in inches. The metric branch turns it into
+        ' Teeth / TransverseDP gives the pitch diameter in inches. The metric branch turns it into
         ' millimetres before the base diameter is derived from it.
-        Dim dblPitchDiameter As Double = Teeth / NormalDP
+        Dim dblPitchDiameter As Double = Teeth / TransverseDP
         If Units = ciUnits.Metric Then dblPitchDiameter *= 25.4
         Dim dblBaseDiameter As Double = dblPitchDiameter * Math.Cos(PAn * Math.PI / 180)
         Dim dblInvPA As Double = INV(PAn * Math.PI / 180)
@@ -823,6 +823,8 @@ Partial Module Formulas
                 GetSpanMeasurements = shrtR * Math.Cos(PA * Math.PI / 180) * (ToothThickness / shrtR + 2 * Math.PI * shrtN / shrtZ + dblInvComp)
                 On Error GoTo 0
             Else
+                ' Internal gears pass the space width here, so the same formula gives the span across
+                ' BetweenTeeth spaces.
                 shrtN = BetweenTeeth - 1
                 shrtZ = Teeth
                 shrtR = PitchDiameter / 2
