@@ -363,7 +363,9 @@ Partial Module Formulas
 
     Public Sub Pause(ByVal sngTime As Integer)
         '   Pause the Excution for specified number of milliseconds.
+        exitFlag = False
         With Startup.objDraleLor.Timer1
+            RemoveHandler .Tick, AddressOf TimerEventProcessor
             AddHandler .Tick, AddressOf TimerEventProcessor
             ' Interval is in milliseconds and must be at least 1, which the Windows Forms Timer
             ' enforces.
@@ -373,7 +375,7 @@ Partial Module Formulas
 
         ' Timer1 delivers Tick through the Windows Forms message loop, so the wait pumps messages
         ' with DoEvents. Other UI events, clicks included, also run while pausing. The loop ends
-        ' only when exitFlag is True, and returns at once if it already is.
+        ' only when exitFlag is True.
         While exitFlag = False
             Application.DoEvents()
         End While
@@ -651,7 +653,7 @@ Partial Module Formulas
     '   This function returns the secant of X.
     '
     Public Function Secant(ByVal X As Double) As Double
-        Dim R As Double
+        Dim R As Double = 1
         If X <> 0 Then
             R = 1 / Math.Cos(X)
         End If
