@@ -357,7 +357,7 @@ Partial Public Class GearBelt
         For i = 0 To GB.intNumberOfTeeth - 1
             dblAngleX = 2 * System.Math.PI / GB.intNumberOfTeeth * i / (System.Math.PI / 180) + Rotation / (System.Math.PI / 180)
 
-            DrawArc3dByCSE(G, myPen, "Z", Temp(7, 0), Temp(7, 1), Temp(2, 0), Temp(2, 1), 0, 0, _
+            DrawArc3dByCSE(G, myPen, "Z", Temp(7, 0), Temp(7, 1), Temp(1, 0), Temp(1, 1), 0, 0, _
                              myAP.dblX, dblAPy, myAP.dblZ, sngEW, sngNS, dblAngleX, 8, Scale / sngInch, 1)
 
             DrawArc3dByCSE(G, myPen, "Z", Temp(1, 0), Temp(1, 1), Temp(2, 0), Temp(2, 1), Temp(0, 0), Temp(0, 1), _
