@@ -212,7 +212,7 @@ Public Class BeltWidthClass
                 iMetricLeadScrewTPI(2) = "50mm Belt Width"
                 iMetricLeadScrewTPI(3) = "85mm Belt Width"
 
-            Case GearBelt.BeltPitch.HTS_14mm  ' Pitch = 14mm
+            Case GearBelt.BeltPitch.HTS_14mm, GearBelt.BeltPitch.HTD_14mm  ' Pitch = 14mm
                 ReDim iMetricLeadScrewTPI(4)
 
                 iMetricLeadScrewTPI(0) = "40mm Belt Width"
