@@ -405,7 +405,7 @@ Public Class GearSizingSpur
             Dim lownmll As Integer
             lownmll = lown - lo2n
 
-            ' Ln and Hn are equal here: both are 200 at 200 teeth or more, and both are 0 below
+            ' Ln and Hn are equal here: both are 200 at 200 teeth or more, and both are 17 below
             ' 17. There is nothing to interpolate, so the lower row is used as it stands.
             If lownmll = 0 Then
                 Return 0.0
@@ -417,16 +417,16 @@ Public Class GearSizingSpur
     End Property
 
     ''' <summary>
-    ''' Fraction for blending from the ratio-1 column to column mgH(mg), taken linearly in 1/mg: (1
-    ''' − 1/mg)/(1 − 1/mgH). For mg = 2.25 it is 0.556/0.667 = 0.833. When mgH is 1 (mg of 1 or
-    ''' less) the fraction is 1.
+    ''' Fraction for blending from column mgL(mg) to column mgH(mg), taken linearly in 1/mg:
+    ''' (1/mgL − 1/mg)/(1/mgL − 1/mgH). For mg = 2.25 it is 0.556/0.667 = 0.833. When mgH equals
+    ''' mgL (mg of 1 or less, exactly 3, or 10 and above) the fraction is 1.
     ''' </summary>
     Public ReadOnly Property im(ByVal mg As Double) As Double
         Get
-            If mgH(mg) - 1 = 0 Then
+            If mgH(mg) - mgL(mg) = 0 Then
                 Return 1
             Else
-                Return (mgH(mg) / mg) * ((mg - 1) / (mgH(mg) - 1))
+                Return (mgH(mg) / mg) * ((mg - mgL(mg)) / (mgH(mg) - mgL(mg)))
             End If
         End Get
     End Property
@@ -454,24 +454,24 @@ Public Class GearSizingSpur
     Public ReadOnly Property Ln(ByVal Np As Integer) As Integer
         Get
             If Np >= 200 Then Return 200
-            If Np > 100 Then Return 100
+            If Np >= 100 Then Return 100
             If Np >= 60 Then Return 60
             If Np >= 40 Then Return 40
             If Np >= 30 Then Return 30
             If Np >= 25 Then Return 25
             If Np >= 20 Then Return 20
             If Np >= 17 Then Return 17
-            Return 0
+            Return 17
         End Get
     End Property
 
     ''' <summary>
-    ''' Upper tooth-count row. At 200 teeth or more it stays at 200, and below 17 it returns 0, like
+    ''' Upper tooth-count row. At 200 teeth or more it stays at 200, and below 17 it returns 17, like
     ''' Ln.
     ''' </summary>
     Public ReadOnly Property Hn(ByVal Np As Integer) As Integer
         Get
-            If Np < 17 Then Return 0
+            If Np < 17 Then Return 17
             If Np < 20 Then Return 20
             If Np < 25 Then Return 25
             If Np < 30 Then Return 30
