@@ -418,9 +418,6 @@ Public Class AnnotationWorm
             strOut = strOut & CadCase("Add. Mod. Coefficient:".PadRight(intLength)) & strHeader & """Addendum Modification Coefficient""" & vbCrLf
         End If
         If Direction_Gear Then strOut = strOut & CadCase("Direction Gear:".PadRight(intLength)) & strHeader & """Direction Gear""" & vbCrLf
-        If Lead_Gear Then strOut = strOut & CadCase("Lead Gear:".PadRight(intLength)) & strHeader & """Lead Gear""" & vbCrLf
-        If Lead_Worm Then strOut = strOut & CadCase("Lead Worm:".PadRight(intLength)) & strHeader & """Lead Worm""" & vbCrLf
-        If Lead_Worm_Angle Then strOut = strOut & CadCase("Lead Worm Angle:".PadRight(intLength)) & strHeader & """Lead Worm Angle""" & vbCrLf
         If Worm_Outside_Diameter Then strOut = strOut & CadCase("Worm Outside Diameter:".PadRight(intLength)) & strHeader & """Worm Outside Diameter""" & vbCrLf
         If Gear_Outside_Diameter Then strOut = strOut & CadCase("Gear Outside Diameter:".PadRight(intLength)) & strHeader & """Gear Outside Diameter""" & vbCrLf
         If Contact_Ratio Then strOut = strOut & CadCase("Contact Ratio:".PadRight(intLength)) & strHeader & """Contact Ratio""" & vbCrLf
