@@ -325,18 +325,14 @@ Imports System.Windows.Forms.Control
                 ' projection are greater than zero on the same side. Reading these properties
                 ' also refreshes warning slots 27/28 and 36/37.
                 If (Me.dblHubDiameterSide(1) > 0 And Me.dblHubProjectionSide(1) > 0 _
-                    Or Me.dblHubDiameterSide(2) > 0 And Me.dblHubProjectionSide(2) > 0) Then
-                    ' A valid hub on either side clears slot 40 whatever the keyway is.
+                    Or Me.dblHubDiameterSide(2) > 0 And Me.dblHubProjectionSide(2) > 0) _
+                    And Me.Keyway <> BoreKeyway.Bore_only Then
+                    ' A valid hub on either side together with a keyed bore clears slot 40.
                     Me.strWarning(40) = ""
                 Else
                     'hub and keyway not correct
-                    If Me.Keyway = BoreKeyway.Bore_only Then
-                        ' This is reached only with no valid hub and Bore_only. A keyed bore
-                        ' with no hub leaves slot 40 empty.
-                        Me.strWarning(40) = "The standard set screw is set to true but a valid hub and/or a keyed bore is not specified."
-                    Else
-                        Me.strWarning(40) = ""
-                    End If
+                    ' This is reached when there is no valid hub or the bore is Bore_only.
+                    Me.strWarning(40) = "The standard set screw is set to true but a valid hub and/or a keyed bore is not specified."
                 End If
             Else
                 Me.strWarning(40) = ""
@@ -881,7 +877,7 @@ Imports System.Windows.Forms.Control
                     ElseIf dblBore / Inch <= 0.6692913385826772 Then
                         WD = 0.1968503937007874
                     ElseIf dblBore / Inch <= 0.8661417322834646 Then
-                        WD = 0.2755905511811024
+                        WD = 0.2362204724409449
                     ElseIf dblBore / Inch <= 1.1811023622047245 Then
                         WD = 0.31496062992125984
                     ElseIf dblBore / Inch <= 1.4960629921259843 Then
@@ -1620,7 +1616,7 @@ Imports System.Windows.Forms.Control
                     dblKeyWidth = objCom.dblKeyWidth(objCom.Keyway_Worm, objCom.dblWormBore, objCom.Inch)
                     dblDiameter = objCom.dblWormBore
                 End If
-                intCutter = objCom.Keyway
+                If intWorm = 2 Then intCutter = objCom.Keyway_Worm Else intCutter = objCom.Keyway
                 'First, find the outer most intersection of the keyseat and the shaft. (dblOutSide)
                 '(Exceptions: ANSI code assumes tolerance for the fit. That is not compensated for by this program)
                 Select Case intCutter
