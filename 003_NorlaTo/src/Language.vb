@@ -235,7 +235,7 @@ Public Class Language
         Dim keyClassesRoot = Registry.ClassesRoot
         Dim key As String
 
-        Dim KeySubPanel As RegistryKey = keyClassesRoot.OpenSubKey("Control Panel\International")
+        Dim KeySubPanel As RegistryKey = Registry.CurrentUser.OpenSubKey("Control Panel\International")
         key = CStr(KeySubPanel.GetValue("sLanguage"))
         KeySubPanel.Close()
 
@@ -282,7 +282,7 @@ Public Class Language
 
         ' Month and day of the probe differ, so the renderings below can tell which of them comes
         ' first.
-        TestDate = Str(#8/2/1994#) ' not Feb. 8 !!!
+        TestDate = Format(#8/2/1994#, "d") ' not Feb. 8 !!!
 
         ' get how date is displayed by the control panel (should store flag to check if changed in settings everytime called)
         If TestDate = "02.08.94" Then DateFormat = 2
@@ -292,7 +292,7 @@ Public Class Language
         If TestDate = "02/08/94" Then DateFormat = 3
         If TestDate = "02-08-94" Then DateFormat = 3
         If TestDate = "2/08/94" Then DateFormat = 3
-        If TestDate = "08/02/94" Then DateFormat = 3
+        If TestDate = "08/02/94" Then DateFormat = 9
         If TestDate = "02/08/1994" Then DateFormat = 3
         If TestDate = "02.08.1994" Then DateFormat = 21
         If TestDate = "02-08-1994" Then DateFormat = 7
@@ -450,7 +450,7 @@ Public Class Language
             ' with the probe's text, so the call waits until the box is closed.
             Case Else
                 ConvertDate = "01-01-1994"
-                MsgBox("Unsupported date setting. Please try a different date setting" + Chr(13) + "and report the following text to Oblavio: " + Str(#8/2/1994#))
+                MsgBox("Unsupported date setting. Please try a different date setting" + Chr(13) + "and report the following text to Oblavio: " + TestDate)
         End Select
 
     End Function
