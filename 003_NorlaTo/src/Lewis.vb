@@ -174,7 +174,7 @@ Imports System.ComponentModel
     End Property
     <Browsable(False)> Public ReadOnly Property Anr() As Double
         Get
-            Return Formulas.ArcSin(Cos(HAb * Sin(PAr))) 'Rad
+            Return Formulas.ArcSin(Cos(HAb) * Sin(PAr)) 'Rad
         End Get
     End Property
     <Browsable(False)> Public ReadOnly Property PAr() As Double
@@ -205,9 +205,9 @@ Imports System.ComponentModel
         Get
             Dim AA As Double
 
-            AA = Formulas.Involute(PAn + sn / (2 * rn))
+            AA = Formulas.INV(PAn) + sn / (2 * rn)
 
-            Return Formulas.INV(AA)
+            Return Formulas.Involute(AA)
         End Get
     End Property
     <Browsable(False)> Public ReadOnly Property sn() As Double
@@ -238,9 +238,9 @@ Imports System.ComponentModel
     End Property
     <Browsable(False)> Public ReadOnly Property PAnW() As Double
         Get
-            ' Atan is taken before the square root. rna must be at least rnb, or Atan turns
+            ' The square root is taken before Atan. rna must be at least rnb, or the argument turns
             ' negative and ^0.5 returns NaN, which then spreads into every term built on PAnW.
-            Return (Atan((rna / rnb) ^ 2 - 1)) ^ 0.5
+            Return Atan(((rna / rnb) ^ 2 - 1) ^ 0.5)
         End Get
     End Property
     <Browsable(False)> Public ReadOnly Property rna() As Double
@@ -317,8 +317,8 @@ Imports System.ComponentModel
     <Browsable(False)> Public ReadOnly Property KHA() As Double
         Get
             ' This tests the helix angle in degrees straight from myS1, not w in radians. Anything
-            ' above 0.01 degrees gives 1.
-            If myS1.dblHelicalAngle > 1 / 100 Then
+            ' at or below 0.01 degrees gives 1.
+            If myS1.dblHelicalAngle <= 1 / 100 Then
                 Return 1
             ElseIf mF <= 1 Then
                 Return 1
