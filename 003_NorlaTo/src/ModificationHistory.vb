@@ -46,8 +46,8 @@ Public Class ModificationHistory
   End Sub
 
   Public Sub AddHistory(ByVal strPropname As String, ByVal propVal As Object)
-    ' Records only while mBeingUndone is True. Otherwise the call does nothing.
-    If mBeingUndone = True Then Store(strPropname, propVal)
+    ' Records only while mBeingUndone is False. Otherwise the call does nothing.
+    If mBeingUndone = False Then Store(strPropname, propVal)
   End Sub
 
   Public Sub Undo()
