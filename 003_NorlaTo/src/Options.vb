@@ -226,7 +226,9 @@ Imports NorlaTo.Formulas
             m_SmoothingMode = Value
             ' Smoothing is handed to SmoothingMode by its number, so its members must keep the
             ' numbers of the SmoothingMode members with the same names.
-            objDraleLor.picScreen.CreateGraphics.SmoothingMode = Value
+            Using grfx = objDraleLor.picScreen.CreateGraphics
+                grfx.SmoothingMode = Value
+            End Using
         End Set
     End Property
 
@@ -620,7 +622,7 @@ Imports NorlaTo.Formulas
         ourStream.BaseStream.Seek(0, SeekOrigin.Begin)
 
         'Now as long as there is still information in the file, add it to our array of strings.
-        While ourStream.Peek() > -1
+        While ourStream.Peek() > -1 AndAlso Counter < strFile.Length
             strFile(Counter) = ourStream.ReadLine
             Counter = Counter + 1
         End While
