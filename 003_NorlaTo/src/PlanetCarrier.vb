@@ -98,9 +98,9 @@ Option Explicit On
     <System.ComponentModel.Browsable(False)>
     Public Overloads ReadOnly Property dblOrbitRadius() As Double
         Get
-            If objAssemblyDraleLor.apPlanet_1.dblCenterDistanceActual > 0 Then
+            If objAssemblyDraleLor.apPlanet_1?.dblCenterDistanceActual > 0 Then
                 dblOrbitRadius = objAssemblyDraleLor.apPlanet_1.dblCenterDistanceActual
-            ElseIf objAssemblyDraleLor.apPlanet_2.dblCenterDistanceActual > 0 Then
+            ElseIf objAssemblyDraleLor.apPlanet_2?.dblCenterDistanceActual > 0 Then
                 dblOrbitRadius = objAssemblyDraleLor.apPlanet_2.dblCenterDistanceActual
             Else : dblOrbitRadius = 1.0#
             End If
@@ -284,7 +284,7 @@ Option Explicit On
 
                 Call cCollection.Add(New LineCI)
                 Line = cCollection.Item(cCollection.Count)
-                Line.Xs = -dblXE
+                Line.Xs = -dblXS
                 Line.Ys = 0.0#
                 Line.Xe = -dblXE
                 Line.Ye = -dblYE
@@ -374,7 +374,7 @@ Option Explicit On
             My_CAD.PartName = strName
 
             My_CAD.Pattern.Plane = PartFeaturesALL.PlanesCI.Front
-            My_CAD.SketchExtrudeBase.SketchCI.Entities = Me.colCarrierBaseEntities(objAssemblyDraleLor.intPlanets, objAssemblyDraleLor.dblPlanetPositions, 0.0#, 0.0#)
+            My_CAD.SketchExtrudeBase.SketchCI.Entities = Me.colCarrierBaseEntities(objAssemblyDraleLor.intPlanets, objAssemblyDraleLor.dblPlanetPositions, Me.dblOrbitRadius, 0.0#)
             My_CAD.SketchExtrudeBase.IsCut = False
             My_CAD.SketchExtrudeBase.Depth1 = 0.1 / Inch
             My_CAD.SketchExtrudeBase.Depth2 = 0.1 / Inch
