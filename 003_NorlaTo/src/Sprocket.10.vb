@@ -661,7 +661,7 @@ Public Class AnnotationSprocket
         If Chain_Pitch Then strAnnotation = strAnnotation & Default1.CadCase("Chain Pitch:".PadRight(intNumChars)) & strHeader & """Chain Pitch""" & vbNewLine
         If Diameter_Pitch Then strAnnotation = strAnnotation & Default1.CadCase("Pitch Diameter:".PadRight(intNumChars)) & strHeader & """Pitch Diameter""" & vbNewLine
         If Chain_Number Then strAnnotation = strAnnotation & Default1.CadCase("Chain Number:".PadRight(intNumChars)) & strHeader & """Chain Number""" & vbNewLine
-        If Roller_Diameter Then strAnnotation = strAnnotation & "Diameter Roller:".PadRight(intNumChars) & strHeader & """Diameter Roller""" & vbNewLine
+        If Roller_Diameter Then strAnnotation = strAnnotation & Default1.CadCase("Diameter Roller:".PadRight(intNumChars)) & strHeader & """Diameter Roller""" & vbNewLine
         If Sprocket_Width Then strAnnotation = strAnnotation & Default1.CadCase("Sprocket Width:".PadRight(intNumChars)) & strHeader & """Sprocket Width""" & vbNewLine
         If Pointed_Tooth Then strAnnotation = strAnnotation & Default1.CadCase("Pointed Tooth:".PadRight(intNumChars)) & strHeader & """Pointed Tooth""" & vbNewLine
         If Double_Pitch_Single_Duty Then strAnnotation = strAnnotation & Default1.CadCase("Double Pitch Single Duty:".PadRight(intNumChars)) & strHeader & """Double Pitch Single Duty""" & vbNewLine
