@@ -400,7 +400,7 @@ Partial Public Class Sprocket
 	<Browsable(False)>
 	Public ReadOnly Property dblPitchDiameter() As Double
 		Get
-			If Right(Me.Chain_Number, 4) <> "87-1" Then
+			If Right(Me.Chain_Number.ToString(), 4) <> "87_1" Then
 				If Not bSprocketDoublePitch Then
 					' Pitch diameter is P / sin(180°/N). For example, a 0.5 in pitch with 20 teeth
 					' gives 0.5 / sin(9°) = 0.5 / 0.15643 = 3.196 in.
