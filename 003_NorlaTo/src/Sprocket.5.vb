@@ -63,6 +63,8 @@ Partial Public Class Sprocket
                     d = Pow(F, 2) - Pow(1.4 * dblRollerDiameter - dblChainPitch / 2, 2)
                     If d > 0 Then
                         d = Math.Sqrt(d)
+                    Else
+                        d = 0
                     End If
                     Select Case Pointed_Tooth
                         Case Is = False ' Rounded tooth profile in the sprocket
@@ -83,6 +85,8 @@ Partial Public Class Sprocket
                     d = Pow(F, 2) - Pow(1.4 * dblRollerDiameter - dblChainPitch / 2, 2)
                     If d > 0 Then
                         d = Math.Sqrt(d)
+                    Else
+                        d = 0
                     End If
                     ' The selector is a Boolean, so Case Is = True matches True and Case Is = 0
                     ' matches False, since False converts to 0.
