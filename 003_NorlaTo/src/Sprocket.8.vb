@@ -108,6 +108,7 @@ Partial Public Class Sprocket : Inherits HubBore
             DrawRoutines.DrawLine3dRev1(g, myPen, -pnt2.X, pnt2.Y, 0, -pnt4.X, pnt4.Y, 0, myAP.dblX, -myAP.dblY, z, sngEW, sngNS, ang, Scale / Factor, 1)
             DrawRoutines.DrawArc3dByCSE(g, myPen, "Z"c, -pnt4.X, pnt4.Y, -pnt5.X, pnt5.Y, -pnt6.X, pnt6.Y, myAP.dblX, -myAP.dblY, z, sngEW, sngNS, ang / (Math.PI / 180), S.intNumberofTeeth, Scale / Factor, 1)
         Next i
+        InLinePen.Dispose()
     End Sub
 
     Private Sub DrawToothCutANSI(ByVal g As Graphics, ByVal S As Sprocket, ByVal myAP As AssyPosition, ByVal mInstance As Integer, ByVal myPen As Pen, ByVal sngEW As Single, ByVal sngNS As Single, ByVal x As Single, ByVal y As Single, ByVal z As Single, ByVal Rotation As Single, ByVal Scale As Single)
@@ -160,6 +161,7 @@ Partial Public Class Sprocket : Inherits HubBore
             Flk2X = Math.Cos(AC) * S.OD / 2
             DrawRoutines.DrawArc3dByCSE(g, myPen, "Z"c, Flk1X, Flk1Y, Flk2X, Flk2Y, 0, 0, myAP.dblX, -myAP.dblY, z, sngEW, sngNS, ang / (Math.PI / 180), S.intNumberofTeeth, Scale / dblInch, 1)
         Next i
+        InLinePen.Dispose()
 
     End Sub
 
