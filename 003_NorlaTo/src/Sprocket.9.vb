@@ -42,8 +42,8 @@ Partial Public Class Sprocket
 
             'Clear the old collection
             If m_colRevolveEntities Is Nothing = False Then
-                For i = 0 To m_colRevolveEntities.Count
-                    m_colRevolveEntities.Remove(0)
+                For i = 1 To m_colRevolveEntities.Count
+                    m_colRevolveEntities.Remove(1)
                 Next i
             End If
 
@@ -242,8 +242,8 @@ Partial Public Class Sprocket
 
             'Clear the old collection
             If m_colRevolveEntities Is Nothing = False Then
-                For Index = 0 To m_colRevolveEntities.Count
-                    m_colRevolveEntities.Remove(0)
+                For Index = 1 To m_colRevolveEntities.Count
+                    m_colRevolveEntities.Remove(1)
                 Next Index
             End If
 
@@ -302,8 +302,8 @@ Partial Public Class Sprocket
 
             'Clear the old collection
             If m_colRevolveEntities Is Nothing = False Then
-                For i = 0 To m_colRevolveEntities.Count
-                    m_colRevolveEntities.Remove(0)
+                For i = 1 To m_colRevolveEntities.Count
+                    m_colRevolveEntities.Remove(1)
                 Next i
             End If
 
