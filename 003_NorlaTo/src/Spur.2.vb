@@ -28,7 +28,7 @@ Partial Public Class Spur
             Dim blnSuccesful As Boolean
             ' Values of 2 or more are dropped without a message.
             ExtractSimpleValue(Value, dblTemp, 4, blnSuccesful)
-            If dblTemp < 2 Then dblAddModCoefFaceGearMate = dblTemp
+            If blnSuccesful And dblTemp < 2 Then dblAddModCoefFaceGearMate = dblTemp
         End Set
     End Property
     <Browsable(False)>
