@@ -481,12 +481,12 @@ Partial Class Spur
             If dblHelicalAngle > 0.01 Then
                 If dblPitchDiameter > 0 Then
                     Dim VarBeta As Double = Math.Atan(dblChordalToothReferenceCircle * Math.Tan(dblHelicalAngle * Math.PI / 180) / dblPitchDiameter)
-                    dblAngleT1 = (180 / Math.PI) * (((dblToothThickness * (Math.Cos(VarBeta) ^ 2)) / dblChordalToothReferenceCircle)) * 2
+                    dblAngleT1 = (180 / Math.PI) * (((dblArcToothThickness * (Math.Cos(VarBeta) ^ 2)) / dblChordalToothReferenceCircle)) * 2
                 Else
                     dblAngleT1 = 0
                 End If
             Else
-                dblAngleT1 = (180 / Math.PI) * ((dblToothThickness / dblChordalToothReferenceCircle)) * 2
+                dblAngleT1 = (180 / Math.PI) * ((dblArcToothThickness / dblChordalToothReferenceCircle)) * 2
             End If
             dblAngleT1 = dblAngleT1 * Math.PI / 180
             ' The angle is 2·s/d radians, so halving it gives s/d. Chordal height is the tip
