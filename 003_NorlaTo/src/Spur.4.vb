@@ -57,8 +57,9 @@ Partial Public Class Spur
                 If bln_1 Then
                     ' The displayed test radius is the test center distance less half the master
                     ' pitch diameter (see dblTestRadiusMax, external case), so adding half the
-                    ' diameter back gives the center distance handed to TestCenterDistance.
-                    Dim dblRadiusMax As Double = dblTestMasterGearPitchDiameter / 2 + t
+                    ' diameter back gives the center distance handed to TestCenterDistance; the
+                    ' internal case adds that half diameter, so it is subtracted instead.
+                    Dim dblRadiusMax As Double = If(External_Internal_Rack = ExternalInternalRack.Internal, t - dblTestMasterGearPitchDiameter / 2, dblTestMasterGearPitchDiameter / 2 + t)
                     'create master gear based on this gear parameters
                     Dim Spur_Master As New Spur("master")
                     ' The master starts as a copy of this gear so pitch, pressure angle and units
