@@ -964,7 +964,7 @@ Partial Public Class Spur
             ' or more, a correction proportional to (20 - pitch) is subtracted; it is zero at
             ' exactly 20.
             If Me.intNumberOfTeethVitrual <= 20.2 And Me.dblNormalPitch >= 20 Then
-                Result = (15 * (((20.2 / Me.dblNormalPitch) ^ (0.24 * (Me.dblNormalPitch ^ -0.15))) * (1.16 ^ (10 - dblRmethod)) * (1.4 ^ (8 - Me.intAGMA_Class)))) - (0.075 * (20 - Me.dblNormalPitch) * (20 - Me.intNumberOfTeeth) / Me.dblNormalPitch)
+                Result = (15 * (((20.2 / Me.dblNormalPitch) ^ (0.24 * (Me.dblNormalPitch ^ -0.15))) * (1.16 ^ (10 - dblRmethod)) * (1.4 ^ (8 - Me.intAGMA_Class)))) - (0.075 * (20 - Me.dblNormalPitch) * (20 - Me.intNumberOfTeethVitrual) / Me.dblNormalPitch)
             ElseIf Me.intNumberOfTeethVitrual <= 20.2 And Me.dblNormalPitch < 20 Then
                 Result = 15 * (((20.2 / Me.dblNormalPitch) ^ (0.24 * (Me.dblNormalPitch ^ -0.15))) * (1.16 ^ (10 - dblRmethod)) * (1.4 ^ (8 - Me.intAGMA_Class)))
             ElseIf Me.intNumberOfTeethVitrual > 20.2 Then
