@@ -193,11 +193,12 @@ Partial Public Class Spur
         End Get
         Set(ByVal value As Double)
             Try
-                ' An exception here is swallowed, so a value set before the array has at least
-                ' 11 elements is lost.
+                ' A missing or short stream array is grown to 16 elements, as in the getter,
+                ' keeping existing values, so the value is stored.
                 m_dblStream(10) = value
             Catch ex As Exception
-
+                ReDim Preserve m_dblStream(15)
+                m_dblStream(10) = value
             End Try
         End Set
     End Property
@@ -907,7 +908,7 @@ Partial Public Class Spur
                 Case Is <= 0.53
                     Return 0.53      'mm
                 Case Is <= 0.62
-                    Return 0.6      'mm
+                    Return 0.62      'mm
                 Case Is <= 0.725
                     Return 0.725      'mm
                 Case Is <= 0.895
