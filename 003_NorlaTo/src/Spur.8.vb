@@ -165,7 +165,7 @@ Partial Public Class Spur
                             ' unjoined gear keeps its tooth cut on the default plane.
                             objComponent = Nothing
                             ' myAP may be Nothing; only then is the component lookup skipped.
-                            If myAP IsNot Nothing Then objComponent = myAP.objComponent
+                            If myAP IsNot Nothing Then objComponent = myAP.objComponentParent
                             If objComponent IsNot Nothing Then
                                 If myAP.intMateType = MateType.Joined_Part_Side_1 Or myAP.intMateType = MateType.Joined_Part_Side_2 Then
                                     ' Appending strName again makes joined-part feature names
@@ -185,7 +185,7 @@ Partial Public Class Spur
                                             dblToothOffset = dblMidPlane + .dblMidPlane / .Inch * Inch + dblHubProjection / .Inch * Inch
                                         Else
                                             Dim dblHubProjection As Double = 0
-                                            If .dblHubDiameterSide(1) > 0 Then dblHubProjection = .dblHubProjectionSide(1)
+                                            If .dblHubDiameterSide(2) > 0 Then dblHubProjection = .dblHubProjectionSide(2)
                                             dblToothOffset = -(dblMidPlane + .dblMidPlane / .Inch * Inch + dblHubProjection / .Inch * Inch)
                                         End If
                                     End With
