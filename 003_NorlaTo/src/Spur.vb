@@ -863,7 +863,7 @@ Partial Public Class Spur
             ExtractSimpleValue(value, dblValue, 4, blnValid)
             ' CInt rounds halves to the nearest even number, e.g. 12.5 becomes 12 and 13.5 becomes
             ' 14. Counts of 2100 or more are ignored.
-            If dblValue < 2100 Then intFaceGearMateTeeth = CInt(dblValue)
+            If blnValid And dblValue < 2100 Then intFaceGearMateTeeth = CInt(dblValue)
         End Set
     End Property
 
