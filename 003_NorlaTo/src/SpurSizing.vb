@@ -884,9 +884,9 @@ Imports System.Runtime.Serialization.Formatters
         For i As Short = 1 To loopcount
             Dim c As Double
 
-            c = (myTopOfParola / 2 - lastX1 - ((lastX1 - X1) * (i / loopcount)))
+            c = lastX1 - ((lastX1 - X1) * (i / loopcount))
             ''We know c would be the m_DB(i) times the scale
-            Dim y2 As Double = Y + ((lastY - Y) * (i / loopcount))
+            Dim y2 As Double = lastY - ((lastY - Y) * (i / loopcount))
             Dim rotang As Double = Math.Atan(y2 / 2 / c) '' in radians
             Dim b As Double = y2 / Math.Sin(rotang * 2)
             Dim CL As Double = (b - c) * 2
@@ -976,6 +976,9 @@ Imports System.Runtime.Serialization.Formatters
             ' When the center distance is zero this returns 99 instead of dividing. That value
             ' still reaches Cos in dblur and dblI.
             If dblCr <> 0 Then
+                If frmSizing.objSpurGear.External_Internal_Rack = Spur.ExternalInternalRack.Internal Then
+                    Return Formulas.ArcCos((dblRb2 - dblRb1) / dblCr)
+                End If
                 Return Formulas.ArcCos((dblRb2 + dblRb1) / dblCr)
             Else
                 Return 99
@@ -1228,7 +1231,7 @@ Imports System.Runtime.Serialization.Formatters
         ''Now switch to the work hyp
         Dim dblH As Double = Math.Atan(Math.Tan(myAng) / myRa)
         'These are the values actually used in the equations
-        Dim RbPin = RpPin * Math.Cos(dblH)
+        Dim RbPin = RpPin * Math.Cos(myAng)
 
         Dim RbGear As Double = RbPin * myRa
         Dim dblCWD As Double = frmSizing.objAPSpurGear.dblCenterDistanceActual
@@ -1288,9 +1291,9 @@ Imports System.Runtime.Serialization.Formatters
 
         If frmSizing.objSpurGear.External_Internal_Rack = Spur.ExternalInternalRack.External Then
 
-            C1 = (C6 - ((myR ^ 2) - (RbPin ^ 2)) ^ 0.5)
+            C1 = (C6 - ((myR ^ 2) - (RbGear ^ 2)) ^ 0.5)
         Else
-            C1 = -(C6 - ((myR ^ 2) - (RbPin ^ 2)) ^ 0.5)
+            C1 = -(C6 - ((myR ^ 2) - (RbGear ^ 2)) ^ 0.5)
         End If
         C4 = C1 + dblcp
 
