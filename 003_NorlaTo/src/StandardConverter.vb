@@ -33,45 +33,44 @@ Imports System.ComponentModel
 
             Select Case sngPressureAngle
                 Case 30
-                    ' ReDim takes the upper bound, so 28 gives 29 slots, indexes 0 to 28. Adding
+                    ' ReDim takes the upper bound, so 27 gives 28 slots, indexes 0 to 27. Adding
                     ' an entry means raising the bound, or the new index throws
                     ' IndexOutOfRangeException. ReDim without Preserve also discards the initial
                     ' element.
-                    ReDim srcStandardValues(28)
+                    ReDim srcStandardValues(27)
                     Dim strSuffix As String = " Diametral Pitch"
                     srcStandardValues(0) = "2.5/5" & strSuffix
-                    srcStandardValues(1) = "2.5/5" & strSuffix
-                    srcStandardValues(2) = "3/6" & strSuffix
-                    srcStandardValues(3) = "4/8" & strSuffix
-                    srcStandardValues(4) = "5/10" & strSuffix
-                    srcStandardValues(5) = "6/12" & strSuffix
-                    srcStandardValues(6) = "8/16" & strSuffix
-                    srcStandardValues(7) = "10/20" & strSuffix
-                    srcStandardValues(8) = "12/24" & strSuffix
-                    srcStandardValues(9) = "16/32" & strSuffix
-                    srcStandardValues(10) = "20/40" & strSuffix
-                    srcStandardValues(11) = "24/48" & strSuffix
-                    srcStandardValues(12) = "32/64" & strSuffix
-                    srcStandardValues(13) = "40/80" & strSuffix
-                    srcStandardValues(14) = "48/96" & strSuffix
+                    srcStandardValues(1) = "3/6" & strSuffix
+                    srcStandardValues(2) = "4/8" & strSuffix
+                    srcStandardValues(3) = "5/10" & strSuffix
+                    srcStandardValues(4) = "6/12" & strSuffix
+                    srcStandardValues(5) = "8/16" & strSuffix
+                    srcStandardValues(6) = "10/20" & strSuffix
+                    srcStandardValues(7) = "12/24" & strSuffix
+                    srcStandardValues(8) = "16/32" & strSuffix
+                    srcStandardValues(9) = "20/40" & strSuffix
+                    srcStandardValues(10) = "24/48" & strSuffix
+                    srcStandardValues(11) = "32/64" & strSuffix
+                    srcStandardValues(12) = "40/80" & strSuffix
+                    srcStandardValues(13) = "48/96" & strSuffix
 
                     ' Module entries share the array with the diametral pitch entries, so their
                     ' indexes continue from the last pitch index.
                     strSuffix = " Module System (ANSI)"
-                    srcStandardValues(15) = "0.50" & strSuffix
-                    srcStandardValues(16) = "0.75" & strSuffix
-                    srcStandardValues(17) = "1.00" & strSuffix
-                    srcStandardValues(18) = "1.25" & strSuffix
-                    srcStandardValues(19) = "1.50" & strSuffix
-                    srcStandardValues(20) = "1.75" & strSuffix
-                    srcStandardValues(21) = "2.00" & strSuffix
-                    srcStandardValues(22) = "2.50" & strSuffix
-                    srcStandardValues(23) = "3.00" & strSuffix
-                    srcStandardValues(24) = "4.00" & strSuffix
-                    srcStandardValues(25) = "5.00" & strSuffix
-                    srcStandardValues(26) = "6.00" & strSuffix
-                    srcStandardValues(27) = "8.00" & strSuffix
-                    srcStandardValues(28) = "10.0" & strSuffix
+                    srcStandardValues(14) = "0.50" & strSuffix
+                    srcStandardValues(15) = "0.75" & strSuffix
+                    srcStandardValues(16) = "1.00" & strSuffix
+                    srcStandardValues(17) = "1.25" & strSuffix
+                    srcStandardValues(18) = "1.50" & strSuffix
+                    srcStandardValues(19) = "1.75" & strSuffix
+                    srcStandardValues(20) = "2.00" & strSuffix
+                    srcStandardValues(21) = "2.50" & strSuffix
+                    srcStandardValues(22) = "3.00" & strSuffix
+                    srcStandardValues(23) = "4.00" & strSuffix
+                    srcStandardValues(24) = "5.00" & strSuffix
+                    srcStandardValues(25) = "6.00" & strSuffix
+                    srcStandardValues(26) = "8.00" & strSuffix
+                    srcStandardValues(27) = "10.0" & strSuffix
                 Case 37.5
                     ' 27 gives 28 slots, with 14 diametral pitch entries and 14 module entries.
                     ReDim srcStandardValues(27)
