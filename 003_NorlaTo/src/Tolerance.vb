@@ -581,7 +581,7 @@ ByVal mRackDepth As Double) As Double
         strMsg = ""
         dblAddmodCof = 0
 
-        Dim frmOPU As New frmOverPinUpdate
+        Using frmOPU As New frmOverPinUpdate
         With frmOPU
             If TypeOf objC Is Spur Then
                 Dim SpurGear As Spur
@@ -737,6 +737,10 @@ ByVal mRackDepth As Double) As Double
                     End If
 
 
+                    If strMsg <> "" Then
+                        MsgBox(strMsg, MsgBoxStyle.Information)
+                        Exit Sub
+                    End If
                     Dim ds As System.Windows.Forms.DialogResult
 
                     ds = frmOPU.ShowDialog()
@@ -798,7 +802,7 @@ ByVal mRackDepth As Double) As Double
                                     If .External_Internal_Rack = Spur.ExternalInternalRack.External Then
                                         .dblToothThicknessMinimum = ReturnToothThickness3
                                     ElseIf .External_Internal_Rack = Spur.ExternalInternalRack.Internal Then
-                                        .dblToothThicknessMinimum = ReturnToothThickness3
+                                        .dblToothThicknessMinimum = (.dblCirclePitch - SpaceShortReturn) * .dblHelicalFactor
                                     Else
                                     End If
                                 Else
@@ -808,7 +812,7 @@ ByVal mRackDepth As Double) As Double
                                         ' as the normal value directly.
                                         .dblToothThickness = ReturnToothThickness3 / .dblHelicalFactor
                                     ElseIf .External_Internal_Rack = Spur.ExternalInternalRack.Internal Then
-                                        .dblToothThickness = ReturnToothThickness3 / .dblHelicalFactor
+                                        .dblToothThickness = .dblCirclePitch - SpaceShortReturn
                                     Else
                                     End If
                                 End If 'blnIsMinimumTT
@@ -896,6 +900,7 @@ ByVal mRackDepth As Double) As Double
                 Next
                 ' If a finer pass finds no crossing, Pitch keeps the previous pass's value. If the
                 ' first pass finds none, Pitch stays 0 and the "Pitch > 0" test reports failure.
+                If Pitch = 0 Then Exit Do
                 CNST1 = Pitch - CNST2
                 CNST2 = CNST2 / 10
             Loop Until CNST2 < 0.00000001
@@ -977,6 +982,7 @@ ByVal mRackDepth As Double) As Double
 
             Else
                 strMsg = "DraleLor was not able to compute the information specified. " & Format(Pitch, "##0.00000")
+                MsgBox(strMsg, MsgBoxStyle.Information)
                 Exit Sub
 
             End If
@@ -1011,7 +1017,7 @@ ByVal mRackDepth As Double) As Double
                     If intFeedBackType = 0 Then
                         dblChange = (Pitch - (SpurGear.dblCirclePitch - SpurGear.dblToothThickness)) / 2
                     ElseIf intFeedBackType = 1 Then
-                        dblChange = (Pitch - (SpurGear.dblCirclePitch - SpurGear.dblToothThickness)) / 2
+                        dblChange = (Pitch - (SpurGear.dblCirclePitch - SpurGear.dblToothThicknessMinimum)) / 2
                     End If
                     dblAddmodCof = dblChange / Math.Tan(SpurGear.dblPressureAngle * (Math.PI / 180))
                     ' The existing modification is subtracted for internal gears and added for
@@ -1144,6 +1150,7 @@ ByVal mRackDepth As Double) As Double
                 End If
             End If
         End With
+        End Using
 
     End Sub
     ''' <summary>
@@ -1370,6 +1377,7 @@ ByVal mRackDepth As Double) As Double
                 End If
 
             Next
+            If Pitch = 0 Then Exit Do
             CNST1 = Pitch - CNST2
             CNST2 = CNST2 / 10
         Loop Until CNST2 < 0.0000001
