@@ -11,7 +11,7 @@ Public Class WormGearSet
     Private m_blnFlipBackLash(0) As Boolean
     ''' <summary>
     ''' Integer slots kept in one array: 0 DIN 3972 profile, 1 gear system (0 axial), 2 pin mode (0
-    ''' automatic), 3 loft sketch count, 4 enveloping system, 5 worm/wheel selection. A zero in each
+    ''' automatic), 3 loft sketch count, 4 enveloping system, 5 worm/wheel selection, 6 wheel cut method. A zero in each
     ''' slot gives that setting's default.
     ''' </summary>
     Private m_intStream(9) As Integer
@@ -155,10 +155,10 @@ System.ComponentModel.Description("Sets DIN 3972 profile designation.")>
     System.ComponentModel.Description("SOLIDWORKS users can select between two different methods for creating the tooth cut.")>
     Property Wheel_Cut_Method As CutMethod
         Get
-            Return CutMethod.Loft
+            Return CType(m_intStream(6), CutMethod)
         End Get
         Set(value As CutMethod)
-            m_intStream(0) = CInt(value)
+            m_intStream(6) = CInt(value)
         End Set
     End Property
 
@@ -195,6 +195,7 @@ System.ComponentModel.Description("Sets the units for the component, select inch
             If Not blnLocked Then
                 ' m_intUnits is assigned before SwitchUnits because SwitchUnits compares its
                 ' argument with Units and does nothing unless the two match.
+                If value = m_intUnits Then Exit Property
                 m_intUnits = value
                 SwitchUnits(m_intUnits)
             End If
@@ -1673,7 +1674,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
                         Return dblCirclePitch * 0.623
                     End If
                 Case Standards.Fine_Pitch_ASA_B6_9_1956
-                    Return (0.7003 * dblCirclePitch * Math.Cos(dblWormHelixAngle * Constantes.DegToRad) + 0.002 / Inch)
+                    Return (0.7003 * dblCirclePitch * Math.Cos(dblWormHelixAngle * Constantes.DegToRad) + 0.002 * Inch)
                 Case Else
                     Return (2 * dblAddendumCoef + dblClearanceCoef) / dblDiametralPitch * Inch
             End Select
@@ -2056,8 +2057,8 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
             objCircle.DimX(0) = dblPitchDiameter
             objCircle.DimY(0) = dblPitchDiameter
             objCircle.Construction = True
-            objCircle.DimensionOrientation(0) = EntitiesCI.DimensionOrient.Concentric
-            objCircle.DimensionPartner(0) = 0
+            objCircle.DimensionOrientation(1) = EntitiesCI.DimensionOrient.Concentric
+            objCircle.DimensionPartner(1) = 0
 
             col3.Add(New CircleCI)
             objCircle = CType(col3.Item(col3.Count), CircleCI)
@@ -2072,8 +2073,8 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
             ' not overlap.
             objCircle.DimY(0) = dblPitchDiameter * 0.75
             objCircle.Construction = True
-            objCircle.DimensionOrientation(0) = EntitiesCI.DimensionOrient.Concentric
-            objCircle.DimensionPartner(0) = 0
+            objCircle.DimensionOrientation(1) = EntitiesCI.DimensionOrient.Concentric
+            objCircle.DimensionPartner(1) = 0
 
             col3.Add(New CircleCI)
             objCircle = CType(col3.Item(col3.Count), CircleCI)
@@ -2086,8 +2087,8 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
             objCircle.DimX(0) = dblPitchDiameter
             objCircle.DimY(0) = dblPitchDiameter * 0.5
             objCircle.Construction = True
-            objCircle.DimensionOrientation(0) = EntitiesCI.DimensionOrient.Concentric
-            objCircle.DimensionPartner(0) = 0
+            objCircle.DimensionOrientation(1) = EntitiesCI.DimensionOrient.Concentric
+            objCircle.DimensionPartner(1) = 0
 
             col3.Add(New CircleCI)
             objCircle = CType(col3.Item(col3.Count), CircleCI)
@@ -2100,8 +2101,8 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
             objCircle.DimX(0) = dblPitchDiameter
             objCircle.DimY(0) = dblPitchDiameter * 0.25
             objCircle.Construction = True
-            objCircle.DimensionOrientation(0) = EntitiesCI.DimensionOrient.Concentric
-            objCircle.DimensionPartner(0) = 0
+            objCircle.DimensionOrientation(1) = EntitiesCI.DimensionOrient.Concentric
+            objCircle.DimensionPartner(1) = 0
             Return col3
         End Get
         Set(ByVal Value As Microsoft.VisualBasic.Collection)
@@ -2246,6 +2247,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
 
         DrawWormTooth(WGS, myAP, G, myPen, sngEW, sngNS, Rotation, Scale)
         DrawWheelTooth(WGS, myAP, G, myPen, sngEW, sngNS, Rotation, Scale)
+        objCenterPen.Dispose()
 
     End Sub
     Public Sub DrawWormTooth(ByVal WGS As WormGearSet, ByVal myAP As AssyPosition, ByVal G As System.Drawing.Graphics, ByVal myPen As System.Drawing.Pen, ByVal sngEW As Single, ByVal sngNS As Single, ByVal Rotation As Single, ByVal Scale As Single)
@@ -2871,8 +2873,8 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
                     objArc.DimensionOrientation(1) = EntitiesCI.DimensionOrient.Vertical
                     objArc.DimensionPartner(1) = 1
                     objArc.DimensionName(1) = "ThroatDistance"
-                    objLine.DimX(0) = dblCoords(4, 0) / 2
-                    objLine.DimY(0) = dblCoords(4, 1) / 2
+                    objArc.DimX(0) = dblCoords(4, 0) / 2
+                    objArc.DimY(0) = dblCoords(4, 1) / 2
 
                     col3.Add(New LineCI)
                     objLine = CType(col3.Item(col3.Count), LineCI)
@@ -3233,7 +3235,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
             Dim dblDropCoordPitchDia As Double
             ' Odd indexes hold the tooth-width coordinate. Dividing by cos(helix angle) widens the
             ' profile from the normal section to the section plane.
-            For crtr = 1 To myDB2.Length - 2 Step 2
+            For crtr = 1 To myDB2.Length - 1 Step 2
                 myDB2(crtr + 0) /= Math.Cos(dblWormHelixAngle * Constantes.DegToRad)
 
             Next
