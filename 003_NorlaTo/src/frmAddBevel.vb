@@ -55,14 +55,14 @@ Partial Public Class frmAddBevel
             objNew.dblDiametralPitch = myactive.dblDiametralPitch
             objNew.intNumberOfTeeth = myactive.intNumberOfTeeth
             objNew.dblAddModCoef = -myactive.dblAddModcoef
-            objNew.dblCrowntoBack = objNew.dblCrowntoBack
+            objNew.dblCrowntoBack = myactive.dblCrowntoBack
             objNew.dblFaceWidth = myactive.dblfacewidth
             objNew.Spiral_Angle = myactive.Spiral_Angle
             objNew.dblToothThickness = myactive.dblCirclePitch - myactive.dblToothThickness
-            If objNew.Spiral_Direction = Bevel.SpiralDirection.Left_hand Then
-                myactive.Spiral_Direction = Bevel.SpiralDirection.Right_Hand
+            If myactive.Spiral_Direction = Bevel.SpiralDirection.Left_hand Then
+                objNew.Spiral_Direction = Bevel.SpiralDirection.Right_Hand
             Else
-                myactive.Spiral_Direction = Bevel.SpiralDirection.Left_hand
+                objNew.Spiral_Direction = Bevel.SpiralDirection.Left_hand
             End If
         Else
             myAP.intMateType = MateType.None
