@@ -59,6 +59,10 @@ Public Class frmAddExisting
                 btnClone.Enabled = True
             Catch ex As Exception
                 btnClone.Enabled = False
+                grdAddComponent.SelectedObject = Nothing
+                MessageBox.Show(ex.Message, "Open Component", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Finally
+                objFStrm.Close()
             End Try
         Else
             btnClone.Enabled = False
