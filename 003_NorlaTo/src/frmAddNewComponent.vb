@@ -86,6 +86,9 @@ Public Class frmAddNewComponent
                 Dim objSplineInt As SplineInternal
                 objSplineInt = New SplineInternal(txtName.Text)
                 objDraleLor.AddNewObjectToCollection(Nothing, objSplineInt, True)
+            Case "Please select"
+                MessageBox.Show("Please select a component type for the new component.", "NorlaTo", MessageBoxButtons.OK)
+                Exit Sub
         End Select
 
         Me.Close()
