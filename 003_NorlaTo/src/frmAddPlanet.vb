@@ -70,13 +70,15 @@ Public Class frmAddPlanet
     Private Sub SetNumberOfTeeth(ByVal mIndex As Integer)
         txtFigure.Text = "Figure " & m_intFigure
         SetEnables(mIndex)
+        blnT = True
         Select Case mIndex
             ' Matching relies on PlanetMode.Figure_n.GetHashCode equalling n, the figure number
             ' held in m_intFigure.
             Case Options.PlanetMode.Figure_1.GetHashCode
-                ' Each write goes through the Value setter. upSun and upRingPlus raise
-                ' ValueChanged and run their auto-adjust against whatever the other controls hold
-                ' at that moment, so the order of these assignments matters.
+                ' Each write goes through the Value setter. upSun skips its auto-adjust while
+                ' blnT is set. upRingPlus raises ValueChanged and runs its auto-adjust against
+                ' whatever the other controls hold at that moment, so the order of these
+                ' assignments matters.
                 upSun.Value = 62
                 upPlanet1.Value = 17
                 upPlanet2.Value = 0
@@ -143,6 +145,7 @@ Public Class frmAddPlanet
                 upRing.Value = 100
                 upRingPlus.Value = 0
         End Select
+        blnT = False
         SetRepeatAngles()
     End Sub
 
@@ -750,12 +753,13 @@ Public Class frmAddPlanet
     End Sub
 
     ''' <summary>
-    ''' Sun changes are recomputed on every ValueChanged, including writes from SetNumberOfTeeth and
-    ''' from the other update routines. The checked radio button picks the member that is solved
+    ''' Sun changes are recomputed on every ValueChanged, including writes from the other update
+    ''' routines but not the presets loaded by SetNumberOfTeeth. The checked radio button picks the member that is solved
     ''' for, and the rest are inputs. A result outside that spinner's Minimum..Maximum
     ''' (-10000..10000 for teeth) makes the Value setter throw ArgumentOutOfRangeException.
     ''' </summary>
     Private Sub upSun_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles upSun.ValueChanged
+        If blnT Then Exit Sub
         If m_intFigure = Options.PlanetMode.Figure_1.GetHashCode Then
             'Leave the sun as it is
         ElseIf m_intFigure = Options.PlanetMode.Figure_2.GetHashCode Then
@@ -903,7 +907,7 @@ Public Class frmAddPlanet
                 Case rbSun.Checked
                     upSun.Value = upRing.Value + upRingPlus.Value - upPlanet1.Value * 2
                 Case rbPlanet1.Checked
-                    upPlanet1.Value = (upRing.Value - upRingPlus.Value - upSun.Value) / 2
+                    upPlanet1.Value = (upRing.Value + upRingPlus.Value - upSun.Value) / 2
                 Case rbRing.Checked
                     upRing.Value = upRingPlus.Value + upSun.Value + upPlanet1.Value * 2
             End Select
@@ -935,9 +939,9 @@ Public Class frmAddPlanet
         ElseIf m_intFigure <= Options.PlanetMode.Figure_12.GetHashCode Then
             Select Case True
                 Case rbSun.Checked
-                    upSun.Value = upRing.Value + upRingPlus.Value - upPlanet1.Value
+                    upSun.Value = upRing.Value + upRingPlus.Value - upPlanet1.Value * 2
                 Case rbPlanet1.Checked
-                    upPlanet1.Value = upRing.Value + upRingPlus.Value - upSun.Value
+                    upPlanet1.Value = (upRing.Value + upRingPlus.Value - upSun.Value) / 2
                 Case rbPlanet2.Checked
                     upPlanet2.Value = upRing.Value + upRingPlus.Value - upSun.Value
                 Case rbRing.Checked
