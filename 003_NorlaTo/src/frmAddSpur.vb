@@ -26,19 +26,22 @@ Public Class frmAddSpur
             ''''assign the new name
             While flag = False
                 strName = "Spur" & Format(k, "00")
+                flag = True
 
                 For i As Short = 1 To colGears.Count
                     If strName = colGears.Item(i).strname Then
+                        flag = False
                         Exit For
-                    Else
-                        flag = True
                     End If
                 Next
                 If flag = False Then
-                    ' Fallback name from the number of assembly positions, e.g. 3 positions give
-                    ' "Spur04".
-                    strName = "Spur" & Format(objAssemblyDraleLor.colAssyPositions.Count + 1, "00")
-                    flag = True
+                    k += 1S
+                    If k > colGears.Count + 1 Then
+                        ' Fallback name from the number of assembly positions, e.g. 3 positions give
+                        ' "Spur04".
+                        strName = "Spur" & Format(objAssemblyDraleLor.colAssyPositions.Count + 1, "00")
+                        flag = True
+                    End If
                 End If
 
             End While
