@@ -75,7 +75,7 @@ Public Class frmCADSketchSpline
                     If nPnt = 0 Then
                         nPnt = InStr(sText, Chr(9))
                     End If
-                    sDouble = Strings.Left(sText, nPnt)
+                    sDouble = Strings.Left(sText, nPnt - 1)
                     sDouble = Replace(sDouble, " ", "")
                     If nPnt > 0 Then
                         ExtractLinearValue(sDouble, dDouble, 4, "0.000000", flag)
