@@ -30,6 +30,10 @@ Public Class frmCPISpline
     ''' writing.
     ''' </summary>
     Private SE As SplineExternal = Nothing
+    ''' <summary>
+    ''' This holds the window title as it was before the first LoadValues added spline names.
+    ''' </summary>
+    Private m_strBaseTitle As String = Nothing
 
     ''' <summary>
     ''' This re-enables the main window's part selector and step button, which Load disables; the
@@ -102,6 +106,9 @@ Public Class frmCPISpline
 
         End If
 
+
+        If m_strBaseTitle Is Nothing Then m_strBaseTitle = Me.Text
+        Me.Text = m_strBaseTitle
 
         'Load SE
         If Not SE Is Nothing Then
@@ -465,14 +472,14 @@ Public Class frmCPISpline
     End Sub
 
     ''' <summary>
-    ''' The single-argument SetDataObject keeps the image on the clipboard only while this
-    ''' application is running.
+    ''' SetDataObject with copy set to True places a copy of the image on the clipboard, which
+    ''' stays after this application exits.
     ''' </summary>
     Private Sub btnCopyToClipBoard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopyToClipBoard.Click
 
         CaptureForm1()
 
-        Clipboard.SetDataObject(m_Image)
+        Clipboard.SetDataObject(m_Image, True)
 
         MessageBox.Show("The image was saved to the clipboard.", "NorlaTo - Capture to clipboard")
 
@@ -523,7 +530,7 @@ Public Class frmCPISpline
                 .Landscape = True
             End With
             If pdialog.ShowDialog = DialogResult.OK Then
-                pd = New PrintDocument
+                pd = objDoc
                 pd.PrinterSettings = pdialog.PrinterSettings
                 pd.Print()
                 pd.Dispose()
@@ -551,6 +558,7 @@ Public Class frmCPISpline
 
         'The size of the image to be captured here is the 
         'width and height of the Form
+        If Not m_Image Is Nothing Then m_Image.Dispose()
         m_Image = New Bitmap(Me.Width, Me.Height, g1)
 
         g2 = Graphics.FromImage(m_Image)
@@ -572,6 +580,9 @@ Public Class frmCPISpline
         g1.ReleaseHdc(dc1)
 
         g2.ReleaseHdc(dc2)
+
+        g1.Dispose()
+        g2.Dispose()
 
     End Sub
 
@@ -863,14 +874,14 @@ Public Class frmCPISpline
     End Sub
 
     ''' <summary>
-    ''' This runs on every keystroke, not on Enter or focus loss. CShort throws InvalidCastException
-    ''' for an empty box or non-numeric text such as a lone minus sign, and OverflowException
+    ''' This runs on every keystroke, not on Enter or focus loss. Text that is not numeric, such as
+    ''' an empty box or a lone minus sign, is ignored. CShort throws OverflowException
     ''' outside -32768 to 32767. A decimal entry is rounded, so "6.5" becomes 6 and "7.5" becomes 8.
     ''' No reload follows, so dependent fields keep their old values until the next LoadValues.
     ''' </summary>
     Private Sub cboToleranceGradeDIN_SE_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboToleranceGradeDIN_SE.TextChanged
         If m_blnLoaded Then
-            If Not SE Is Nothing Then SE.Tolerance_Grade = CShort(sender.text)
+            If Not SE Is Nothing AndAlso IsNumeric(sender.text) Then SE.Tolerance_Grade = CShort(sender.text)
         End If
     End Sub
 
@@ -880,7 +891,7 @@ Public Class frmCPISpline
     ''' </summary>
     Private Sub cboToleranceGradeDIN_SI_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboToleranceGradeDIN_SI.TextChanged
         If m_blnLoaded Then
-            If Not SI Is Nothing Then SI.Tolerance_Grade = CShort(sender.text)
+            If Not SI Is Nothing AndAlso IsNumeric(sender.text) Then SI.Tolerance_Grade = CShort(sender.text)
         End If
     End Sub
 
