@@ -34,11 +34,11 @@ Partial Public Class frmCadEditModels
         End If
 
         Try
-            ' A failure to set the extent is ignored, and the function still returns success.
+            ' A failure to set the extent is reported to the caller.
             objExtrudeFeature.SetDistanceExtent(dblFaceWidth * dblLengthUnits * 2,
                                                 PartFeatureExtentDirectionEnum.kSymmetricExtentDirection)
         Catch ex As Exception
-
+            Return "Could not set the distance extent for " & strExtrude
         End Try
 
         objExtrudeFeature = Nothing
@@ -69,7 +69,7 @@ Partial Public Class frmCadEditModels
         End If
 
         If strReturn = "" Then
-            UpdateSpurHelix(objCad, objCadPart, myAP, grdEditModels.SelectedObject, "GearHelix" & strName)
+            strReturn = UpdateSpurHelix(objCad, objCadPart, myAP, grdEditModels.SelectedObject, "GearHelix" & strName)
         End If
 
         If strReturn = "" Then
@@ -212,7 +212,7 @@ Partial Public Class frmCadEditModels
             objExtrudeFeature.SetDistanceExtent(dblFaceWidth * dblLengthUnits * 2,
                                                   PartFeatureExtentDirectionEnum.kSymmetricExtentDirection)
         Catch ex As Exception
-
+            Return "Could not update the tooth extrusion"
         End Try
 
         objExtrudeFeature = Nothing
@@ -295,8 +295,6 @@ Partial Public Class frmCadEditModels
         objArcs = objSketch.SketchArcs
         objLines = objSketch.SketchLines
 
-        objSpline = objSplines.Item(1)
-
         ' The sketch must hold exactly one spline plus the caller's expected arc and line counts.
         ' Otherwise nothing is changed.
         If (objSplines.Count <> 1) Or _
@@ -304,6 +302,8 @@ Partial Public Class frmCadEditModels
             (objLines.Count <> intLineCheck) Then
             Return "The tooth sketch does not contains the original entities or they are invalid.  The tooth sketch will not be rebuilt."
         End If
+
+        objSpline = objSplines.Item(1)
 
         ' Deferring updates avoids a recompute after every point move.
         objSketch.DeferUpdates = True
@@ -348,6 +348,9 @@ Partial Public Class frmCadEditModels
                             intX = CShort((intX - 1) * 2)
                             If (Math.Round((sppt.Geometry.X / dblLengthUnits), 4) = Math.Round(dblSplineArray(intX), 4)) Then
                                 If (Math.Round((sppt.Geometry.Y / dblLengthUnits), 4) = Math.Round(dblSplineArray(intX + 1), 4)) Then
+                                    objSketch.DeferUpdates = False
+                                    objSketch.Visible = blnVisible
+
                                     objSplines = Nothing
 
                                     objArcs = Nothing
@@ -378,7 +381,7 @@ Partial Public Class frmCadEditModels
                 objSpline.FitMethod = SplineFitMethodEnum.kSmoothSplineFit
 
                 ' Delete current ground constraints
-                For intX = 1 To objSpline.Constraints.Count
+                For intX = objSpline.Constraints.Count To 1 Step -1
                     myConstraint = CType(objSpline.Constraints.Item(intX), GeometricConstraint)
                     If myConstraint.Type = ObjectTypeEnum.kGroundConstraintObject Then
                         myConstraint.Delete()
@@ -476,8 +479,8 @@ Partial Public Class frmCadEditModels
             End If
         Next objEntity
 
-        ' Only the visibility is restored here.
-        objSketch.DeferUpdates = True
+        ' Updates are resumed and the visibility is restored here.
+        objSketch.DeferUpdates = False
 
         If Not (objSketch Is Nothing) Then
             objSketch.Visible = blnVisible
