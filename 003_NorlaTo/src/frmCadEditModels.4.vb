@@ -74,10 +74,10 @@ Partial Public Class frmCadEditModels
         ' These counts decide below whether the sketch can be updated in place or must be redrawn.
         Dim intNumRectLines As Int16 = oSketchLines.Count
         Dim intNumRectArcs As Int16 = oSketchArcs.Count
-        Dim intNumHoles As Int16 = oSketchCircles.Count + oSketchArcs.Count
+        Dim intNumHoles As Int16 = oSketchCircles.Count
         Dim i As Int16
 
-        ' Circles and arcs both count toward this total, so a sketch containing either is never
+        ' Only circles count toward this total, so a sketch containing any circle is never
         ' updated in place. It falls through to the clear-and-redraw path below.
         If intNumHoles = 0 Then
             ' An in-place update needs the sketch's entity counts to match the count selected for
