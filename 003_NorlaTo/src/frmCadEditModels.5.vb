@@ -34,11 +34,11 @@ Partial Public Class frmCadEditModels
             Next
         End If
 
-        ' The position count restarts so the second pass can find the kept line by the same
-        ' 1-based index.
+        ' The second pass walks the same 1-based positions from the end, so deleting a line does
+        ' not shift the positions still to be visited.
         x = 0
-        For Each oLine In oLines
-            x += 1
+        For x = oLines.Count To 1 Step -1
+            oLine = oLines.Item(x)
             If blnLeaveAxis And x = azLine Then
                 oLine.LineType = LineTypeEnum.kDashDottedLineType
             Else
@@ -48,19 +48,22 @@ Partial Public Class frmCadEditModels
 
         Dim oArcs As SketchArcs = objSk.SketchArcs
         Dim oArc As SketchArc
-        For Each oArc In oArcs
+        For i As Integer = oArcs.Count To 1 Step -1
+            oArc = oArcs.Item(i)
             oArc.Delete()
         Next
 
         Dim oSplines As SketchSplines = objSk.SketchSplines
         Dim oSpline As Inventor.SketchSpline
-        For Each oSpline In oSplines
+        For i As Integer = oSplines.Count To 1 Step -1
+            oSpline = oSplines.Item(i)
             oSpline.Delete()
         Next
 
         Dim oCircles As SketchCircles = objSk.SketchCircles
         Dim oCircle As SketchCircle
-        For Each oCircle In oCircles
+        For i As Integer = oCircles.Count To 1 Step -1
+            oCircle = oCircles.Item(i)
             oCircle.Delete()
         Next
 
@@ -68,7 +71,8 @@ Partial Public Class frmCadEditModels
         ' the remaining points are still tried.
         Dim oPoints As SketchPoints = objSk.SketchPoints
         Dim oPoint As SketchPoint
-        For Each oPoint In oPoints
+        For i As Integer = oPoints.Count To 1 Step -1
+            oPoint = oPoints.Item(i)
             Try
                 oPoint.Delete()
             Catch ex As Exception
