@@ -209,11 +209,13 @@ Partial Public Class frmCadEditModels
                     objChance.strInternalID = strCustomInfo(objCadPartDoc, "", False, "InternalID")
                 Else
                     Me.Close()
+                    Exit Sub
                 End If
             End If
         Else
             MessageBox.Show("The current CAD document is not a part document.", "NorlaTo", MessageBoxButtons.OK)
             Me.Close()
+            Exit Sub
         End If
 
         grdEditModels.SelectedObject = objChance
@@ -368,6 +370,7 @@ Partial Public Class frmCadEditModels
             'Update the teeth and bore regardless of the gear type
             'Next update the TaperBoreRevolve sketch
             strError = UpdateAllBore(objCad, objCadDoc, grdEditModels.SelectedObject, "BoreRevolveSketch", 2)
+            If strError <> "" Then strUpdateMessage = strUpdateMessage & vbCrLf & strError : strError = ""
             strError = UpdateKeyway(objCad, objCadDoc, grdEditModels.SelectedObject)
             If strError <> "" Then strUpdateMessage = strUpdateMessage & vbCrLf & strError : strError = ""
 
