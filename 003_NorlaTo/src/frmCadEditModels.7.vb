@@ -128,9 +128,6 @@ Partial Public Class frmCadEditModels
             Exit Sub
         End Try
 
-        grdEditModels.Refresh()
-        Startup.objDraleLor.grdData.Refresh()
-
         If objRetrieve IsNot Nothing Then
             ' The copy routine is chosen by the type of the grid's selected object, not by the
             ' type read from the file. A file holding a different part type makes CType throw.
@@ -157,6 +154,9 @@ Partial Public Class frmCadEditModels
 
             End If
         End If
+
+        grdEditModels.Refresh()
+        Startup.objDraleLor.grdData.Refresh()
 
         ' Repainted after the copy so the drawing shows the restored values.
         Startup.objDraleLor.picScreen.Refresh()
