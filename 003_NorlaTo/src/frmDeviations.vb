@@ -299,6 +299,10 @@ Public Class frmDeviations
             Hub2.Height = 0
         End If
 
+        If Not objExternal Is Nothing AndAlso objInternal.dblModule() <> objExternal.dblModule Then
+            txtModule.Text = "Invalid set"
+        End If
+
     End Sub
 
     ''' <summary>
@@ -400,6 +404,7 @@ Public Class frmDeviations
                 ' local PrintDocument would print without this handler.
                 pd = New PrintDocument()
                 pd.PrinterSettings = PSD.PrinterSettings
+                pd.DefaultPageSettings = PSD.PageSettings
                 pd.Print()
                 pd.Dispose()
             End If
@@ -420,6 +425,8 @@ Public Class frmDeviations
         GDI32.BitBlt(dc2, 0, 0, Me.Width, Me.Height, dc1, -3, -21, &HCC0020)
         myGraphics.ReleaseHdc(dc1)
         memoryGraphics.ReleaseHdc(dc2)
+        memoryGraphics.Dispose()
+        myGraphics.Dispose()
     End Sub
 
     Private Sub btnCopyToClipBoard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopyToClipBoard.Click
