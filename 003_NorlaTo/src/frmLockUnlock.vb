@@ -9,7 +9,9 @@ Public Class frmLockUnlock
     End Sub
 
     Private Sub btnLock_Click(sender As Object, e As EventArgs) Handles btnLock.Click
-        If udPasscode.Value > intMinValue Then
+        If objActiveComponent.intLock > intMinValue Then
+            MessageBox.Show("The component is currently locked.", "NorlaTo", MessageBoxButtons.OK)
+        ElseIf udPasscode.Value > intMinValue Then
             objActiveComponent.intLock = udPasscode.Value
         Else
             MessageBox.Show("Please enter a value between 100 and 32,000", "NorlaTo", MessageBoxButtons.OK)
