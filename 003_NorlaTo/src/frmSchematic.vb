@@ -5,8 +5,10 @@ Public Class frmSchematic
         UpdatePic()
     End Sub
     Private Sub CopyToClipboardToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileCopy.Click
+        Dim oldImage As Bitmap = m_Image
         CaptureForm1()
         Clipboard.SetDataObject(m_Image)
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         MessageBox.Show("The image was saved to the clipboard.", "NorlaTo - Capture to clipboard")
     End Sub
     Private Sub CaptureForm1()
@@ -26,6 +28,8 @@ Public Class frmSchematic
         ' Both device contexts must be released before the bitmap is used again.
         g1.ReleaseHdc(dc1)
         g2.ReleaseHdc(dc2)
+        g1.Dispose()
+        g2.Dispose()
     End Sub
     Private Sub mnuFileExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFileExit.Click
         Me.Close()
