@@ -22,14 +22,18 @@ Public Class frmSchematicBevel
         ' Both device contexts must be released before the Graphics objects are used again.
         g1.ReleaseHdc(hDC1)
         g2.ReleaseHdc(hDC2)
+        g1.Dispose()
+        g2.Dispose()
 
     End Sub
 
     Private Sub mnuFileCopy_Click(sender As Object, e As EventArgs) Handles mnuFileCopy.Click
+        Dim oldImage As Bitmap = m_Image
         CaptureForm1()
 
         ' Add the image into the clipboard
         Clipboard.SetDataObject(m_Image)
+        If oldImage IsNot Nothing Then oldImage.Dispose()
 
         'Notify the user that the image was saved to the clipboard.
         MessageBox.Show("The image was saved to the clipboard.", "NorlaTo - Capture to clipboard")
