@@ -4,8 +4,10 @@ Public Class frmSchematicWorm
 
     Private Sub mnuFileCopy_Click(sender As Object, e As EventArgs) Handles mnuFileCopy.Click
         ' m_Image is rebuilt on every copy, so the clipboard gets what is currently shown.
+        Dim oldImage As Bitmap = m_Image
         CaptureForm1()
         Clipboard.SetDataObject(m_Image)
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         MessageBox.Show("The image was saved to the clipboard.", "NorlaTo - Capture to clipboard")
     End Sub
 
@@ -27,6 +29,8 @@ Public Class frmSchematicWorm
         ' Each device context must be released before its Graphics object can be used again.
         g.ReleaseHdc(dc1)
         mg.ReleaseHdc(dc2)
+        g.Dispose()
+        mg.Dispose()
     End Sub
 
     Private Sub frmSchematicWorm_Load(sender As Object, e As EventArgs) Handles Me.Load
