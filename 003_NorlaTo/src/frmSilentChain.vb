@@ -15,9 +15,10 @@ Public Class frmSilentChain
     End Sub
 
     Function dblPitch() As Double
-        ' Both 3/16 entries return 0.1875 here. They must be caught first because Val would stop
+        ' Both 3/16 entries are handled here, the metric one in mm. They must be caught first because Val would stop
         ' at the slash and read "3/16" as 3.
-        If Strings.Left(cboChainPitch.Text, 4) = "3/16" Or Strings.Left(cboChainPitch.Text, 4) = "4.76" Then Return 0.1875
+        If Strings.Left(cboChainPitch.Text, 4) = "3/16" Then Return 0.1875
+        If Strings.Left(cboChainPitch.Text, 4) = "4.76" Then Return 0.1875 * 25.4
         If InStr(cboChainPitch.Text, "mm") <> 0 Then
             ' InStr is 1-based, so everything before the first "m" is the number. For example,
             ' "12.70mm Pitch" has its "m" at 6, so the first 5 characters give 12.7.
@@ -173,7 +174,7 @@ Public Class frmSilentChain
                 Return 0.006
             ElseIf intTeeth < 36 Then
                 Return 0.007
-            ElseIf intTeeth < 19 Then
+            ElseIf intTeeth < 49 Then
                 Return 0.008
             ElseIf intTeeth < 64 Then
                 Return 0.009
@@ -189,7 +190,7 @@ Public Class frmSilentChain
                 Return 0.15
             ElseIf intTeeth < 36 Then
                 Return 0.18
-            ElseIf intTeeth < 19 Then
+            ElseIf intTeeth < 49 Then
                 Return 0.2
             ElseIf intTeeth < 64 Then
                 Return 0.23
