@@ -8,7 +8,7 @@ Partial Public Class frmSizing
 
     Public Sub DrawParabula(ByVal g As System.Drawing.Graphics, ByVal C As Spur, ByVal myAP As AssyPosition, ByVal sngEW As Single, ByVal sngNS As Single, ByVal cI As Single)
         ' Pen width is 1/DpiX world units, e.g. 1/96 ≈ 0.0104 at 96 DPI.
-        Dim myDkPen As New Pen(Color.Magenta, 1 / g.DpiX)
+        Using myDkPen As New Pen(Color.Magenta, 1 / g.DpiX)
         Dim Points() As PointF
 
         ' Any C that is not objSpurPinion is drawn as the gear. Only external teeth get a
@@ -100,6 +100,7 @@ Partial Public Class frmSizing
                 End If
             End If
         End If
+        End Using
 
     End Sub
 
