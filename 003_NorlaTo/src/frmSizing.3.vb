@@ -143,8 +143,8 @@ Partial Public Class frmSizing
         txtCG.Text = Format(dblCG, "0.00")
         txtKac.Text = Format(dblKac, "0.00")
 
-        txtup.Text = Format(objSpurPinion.sngPoissonsRatio, "#,##0.0")
-        txtug.Text = Format(objSpurGear.sngPoissonsRatio, "#,##0.0")
+        txtup.Text = Format(objSpurPinion.sngPoissonsRatio, "#,##0.0#####")
+        txtug.Text = Format(objSpurGear.sngPoissonsRatio, "#,##0.0#####")
         txtEp.Text = Format(objSpurPinion.sngModulusOfElasticityPSI, "#,##0.0")
         txtEg.Text = Format(objSpurGear.sngModulusOfElasticityPSI, "#,##0.0")
 
@@ -474,6 +474,7 @@ Partial Public Class frmSizing
         g1 = Me.CreateGraphics()
 
         ' The bitmap takes its resolution from the form's Graphics.
+        If m_Image IsNot Nothing Then m_Image.Dispose()
         m_Image = New Bitmap(Me.Width + 4, Me.Height + 4, g1)
 
         Dim g2 As Graphics
@@ -488,6 +489,8 @@ Partial Public Class frmSizing
         GDI32.BitBlt(dc2, 0, 0, Me.Width, Me.Height, dc1, -5, -27, &HCC0020)
         g1.ReleaseHdc(dc1)
         g2.ReleaseHdc(dc2)
+        g1.Dispose()
+        g2.Dispose()
 
     End Sub
 
