@@ -61,6 +61,7 @@ Public Class frmYGiOptions
     End Sub
 
     Private Sub cboLayoutStyle_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboLayoutStyle.SelectedIndexChanged
+        If blnLoading Then Exit Sub
         If cboLayoutStyle.SelectedIndex = 0 Then
             myYGI.LayOutStyle = YourGearInterface.enmLayoutStyle.Horizontal
             frmYourGear.mnuToolsConvert2FreeForm.Enabled = True
@@ -120,6 +121,9 @@ Public Class frmYGiOptions
     End Sub
 
     Private Sub chkIncludeAssembly_CheckedChanged(sender As Object, e As EventArgs) Handles chkIncludeAssembly.CheckedChanged
+
+        If blnLoading Then Exit Sub
+        myYGI.blnIncludeAssemblyPositions = chkIncludeAssembly.Checked
 
         frmYourGear.IsDirty = True
 
