@@ -242,6 +242,7 @@ Partial Public Class frmYourGear
 		Dim X As Object
 		Dim ans As System.Windows.Forms.DialogResult
 		Dim myColor As System.Drawing.Color
+		Dim colOriginal As New System.Collections.Generic.Dictionary(Of Object, System.Drawing.Color)
 		Dim n, lngNumberComponents As Integer
 		
 		' At least one component column always stays on the form.
@@ -258,21 +259,24 @@ Partial Public Class frmYourGear
 				' Upper-casing the first letter marks both the "c" property boxes and the
 				' "CComponent" selector of the last column.
 				If Val(Microsoft.VisualBasic.Right(X.name, 1)) = lngNumberComponents And UCase(Microsoft.VisualBasic.Left(X.name, 1)) = "C" Then
-					' Only one colour is kept, taken from a last-column box. A No or Cancel answer
-					' paints every box and label with it.
+					' The colour of each marked control is kept, so a No or Cancel answer puts
+					' it back.
 					myColor = X.backcolor
+					colOriginal(X) = X.backcolor
 					X.BackColor = System.Drawing.Color.Yellow
 				End If
 			End If
 			lngNumberComponents = myYGI.NumberComponents
 			If TypeOf X Is System.Windows.Forms.ComboBox Or TypeOf X Is System.Windows.Forms.TextBox Then
 				If Val(Microsoft.VisualBasic.Right(X.name, 1)) = lngNumberComponents And UCase(Microsoft.VisualBasic.Left(X.name, 1)) = "A" Then
+					colOriginal(X) = X.backcolor
 					X.BackColor = System.Drawing.Color.Yellow
 				End If
 			End If
 			If TypeOf X Is System.Windows.Forms.Label Then
 				If lngNumberComponents = 1 Then
 					If Microsoft.VisualBasic.Left(X.name, 1) = "a" Then
+						colOriginal(X) = X.backcolor
 						X.BackColor = System.Drawing.Color.Yellow
 					End If
 				End If
@@ -307,10 +311,10 @@ Partial Public Class frmYourGear
 			
 			For Each X In Controls
 				If TypeOf X Is System.Windows.Forms.ComboBox Or TypeOf X Is System.Windows.Forms.TextBox Then
-					X.BackColor = myColor
+					If colOriginal.ContainsKey(X) Then X.BackColor = colOriginal(X)
 				End If
 				If TypeOf X Is System.Windows.Forms.Label Then
-					X.BackColor = myColor
+					If colOriginal.ContainsKey(X) Then X.BackColor = colOriginal(X)
 				End If
 			Next X
 			
@@ -358,6 +362,7 @@ Partial Public Class frmYourGear
 				myActiveROW.LabelVisible = False
 			End If
 			UpdateLabelPositions()
+			IsDirty = True
 		End If
 	End Sub
 	Private Sub mnuContextCommonProperty_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuContextCommonProperty.Click
@@ -367,6 +372,7 @@ Partial Public Class frmYourGear
 		Else
 			myActiveROW.CommonValue = mnuContextCommonProperty.Checked
 			SetCommonProperty(mnuContextCommonProperty.Checked)
+			IsDirty = True
 		End If
 	End Sub
 	
