@@ -261,6 +261,7 @@ Partial Public Class frmYourGear
         ourGraphicsA = Me.CreateGraphics
 
         'Create Image
+        If m_Image IsNot Nothing Then m_Image.Dispose()
         m_Image = New Bitmap(Me.Width, Me.Height, ourGraphicsA)
 
         'Get graphic of created image
@@ -283,6 +284,8 @@ Partial Public Class frmYourGear
         ' Both device contexts are released before m_Image goes to the clipboard. A GDI+ Graphics
         ' cannot be used while its DC is held.
         ourGraphicsB.ReleaseHdc(ourDestination)
+        ourGraphicsA.Dispose()
+        ourGraphicsB.Dispose()
 
     End Sub
 
@@ -395,6 +398,7 @@ Partial Public Class frmYourGear
                 End If
             Next
         End If
+        tfrm.Dispose()
 
 
     End Sub
