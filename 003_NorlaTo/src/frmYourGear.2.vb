@@ -38,6 +38,7 @@ Partial Public Class frmYourGear
                 ' types stay on the form.
                 If (TypeOf control Is ComboBox) Or (TypeOf control Is Label) Or (TypeOf control Is TextBox) Then
                     Me.Controls.Remove(control)
+                    DirectCast(control, System.Windows.Forms.Control).Dispose()
                 End If
             Next
         Next
