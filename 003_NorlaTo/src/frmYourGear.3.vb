@@ -72,7 +72,7 @@ Partial Public Class frmYourGear
 
         End If
 
-        If Strings.Left(myCombo.Name, 1) = "C" Or Strings.Left(myCombo.Name, 1) = "Ä" Then
+        If Strings.Left(myCombo.Name, 1) = "C" Or Strings.Left(myCombo.Name, 1) = "A" Then
             SetComponent(ID)
         Else
             SetProperty(sender)
@@ -155,7 +155,7 @@ Partial Public Class frmYourGear
                                         End If
 
                                     ElseIf InStr(myProperty.GetGetMethod.ToString, "Int32") <> 0 Then
-                                        Dim iI As Int16 = Val(sender.text)
+                                        Dim iI As Int32 = Val(sender.text)
                                         myProperty.SetValue(innerObject, iI, Nothing)
 
                                     ElseIf InStr(myProperty.GetGetMethod.ToString, "System.String") <> 0 Then
@@ -192,7 +192,7 @@ Partial Public Class frmYourGear
                     End If
 
                 ElseIf Strings.Left(ControlName, 1) = "a" Then
-                    Dim cc As String = "AAssemblyPosition" & ID.ToString
+                    Dim cc As String = "AAssemblyPosition" & i.ToString
                     Dim myComboCC As ComboBox = GetComboBoxByName(cc)
 
                     If Not myComboCC Is Nothing Then
