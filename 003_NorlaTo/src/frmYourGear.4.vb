@@ -204,7 +204,7 @@ Partial Public Class frmYourGear
                 End If
             ElseIf Strings.Left(strPropertyConbobox, 1) = "a" Then
                 'insert to Assembly Position
-                strComboBoxName = "AAssemblyPosition" & intIndex.ToString
+                strComboBoxName = "AAssemblyPosition" & X.ToString
 
                 Dim myAP = GetComboBoxByName(strComboBoxName)
                 If myAP Is Nothing = False Then
