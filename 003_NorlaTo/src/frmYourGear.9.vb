@@ -421,7 +421,7 @@ Partial Public Class frmYourGear
             If TypeOf (obj) Is ComboBox Or TypeOf (obj) Is TextBox Then
                 If eType = frmYourGear.myType.Component Then 'Component box
 
-                    If Strings.Left(obj.name, 1) = "c" And Strings.Right(obj.name, 1) = "1" Then    'Found it
+                    If LCase(Strings.Left(obj.name, 1)) = "c" And Strings.Right(obj.name, 1) = "1" Then    'Found it
                         Dim pntNextLoc As Point = CType(obj.location, Point)
 
                         If pntLastLocation.X < pntNextLoc.X Then
@@ -430,7 +430,7 @@ Partial Public Class frmYourGear
                         End If
                     End If
                 Else
-                    If Strings.Left(obj.name, 1) = "a" And Strings.Right(obj.name, 1) = "1" Then    'Found it
+                    If LCase(Strings.Left(obj.name, 1)) = "a" And Strings.Right(obj.name, 1) = "1" Then    'Found it
                         Dim pntNextLoc As Point = CType(obj.location, Point)
 
                         If pntLastLocation.X < pntNextLoc.X Then
