@@ -180,6 +180,27 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub PlanetDialogKeepsEachFigureRuleForTheSolvedMember()
+        Dim frm As New frmAddPlanet
+        Dim up = Function(strName As String) CType(Ctl(frm, strName), NumericUpDown)
+        CType(Ctl(frm, "rbSun"), RadioButton).Checked = True
+        For i As Integer = 1 To 2
+            Run(frm, "btnRight_Click", frm, EventArgs.Empty)
+        Next
+        Assert.Equal(23D, up("upSun").Value)
+        For i As Integer = 1 To 4
+            Run(frm, "btnRight_Click", frm, EventArgs.Empty)
+        Next
+        ' Figure 9: sun + 2 x planet = ring + ring plus.
+        up("upRingPlus").Value = 2
+        Assert.Equal(39D, up("upSun").Value)
+        CType(Ctl(frm, "rbPlanet1"), RadioButton).Checked = True
+        up("upRing").Value = 75
+        Run(frm, "UpdateByRing")
+        Assert.Equal(19D, up("upPlanet1").Value)
+    End Sub
+
+    <Fact>
     Public Sub ExistingDialogClonesTheShownComponentIntoTheActivePosition()
         AddSpurPair()
         f.PartTree.SelectedNode = f.PartTree.Nodes(0).Nodes(0)
