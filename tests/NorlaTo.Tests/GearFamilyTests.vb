@@ -125,6 +125,20 @@ Public Class GearFamilyTests
     End Sub
 
     <Fact>
+    Public Sub PlanetCarrierSketchRunsThroughThePlanetAxes()
+        Dim intMode As Options.PlanetMode = objAssemblyDraleLor.PlanetMode, intPlanets As Integer = objAssemblyDraleLor.intPlanets
+        objAssemblyDraleLor.PlanetMode = Options.PlanetMode.Figure_1
+        objAssemblyDraleLor.intPlanets = 0
+        Assert.Equal({0.0}, objAssemblyDraleLor.dblPlanetPositions)
+        objAssemblyDraleLor.intPlanets = 3
+        Dim pc As New PlanetCarrier("SketchCarrier")
+        Dim l As LineCI = pc.PartCAD(Nothing, False).SketchExtrudeBase.SketchCI.Entities(1)
+        objAssemblyDraleLor.PlanetMode = intMode : objAssemblyDraleLor.intPlanets = intPlanets
+        Assert.NotEqual(0.0, l.Xs)
+        Assert.Equal(pc.dblOrbitRadius, l.Xs, 6)
+    End Sub
+
+    <Fact>
     Public Sub Agma2015MinimumToothThicknessInMillimetres()
         Dim s As New Spur("Agma") With {.AGMA_Class = Spur.AGMA.AGMA_2015_A5}
         s.Units = ciUnits.Metric
@@ -192,6 +206,26 @@ Public Class GearFamilyTests
         ap2.intMateType = MateType.Belt_or_Chain
         ap2.Center_Distance_Chain = "8"
         Assert.Equal("29.6247in", ap2.Chain_Length)
+    End Sub
+
+    <Fact>
+    Public Sub MateOffsetsOnAnAxisKeepTheirSideAndDelta()
+        Dim s1 As New Sprocket("Axis12") With {.Chain_Number = Sprocket.ChainNumber.ANSI_40__ISO_08A_Chain, .Number_of_Teeth = 12}
+        Dim ap1 As AssyPosition = AddPosition(s1)
+        ap1.X_Delta = "2"
+        Dim ap2 As AssyPosition = AddPosition(New Sprocket("Axis40"), ap1.strName)
+        ap2.intMateType = MateType.Belt_or_Chain
+        ap2.X_Delta = "-5"
+        ap2.Y_Delta = "0"
+        Assert.Equal(180.0, ap2.sngMateAngle, 3)
+        Assert.Equal(-5.0, ap2.dblXdelta, 4)
+        ap2.Y_Delta = "4"
+        ap2.X_Delta = "0"
+        Assert.Equal(90.0, ap2.sngMateAngle, 3)
+        Assert.Equal(4.0, ap2.dblYdelta, 4)
+        Dim ap3 As AssyPosition = AddPosition(New Sprocket("Axis20"), ap1.strName)
+        ap3.X_Delta = "3"
+        Assert.Equal(3.0, ap3.dblXdelta, 4)
     End Sub
 
     <Fact>
