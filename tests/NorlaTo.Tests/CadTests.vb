@@ -152,6 +152,7 @@ Public Class CadTests
         Dim pattern As CircularPatternFeature = doc.ComponentDefinition.Features.CircularPatternFeatures.Item("PatternSpur01")
         Assert.Equal({30.0, 2 * Math.PI / 30}, {CDbl(pattern.Parameters(2).Value), CDbl(pattern.Parameters(1).Value)})
         Assert.NotEqual(dblStartY, spline.StartSketchPoint.Geometry.Y)
+        Assert.False(doc.ComponentDefinition.Sketches.Item("SketchToothSpur01").DeferUpdates)
         Assert.Equal("30", Prop(doc, "Number of Teeth"))
         ' The blank grows to the new outside radius, 1.6 in.
         Dim blank As DimensionConstraints = doc.ComponentDefinition.Sketches.Item("SketchRevolveSpur01").DimensionConstraints
@@ -361,5 +362,7 @@ Public Class CadTests
         Assert.Equal({1, 1}, {wheel.ComponentDefinition.Features.LoftFeatures.Count, cutter.ComponentDefinition.Features.CoilFeatures.Count})
         Dim asm As AssemblyDocument = cad.ActiveDocument
         Assert.Equal({"WormWheel:1", "Cutter:1"}, asm.ComponentDefinition.Occurrences.Cast(Of ComponentOccurrence).Select(Function(o) o.Name))
+        ' The wheel's gear data: its pitch diameter and addendum modification are lengths.
+        Assert.Equal({w.Diameter_Pitch_Gear, w.Addendum_Modification_Wheel}, {Prop(wheel, "Pitch Diameter Gear"), Prop(wheel, "Addendum Modification Wheel")})
     End Sub
 End Class

@@ -94,6 +94,9 @@ Public Class SplineTests
             GetType(frmCPISpline).GetMethod("txtPA_LostFocus", Flags).Invoke(frm, New Object() {txtPA, EventArgs.Empty})
             ' The reload after the refusal shows the pair's own angle again.
             Assert.StartsWith("30", txtPA.Text)
+            ' Each reload shows the pair's names once; clearing the grade box to retype it is taken.
+            Assert.Equal("CPI-Spline Set" & shaft.strName & " " & hub.strName, frm.Text)
+            frm.Controls.Find("cboToleranceGradeDIN_SE", True)(0).Text = ""
             frm.Close()
         End Using
         Assert.Equal(30.0, shaft.dblPressureAngle)
