@@ -107,12 +107,18 @@ Public Class ToolTests
         Add("frmAddSpur", "btnAccept_Click")
         Dim s As Spur = colGears(1)
         s.Gear_Standard = Spur.Standards.Free_Form
+        Dim strMetricPD As String = ""
         OnModal(Of frmSilentChain)(Sub() f.mnuToolsSilentChain.PerformClick(),
                                    Sub(frm)
+                                       CType(Ctl(frm, "nupTeeth"), NumericUpDown).Value = 20
+                                       CType(Ctl(frm, "cboChainPitch"), ComboBox).SelectedItem = "4.76mm Pitch"
+                                       strMetricPD = CType(Ctl(frm, "txtPitchDiameter"), Control).Text
                                        CType(Ctl(frm, "cboChainPitch"), ComboBox).SelectedItem = "0.375 Pitch"
                                        CType(Ctl(frm, "nupTeeth"), NumericUpDown).Value = 20
                                        CType(Ctl(frm, "btnApply"), Button).PerformClick()
                                    End Sub)
+        ' The 4.76 mm (3/16 in) pitch in mm: 4.7625 / sin(9 deg) = 30.444.
+        Assert.Equal("30.444mm", strMetricPD)
         ' 0.375 / sin(9 deg) = 2.3972 pitch diameter; minor 0.375 (cot 9 deg - 1.16).
         Assert.Equal(20, s.intNumberOfTeeth)
         Assert.Equal(30, s.dblPressureAngle, 6)
