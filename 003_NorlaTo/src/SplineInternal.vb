@@ -1539,9 +1539,8 @@ Public Class SplineInternal
     End Property
 
     ''' <summary>
-    ''' Builds "max/min" from two span measurements. Each one is passed the tooth thickness as
-    ''' circular pitch minus a space width, so the widest space gives the thinnest tooth. "n/a" is
-    ''' returned when either span is 0.
+    ''' Builds "max/min" from two span measurements across spaces. Each one is passed a space
+    ''' width, so the widest space gives the largest span. "n/a" is returned when either span is 0.
     ''' </summary>
     <OrderedPropertyGrid.PropertyOrder(465), Category("h Inspection"), Description("Chordal Measurement is a straight-line measurement across a specified number of teeth.  Normally used for inspection.")> ReadOnly Property Chordal_Measurement() As String
         Get
@@ -1552,12 +1551,12 @@ Public Class SplineInternal
                 Dim dblMaximum As Double
                 Dim dblSF As Double
 
-                dblSF = dblCirclePitch - dblMinActualSpaceWidth
+                dblSF = dblMinActualSpaceWidth
                 dblMinimum = Formulas.GetSpanMeasurements(dblPitchDiameter, dblMajorDiameterMax, dblAddendum, dblBaseDiameter, _
                             dblPressureAngle, dblNormalPitch, intNumberOfTeeth, 0, dblSF, _
                             dblFaceWidth, intNumberOfTeethtoGageOver, False)
 
-                dblSF = dblCirclePitch - dblMaxActualSpaceWidth
+                dblSF = dblMaxActualSpaceWidth
                 dblMaximum = Formulas.GetSpanMeasurements(dblPitchDiameter, dblMajorDiameterMax, dblAddendum, dblBaseDiameter, _
                             dblPressureAngle, dblNormalPitch, intNumberOfTeeth, 0, dblSF, _
                             dblFaceWidth, intNumberOfTeethtoGageOver, False)
