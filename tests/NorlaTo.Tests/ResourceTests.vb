@@ -30,5 +30,12 @@ Public Class ResourceTests
             s.Measurement_Over_Under_Pin = strMeasured
         End Using
         Assert.InRange(s.dblToothThickness, dblTT - 0.0015, dblTT - 0.0005)
+        ' An internal helical gear measured at its own value keeps its thickness.
+        Dim i As New Spur("Spur02") With {.intNumberOfTeeth = 40, .Gear_Standard = Spur.Standards.Free_Form, .External_Internal_Rack = Spur.ExternalInternalRack.Internal, .dblHelicalAngle = 20}
+        Dim dblTTi = i.dblToothThickness
+        Using New DialogAnswerer(DialogResult.OK)
+            i.Measurement_Over_Under_Pin = i.Measurement_Over_Under_Pin
+        End Using
+        Assert.InRange(i.dblToothThickness, dblTTi - 0.0001, dblTTi + 0.0001)
     End Sub
 End Class
