@@ -96,6 +96,11 @@ Public Class SizingTests
             For Each strBox In {"txtYp", "txtYg", "txtJp", "txtJg", "txtToothLoadSafep", "txtToothLoadSafeg"}
                 Assert.True(Val(Box(f, strBox).Replace(",", "")) > 0, strBox & " " & Box(f, strBox))
             Next
+            ' The sizing's line of action is the assembly position's: base radii from the pressure angle, the mate's tip on its own base circle.
+            Dim c1, c2, c3, c4, c5, c6, z1, z2 As Double
+            Dim dblHPSTC = f.mySpurSizingp.dblLPSTC(True, c1, c2, c3, c4, c5, c6, z1)
+            Assert.Equal(f.objAPSpurGear.dblLPSTC_2(f.objAPSpurGear, f.objSpurGear, f.objAPSpurPinion, f.objSpurPinion, True, c1, c2, c3, c4, c5, c6, z2), dblHPSTC, 9)
+            Assert.Equal(z2, z1, 9)
         Finally
             f.Close()
         End Try
