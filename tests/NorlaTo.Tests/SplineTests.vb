@@ -81,6 +81,16 @@ Public Class SplineTests
             Assert.StartsWith("25", frm.Controls.Find("txtReferenceDiameter", True)(0).Text)
             Assert.Equal(Math.Round(shaft.dblDINTE * 1000, 0).ToString, frm.Controls.Find("txtAsi", True)(0).Text)
         End Using
+        ' The hub's span across spaces is largest at the widest space and reads max/min.
+        Dim strSpan() As String = hub.Chordal_Measurement.Replace(hub.LengthUnits, "").Split("/"c)
+        Assert.True(CDbl(strSpan(0)) > CDbl(strSpan(1)), hub.Chordal_Measurement)
+        ' Module 4 with 15 teeth has the one reference diameter 65, taken without a question.
+        shaft.Modular = "4"
+        Using answerer As New DialogAnswerer(DialogResult.No)
+            shaft.Number_of_teeth = 15
+            Assert.Empty(answerer.Texts)
+        End Using
+        Assert.Equal(65.0, shaft.dblDINReferenceDiameter)
     End Sub
 
     <Fact>
