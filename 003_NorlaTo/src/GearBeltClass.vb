@@ -64,14 +64,15 @@ Partial Public Class GearBelt
             Return m_intUnits
         End Get
         Set(ByVal Value As ciUnits)
+            If Value = m_intUnits Then Exit Property
             m_intUnits = Value
             SwitchUnits(m_intUnits)
         End Set
     End Property
     Public Sub SwitchUnits(ByVal Value As ciUnits)
         ' The Units setter assigns m_intUnits before calling here, so this check passes on that
-        ' path. A call with any other value does nothing. Every assignment through Units converts
-        ' the lengths again, even when the value is unchanged.
+        ' path. A call with any other value does nothing. Assigning the unchanged value to Units
+        ' returns before this call, so the lengths are converted once per change.
         If Value <> Units Then Exit Sub
         Dim dblUnitConvert As Single
         ' The factor is a Single. When Inch is 1, lengths are divided by 25.4, otherwise they are
