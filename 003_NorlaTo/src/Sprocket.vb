@@ -405,6 +405,7 @@ Partial Public Class Sprocket
         Set(ByVal Value As ciUnits)
             ' The unit change is applied even when the component is locked, unlike the other
             ' setters here.
+            If Value = m_intUnits Then Exit Property
             m_intUnits = Value
             SwitchUnits(m_intUnits)
         End Set
