@@ -22,6 +22,14 @@ Public Class CoreTests
     End Sub
 
     <Fact>
+    Public Sub SpurChordalHeightAtAReferenceCircleFitsItsChordalThickness()
+        Dim s As Spur = NewSpur()
+        s.dblChordalToothReferenceCircle = 2.1
+        Dim r As Double = 1.05, c As Double = s.dblChordalToothThickness / 2
+        Assert.Equal(s.dblMajorDiameter / 2 - Math.Sqrt(r * r - c * c), s.dblChordalToothHeight, 6)
+    End Sub
+
+    <Fact>
     Public Sub GridSetterReadsUnitsAndKeepsTheOldValueOnBadInput()
         Dim s As Spur = NewSpur()
         s.Hub_2nd_Side_Diameter = "25.4 mm"
@@ -79,6 +87,24 @@ Public Class CoreTests
         Assert.IsType(Of SplineCI)(p.SketchExtrudeTooth.SketchCI.Entities(1))
         Assert.IsType(Of ArcByCSECI)(p.SketchExtrudeTooth.SketchCI.Entities(2))
         Assert.IsType(Of CircleCI)(p.AuxiliarySketch.SketchCI.Entities(1))
+    End Sub
+
+    <Fact>
+    Public Sub JoinedHelicalSpurCutsItsTeethBesideTheParentHub()
+        Dim parent As Spur = NewSpur()
+        parent.strName = "JoinParent"
+        parent.Hub_2nd_Side_Diameter = "1.5"
+        parent.Hub_2nd_Side_Projection = "0.5"
+        Dim s As Spur = NewSpur()
+        s.strName = "JoinHelical"
+        s.dblHelicalAngle = 20
+        colGears.Add(parent) : colGears.Add(s)
+        Dim apParent As New AssyPosition("JoinPos") With {.strComponentName = parent.strName}
+        objAssemblyDraleLor.colAssyPositions.Add(apParent)
+        Dim ap As New AssyPosition("JoinPos") With {.strComponentName = s.strName, .strMate = apParent.strName, .intMateType = MateType.Joined_Part_Side_1}
+        objAssemblyDraleLor.colAssyPositions.Add(ap)
+        ' Both mid planes plus the parent's side 2 hub projection.
+        Assert.Equal(-(s.dblMidPlane + parent.dblMidPlane + 0.5), s.PartCAD(ap, False).SketchExtrudeTooth.Offset, 6)
     End Sub
 
     <Fact>
