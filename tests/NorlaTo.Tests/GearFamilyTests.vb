@@ -41,6 +41,14 @@ Public Class GearFamilyTests
     End Sub
 
     <Fact>
+    Public Sub NonStandardBevelKeepsTheEnteredAddendum()
+        Dim b As New Bevel("Addendum") With {.Manufacturing_Method = Bevel.ManuFacturingMethod.Non_standard}
+        b.Coefficient_Addendum = "0.85"
+        b.Addendum = "0.1"
+        Assert.Equal("0.1000in", b.Addendum)
+    End Sub
+
+    <Fact>
     Public Sub WormCenterDistanceSetsTheWormDiameter()
         Dim w As New WormGearSet("Worm")
         Assert.Equal("6.0000in", w.Diameter_Pitch_Gear)
@@ -100,7 +108,11 @@ Public Class GearFamilyTests
         p.Pulley_OD = "abc"
         Assert.Equal("5.0000in", p.Diameter_Pitch)
         p.Units = ciUnits.Metric
+        p.Units = ciUnits.Metric
         Assert.Equal("127.0000mm", p.Diameter_Pitch)
+        Dim pv As New BeltPulley("PolyV") With {.Belt_Section = BeltPulley.BeltType.K_PolyV_Pulley}
+        pv.Pulley_OD = "4"
+        Assert.Equal("4.000in", pv.Pulley_OD)
     End Sub
 
     <Fact>
@@ -112,6 +124,8 @@ Public Class GearFamilyTests
         a.Number_of_Starts = "2"
         Assert.Equal("0.9000in", a.Pitch_Diameter)
         Assert.Equal("0.4000in", a.Lead)
+        a.Number_of_Starts = "3"
+        Assert.Equal("1.0200in", a.Major_Diameter_Min_Int)
         a.Units = ciUnits.Metric
         Assert.Equal("0.9000in", a.Pitch_Diameter)
     End Sub
