@@ -238,6 +238,7 @@ Partial Public Class Sprocket
         DrawLine3dRev2(G, myGreyPen, 0, 0, -A / 0.8, 0, 0, A / 0.8, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0, Scale / sngInch, 1)
 
         myGreyPen.Dispose()
+        myTrackPen.Dispose()
 
     End Sub
 
@@ -311,6 +312,8 @@ Partial Public Class Sprocket
             DrawArc3dByCSE(g, myPen, "Z", pt(3, 1), -pt(3, 2), pt(5, 1), -pt(5, 2), pt(4, 1), -pt(4, 2), x, y, z, sngEW, sngNS, _
                                            CSng(Theta / DegToRad), S.intNumberofTeeth, Scale, -1)
         Next
+        myBlackPenThin.Dispose()
+        myBlackPenThick.Dispose()
 
     End Sub
 
@@ -375,6 +378,8 @@ Partial Public Class Sprocket
         DrawLine3dRev2(G, myGreyPen, 0, 0, -A / 0.8, 0, 0, A / 0.8, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0, Scale / sngInch, 1)
 
         myGreyPen.Dispose()
+        myTrackPen.Dispose()
+        myBlackPenThick.Dispose()
 
     End Sub
 
@@ -440,6 +445,8 @@ Partial Public Class Sprocket
         s.dblCutDepth = s.dblSprocketThickness
         DrawLine3dRev2(G, myGreyPen, 0, 0, -A / 0.8, 0, 0, A / 0.8, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0, Scale / sngInch, 1)
         myGreyPen.Dispose()
+        myTrackPen.Dispose()
+        myBlackPenThick.Dispose()
 
     End Sub
     Public Shared Sub RevolveSprocketASME(s As Sprocket, myAP As AssyPosition, myInstance As Integer, G As Graphics,
@@ -475,6 +482,8 @@ Partial Public Class Sprocket
         DrawLine3dRev2(G, myGreyPen, 0, 0, -A / 0.8, 0, 0, A / 0.8, 0, 0, myAP.dblX, -myAP.dblY, myAP.dblZ, sngEW, sngNS, 0, Scale / sngInch, 1)
 
         myGreyPen.Dispose()
+        myTrackPen.Dispose()
+        myBlackPenThick.Dispose()
 
     End Sub
 #End Region
