@@ -293,6 +293,7 @@ Public Class AnnotationSplineExternal
             strNewText = strNewText & Default1.CadCase("Standard:".PadRight(intWidth)) & strHeader & """Standard""" & vbCrLf                  '400
             strNewText = strNewText & Default1.CadCase("Root and Fit:".PadRight(intWidth)) & strHeader & """Root and Fit""" & vbCrLf            '401
         End If
+        If Manufacturing_Method_DIN Then strNewText = strNewText & Default1.CadCase("Manufacturing Method:".PadRight(intWidth)) & strHeader & """Manufacturing Method""" & vbCrLf
 
 
         'Pitch
