@@ -4049,8 +4049,8 @@ Public Class SplineInternal
             Dim colEntities As Collection
 
             If Not m_colRevolveEntities Is Nothing Then
-                For i = 0 To m_colRevolveEntities.Count
-                    m_colRevolveEntities.Remove(0)
+                For i = 1 To m_colRevolveEntities.Count
+                    m_colRevolveEntities.Remove(1)
                 Next
             End If
 
