@@ -265,6 +265,16 @@ Public Class CadTests
     End Sub
 
     <Fact>
+    Public Sub HtdPulleyToothSketchKeepsGrooveDiameterAndTangencies()
+        ' A 30-tooth HTD 8 mm pulley: the groove arc has its diameter, and each of the four profile joints its tangency.
+        Dim gb As New GearBelt("Timing01") With {.Units = ciUnits.Metric, .Belt_Pitch = GearBelt.BeltPitch.HTD_8mm, .Number_of_Teeth = 30}
+        f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apTiming01"}, gb, True)
+        Dim tooth As PlanarSketch = CreatePart(gb).ComponentDefinition.Sketches.Item("SketchToothTiming01")
+        Assert.Contains("GearBeltToothR1", tooth.DimensionConstraints.Cast(Of DimensionConstraint).Select(Function(d) d.Parameter.Name))
+        Assert.Equal(4, tooth.GeometricConstraints.Cast(Of GeometricConstraint).Count(Function(c) c.Type = ObjectTypeEnum.kTangentConstraintObject))
+    End Sub
+
+    <Fact>
     Public Sub MetricPartUpdateKeepsItsScale()
         Dim s As New Spur("Spur01") With {.Units = ciUnits.Metric, .Number_of_teeth = 30, .Pitch_Diametral = "2M"}
         f.AddNewObjectToCollection(New AssyPosition("ap") With {.strName = "apSpur01"}, s, True)
