@@ -90,6 +90,13 @@ Public Class GearFamilyTests
     End Sub
 
     <Fact>
+    Public Sub HtdFourteenMillimetreBeltListsItsWidths()
+        Dim gb As New GearBelt("Timing") With {.Belt_Pitch = GearBelt.BeltPitch.HTD_14mm}
+        Startup.objDraleLor.grdData.SelectedObject = gb
+        Assert.Equal({"40mm Belt Width", "55mm Belt Width", "85mm Belt Width", "115mm Belt Width", "170mm Belt Width"}, New BeltWidthClass().GetStandardValues(Nothing).Cast(Of String))
+    End Sub
+
+    <Fact>
     Public Sub HubRevolveIsCutOnlyOnASideWithoutProjection()
         Dim ap As New AssyPosition("CadPos")
         For Each c As Object In New HubBore() {New GearBelt("CadBelt"), New Sprocket("CadSprocket")}
