@@ -51,6 +51,11 @@ Public Class YourGearTests
 
     ''' <summary>Adds component properties as the Add > Property > For Component dialog does when they are ticked.</summary>
     Private Sub AddProperties(ParamArray strNames() As String)
+        AddPropertiesBy("mnuAddPropertyComponent_Click", strNames)
+    End Sub
+
+    ''' <summary>Adds the ticked properties through the given Add > Property menu.</summary>
+    Private Sub AddPropertiesBy(strMenu As String, strNames() As String)
         Using tmr As New Timer With {.Interval = 50}
             AddHandler tmr.Tick,
                 Sub()
@@ -63,7 +68,7 @@ Public Class YourGearTests
                     Next
                 End Sub
             tmr.Start()
-            Menu("mnuAddPropertyComponent_Click")
+            Menu(strMenu)
         End Using
     End Sub
 
@@ -121,6 +126,29 @@ Public Class YourGearTests
         Type("cDiameter_Pitch1", "abc")
         Assert.Equal(strOld, s(0).Diameter_Pitch)
         Assert.Equal(strOld, Box("cDiameter_Pitch1").Text)
+        AddProperties("Crowning_Sketches")
+        Type("cCrowning_Sketches1", "40000")
+        Assert.Equal(7, s(0).Crowning_Sketches)
+    End Sub
+
+    <Fact>
+    Public Sub CommonAssemblyValueReachesEveryPosition()
+        Menu("mnuFileNew_Click")
+        Menu("mnuAddComponent_Click")
+        Dim aps() As AssyPosition = objAssemblyDraleLor.colAssyPositions.Cast(Of AssyPosition).ToArray()
+        CType(Box("AAssemblyPosition1"), ComboBox).Text = aps(0).strName
+        CType(Box("AAssemblyPosition2"), ComboBox).Text = aps(1).strName
+        AddPropertiesBy("mnuAddPropertyAssemblyPosition_Click", {"Flip_Backlash"})
+        Run(yg, "Control_Click", Box("aFlip_Backlash1"), EventArgs.Empty)
+        Menu("mnuEditCommonPropertyTrue_Click")
+        Type("aFlip_Backlash1", "False")
+        Assert.All(aps, Sub(ap) Assert.False(ap.Flip_Backlash))
+
+        OpenSample("SchematicSample01")
+        Run(yg, "Control_Click", Box("aMate_Type1"), EventArgs.Empty)
+        Menu("mnuEditCommonPropertyTrue_Click")
+        CType(Box("aMate_Type1"), ComboBox).SelectedItem = "Shaft"
+        Assert.All(aps, Sub(ap) Assert.Equal(MateType.Shaft, ap.Mate_Type))
     End Sub
 
     <Fact>
