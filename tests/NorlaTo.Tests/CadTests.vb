@@ -206,6 +206,14 @@ Public Class CadTests
     End Sub
 
     <Fact>
+    Public Sub WormAnnotationListsEachLeadOnce()
+        Dim lines() As String = New AnnotationWorm().CreateAnnotationString("x").ToUpper().Split({vbCrLf}, StringSplitOptions.None)
+        For Each strLabel As String In {"LEAD GEAR:", "LEAD WORM:", "LEAD WORM ANGLE:"}
+            Assert.Single(lines, Function(l) l.StartsWith(strLabel))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub SketchSplineDialogRefusesFewerThanFourPointsAndDrawsMoreIntoTheOpenSketch()
         Dim doc As PartDocument = cad.Documents.Add(DocumentTypeEnum.kPartDocumentObject, "", True)
         Dim sk As PlanarSketch = doc.ComponentDefinition.Sketches.Add(doc.ComponentDefinition.WorkPlanes(3))
