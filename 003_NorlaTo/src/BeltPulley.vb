@@ -1742,8 +1742,8 @@ Imports System.ComponentModel
             colRevolveVBelt = New Microsoft.VisualBasic.Collection
 
             If Not m_colRevolveEntities Is Nothing Then
-                For iFace = 0 To m_colRevolveEntities.Count
-                    m_colRevolveEntities.Remove(0)
+                For iFace = 1 To m_colRevolveEntities.Count
+                    m_colRevolveEntities.Remove(1)
                 Next
 
             End If
@@ -1934,8 +1934,8 @@ Imports System.ComponentModel
             colRevolvePolyBeltWithArcs = New Microsoft.VisualBasic.Collection
 
             If Not m_colRevolveEntities Is Nothing Then
-                For iFace = 0 To m_colRevolveEntities.Count
-                    m_colRevolveEntities.Remove(0)
+                For iFace = 1 To m_colRevolveEntities.Count
+                    m_colRevolveEntities.Remove(1)
                 Next
             End If
 
@@ -2139,8 +2139,8 @@ Imports System.ComponentModel
             colRevolvePolyBelt = New Microsoft.VisualBasic.Collection
 
             If Not m_colRevolveEntities Is Nothing Then
-                For iFace = 0 To m_colRevolveEntities.Count
-                    m_colRevolveEntities.Remove(0)
+                For iFace = 1 To m_colRevolveEntities.Count
+                    m_colRevolveEntities.Remove(1)
                 Next
 
             End If
@@ -2316,8 +2316,8 @@ Imports System.ComponentModel
             colRevolveDIN7867 = New Microsoft.VisualBasic.Collection
 
             If Not m_colRevolveEntities Is Nothing Then
-                For iFace = 0 To m_colRevolveEntities.Count
-                    m_colRevolveEntities.Remove(0)
+                For iFace = 1 To m_colRevolveEntities.Count
+                    m_colRevolveEntities.Remove(1)
                 Next
 
             End If
