@@ -124,6 +124,11 @@ Public Class MainWindowTests
         Run(frm, "btnLock_Click", frm, EventArgs.Empty)
         Assert.Equal(150, objActiveComponent.intLock)
         Assert.NotEqual(SystemColors.Window, f.grdData.ViewBackColor)
+        CType(Ctl(frm, "udPasscode"), NumericUpDown).Value = 200
+        Using answerer As New DialogAnswerer
+            Run(frm, "btnLock_Click", frm, EventArgs.Empty)
+        End Using
+        Assert.Equal(150, objActiveComponent.intLock)
     End Sub
 
     <Fact>
