@@ -129,7 +129,6 @@ Partial Public Class frmSizing
 
         blnIsLoading = False
 
-        'issue #26
         objDraleLor.blnSizingIsHandleCreated = True
 
     End Sub
