@@ -2,7 +2,7 @@
 ' with CreateObject("Excel.Application") for the sizing data sheet. It takes the workbooks, sheets,
 ' values, formats and borders the program writes and refuses a sheet while no workbook is open and a bad
 ' range address, as the host does; it keeps no cell contents. (Namespace ExcelStandIn, not Excel:
-' frmYourGear.5.vb holds an Imports alias named Excel.)
+' frmYourGear.MouseDrag.vb holds an Imports alias named Excel.)
 Imports System.Runtime.InteropServices
 
 Namespace ExcelStandIn
