@@ -1,4 +1,4 @@
-' Stand-in for the Excel spreadsheet host (no Excel here): the application object frmSizing.5.vb makes
+' Stand-in for the Excel spreadsheet host (no Excel here): the application object frmSizing.DataFile.vb makes
 ' with CreateObject("Excel.Application") for the sizing data sheet. It takes the workbooks, sheets,
 ' values, formats and borders the program writes and refuses a sheet while no workbook is open and a bad
 ' range address, as the host does; it keeps no cell contents. (Namespace ExcelStandIn, not Excel:
