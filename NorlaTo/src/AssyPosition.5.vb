@@ -236,7 +236,7 @@ Partial Public Class AssyPosition
                     ' apPlanet_2 tooth counts with dblPlanetPositions.
                     gthMeF = CType(objAssemblyDraleLor.apPlanet_2.objComponent, Spur)
 
-                    Return CType(sngMateCompensateAngle + (objAssemblyDraleLor.dblPlanetPositions(X) * 0.017453292519943295 * (1 + gthParentF.intNumberOfTeeth / gthMeF.intNumberOfTeeth)), Double)
+                    Return sngMateCompensateAngle + (objAssemblyDraleLor.dblPlanetPositions(X) * 0.017453292519943295 * (1 + gthParentF.intNumberOfTeeth / gthMeF.intNumberOfTeeth))
                 Case Else
                     Return CType(sngMateCompensateAngle + (objAssemblyDraleLor.dblPlanetPosition(X) * 0.017453292519943295 * (1 + gthParent.intNumberOfTeeth / objMe.intNumberOfTeeth)), Double)
             End Select
@@ -700,7 +700,7 @@ Partial Public Class AssyPosition
                         ' ce4 = L24
                         Dim alpha_n As Double = radPressureAngleDesign      'D8?
                         ' ce5 = N21
-                        Dim radHand As Double = CDbl(Math.Atan(Math.Tan(alpha_n) / 1.0#))   '3-hand)))       RIGHT 2-HAND LEFT
+                        Dim radHand As Double = Math.Atan(Math.Tan(alpha_n) / 1.0#)   '3-hand)))       RIGHT 2-HAND LEFT
                         ' ce6 = D25
                         Dim dblRbm As Double = dblRpb * Math.Cos(radHand)
                         ' ce7 = D20

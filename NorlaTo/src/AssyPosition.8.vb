@@ -25,7 +25,7 @@ Partial Public Class AssyPosition
                 If TypeOf Me.objComponent Is SplineExternal Then
                     objspline1 = DirectCast(Me.objComponent, SplineExternal)
                     If TypeOf objMateAssyPosition.objComponent Is SplineInternal Then
-                        objspline2 = DirectCast(DirectCast(objMateAssyPosition, AssyPosition).objComponent, SplineInternal)
+                        objspline2 = DirectCast(objMateAssyPosition.objComponent, SplineInternal)
                         Return objspline1.GetBaseToothThickness(objspline1.intClassANSI) + objspline2.GetEffectiveVariation(objspline2.intClass)
                     Else
                         Return 999999
@@ -34,7 +34,7 @@ Partial Public Class AssyPosition
                 ElseIf TypeOf Me.objComponent Is SplineInternal Then
                     objspline2 = DirectCast(Me.objComponent, SplineInternal)
                     If TypeOf objMateAssyPosition.objComponent Is SplineExternal Then
-                        objspline1 = DirectCast(DirectCast(objMateAssyPosition, AssyPosition).objComponent, SplineExternal)
+                        objspline1 = DirectCast(objMateAssyPosition.objComponent, SplineExternal)
                         Return objspline1.GetBaseToothThickness(objspline1.intClassANSI) + objspline2.GetEffectiveVariation(objspline2.intClass)
                     Else
                         Return 999999

@@ -931,26 +931,26 @@ Public Class Bushing
 
             ' 3/16 is a Double, 0.1875, which the Single quotient widens to exactly.
             If dblSTAPSIZECHANGER = (3 / 16) OrElse dblSTAPSIZECHANGER = 0.19F Then '#10-24
-                dblMinorDia = CDbl(0.145 * Inch)
+                dblMinorDia = 0.145 * Inch
             ElseIf dblSTAPSIZECHANGER = 0.25F Then         '1/4-20
-                dblMinorDia = CDbl(0.196 * Inch)
+                dblMinorDia = 0.196 * Inch
             ElseIf dblSTAPSIZECHANGER = 0.3125F Then
-                dblMinorDia = CDbl(0.252 * Inch)
+                dblMinorDia = 0.252 * Inch
             ElseIf dblSTAPSIZECHANGER = 0.375F Then
-                dblMinorDia = CDbl(0.307 * Inch)
+                dblMinorDia = 0.307 * Inch
             ElseIf dblSTAPSIZECHANGER = 0.4375F Then ' 7/16-14
-                dblMinorDia = CDbl(0.36 * Inch)
+                dblMinorDia = 0.36 * Inch
 
             ElseIf dblSTAPSIZECHANGER = 0.5F Then ' 1/2-13
-                dblMinorDia = CDbl(0.417 * Inch)
+                dblMinorDia = 0.417 * Inch
             ElseIf dblSTAPSIZECHANGER = 0.5625F Then ' 9/16-12
-                dblMinorDia = CDbl(0.472 * Inch)
+                dblMinorDia = 0.472 * Inch
             ElseIf dblSTAPSIZECHANGER = 0.625F Then '5/8-11
-                dblMinorDia = CDbl(0.527 * Inch)
+                dblMinorDia = 0.527 * Inch
             ElseIf dblSTAPSIZECHANGER = 0.75F Then '3/4-10
-                dblMinorDia = CDbl(0.642 * Inch)
+                dblMinorDia = 0.642 * Inch
             ElseIf dblSTAPSIZECHANGER = 0.875F Then '7/8-9
-                dblMinorDia = CDbl(0.755 * Inch)
+                dblMinorDia = 0.755 * Inch
             End If
             Return dblMinorDia
         End Get
@@ -961,7 +961,7 @@ Public Class Bushing
     ''' </summary>
     Public ReadOnly Property sngTapDepth(sngTapSize As Single) As Single
         Get
-            Return CSng(sngTapSize * 2)
+            Return sngTapSize * 2
         End Get
     End Property
 

@@ -163,13 +163,13 @@ Partial Module CadRoutines
         ' Existing sketch points are used as the arc's ends when given, so the arc shares them
         ' with earlier geometry. Coordinates are used only for ends passed as Nothing.
         If objStartPoint Is Nothing And objEndPoint Is Nothing Then
-            objArc = objSketch.SketchArcs.AddByCenterStartEndPoint(objCAD.TransientGeometry.CreatePoint2d(CDbl(Xc * mUnits), CDbl(Yc * mUnits)), objCAD.TransientGeometry.CreatePoint2d(CDbl(Xs * mUnits), CDbl(Ys * mUnits)), objCAD.TransientGeometry.CreatePoint2d(CDbl(Xe * mUnits), CDbl(Ye * mUnits)), bln)
+            objArc = objSketch.SketchArcs.AddByCenterStartEndPoint(objCAD.TransientGeometry.CreatePoint2d(Xc * mUnits, Yc * mUnits), objCAD.TransientGeometry.CreatePoint2d(Xs * mUnits, Ys * mUnits), objCAD.TransientGeometry.CreatePoint2d(Xe * mUnits, Ye * mUnits), bln)
 
         ElseIf objEndPoint Is Nothing Then
-            objArc = objSketch.SketchArcs.AddByCenterStartEndPoint(objCAD.TransientGeometry.CreatePoint2d(CDbl(Xc * mUnits), CDbl(Yc * mUnits)), objStartPoint, objCAD.TransientGeometry.CreatePoint2d(CDbl(Xe * mUnits), CDbl(Ye * mUnits)), bln)
+            objArc = objSketch.SketchArcs.AddByCenterStartEndPoint(objCAD.TransientGeometry.CreatePoint2d(Xc * mUnits, Yc * mUnits), objStartPoint, objCAD.TransientGeometry.CreatePoint2d(Xe * mUnits, Ye * mUnits), bln)
 
         Else
-            objArc = objSketch.SketchArcs.AddByCenterStartEndPoint(objCAD.TransientGeometry.CreatePoint2d(CDbl(Xc * mUnits), CDbl(Yc * mUnits)), objStartPoint, objEndPoint, bln)
+            objArc = objSketch.SketchArcs.AddByCenterStartEndPoint(objCAD.TransientGeometry.CreatePoint2d(Xc * mUnits, Yc * mUnits), objStartPoint, objEndPoint, bln)
 
         End If
         Call ConstructionCI(objArc, Construction)

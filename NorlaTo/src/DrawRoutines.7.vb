@@ -36,7 +36,7 @@ Partial Module DrawRoutines
             Case 1  '1 In
                 Return CSng(1.5 * myInch) '1-1/2 In
             Case Else
-                Return CSng(1 * myInch)  '1 In
+                Return 1 * myInch  '1 In
         End Select
 
     End Function
@@ -69,7 +69,7 @@ Partial Module DrawRoutines
                 Return CSng(0.627 * myInch)
             ' Unlisted sizes get a 1 in head height, the same fallback as across flats.
             Case Else
-                Return CSng(1 * myInch)  '1 In
+                Return 1 * myInch  '1 In
         End Select
 
     End Function
@@ -332,13 +332,13 @@ Partial Module DrawRoutines
                         ' Z1 has to be computed from Y1 before Y1 is overwritten on the next line,
                         ' and X1 = X3 only after Z3 is taken. Z1 and Z2 are never drawn: only X
                         ' and Y reach the screen, a parallel projection.
-                        Z1 = CSng((Y1 * sin_a) + (cos_a * Z3))
-                        Y1 = CSng((Y1 * cos_a) - (sin_a * Z3))
+                        Z1 = (Y1 * sin_a) + (cos_a * Z3)
+                        Y1 = (Y1 * cos_a) - (sin_a * Z3)
                         X1 = X3
                         X3 = CSng((X2 * cos_b) + ((Zc + Width2) * sin_b))
                         Z3 = CSng(X2 * sin_b - ((Zc + Width2) * cos_b))
-                        Z2 = CSng((Y2 * sin_a) + (cos_a * Z3))
-                        Y2 = CSng((Y2 * cos_a) - (sin_a * Z3))
+                        Z2 = (Y2 * sin_a) + (cos_a * Z3)
+                        Y2 = (Y2 * cos_a) - (sin_a * Z3)
                         X2 = X3
                         ' Lines whose rotated X1 is 1000 or more in size are not drawn; only X1 is
                         ' checked.
@@ -370,13 +370,13 @@ Partial Module DrawRoutines
                     Y2 = CSng(-Sin(i - Rotation) * sngFaceWidth + Yc)
                     X3 = CSng((X1 * cos_b) + ((Zc + Width2) * sin_b))
                     Z3 = CSng(X1 * sin_b - ((Zc + Width2) * cos_b))
-                    Z1 = CSng((Y1 * sin_a) + (cos_a * Z3))
-                    Y1 = CSng((Y1 * cos_a) - (sin_a * Z3))
+                    Z1 = (Y1 * sin_a) + (cos_a * Z3)
+                    Y1 = (Y1 * cos_a) - (sin_a * Z3)
                     X1 = X3
                     X3 = CSng((X2 * cos_b) + ((Zc + Width2) * sin_b))
                     Z3 = CSng(X2 * sin_b - ((Zc + Width2) * cos_b))
-                    Z2 = CSng((Y2 * sin_a) + (cos_a * Z3))
-                    Y2 = CSng((Y2 * cos_a) - (sin_a * Z3))
+                    Z2 = (Y2 * sin_a) + (cos_a * Z3)
+                    Y2 = (Y2 * cos_a) - (sin_a * Z3)
                     X2 = X3
                     g.DrawLine(penRYT, X1 * Scale, Y1 * Scale, X2 * Scale, Y2 * Scale)
                 Next i

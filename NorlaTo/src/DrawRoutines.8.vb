@@ -656,12 +656,12 @@ Partial Module DrawRoutines
             myX1Rot = Z2
 
 
-            myY1Rot = CSng(X2 * myTempEWcos - myX1Rot * -myTempEWsin)
-            myX1Rot = CSng(X2 * myTempEWsin + myX1Rot * -myTempEWcos)
+            myY1Rot = X2 * myTempEWcos - myX1Rot * -myTempEWsin
+            myX1Rot = X2 * myTempEWsin + myX1Rot * -myTempEWcos
 
             Z1Rot = Y2
-            Z2 = CSng(Y2 * myTempNSsin + myTempNScos * myX1Rot)
-            Y2 = CSng(Y2 * myTempNScos - myTempNSsin * myX1Rot)
+            Z2 = Y2 * myTempNSsin + myTempNScos * myX1Rot
+            Y2 = Y2 * myTempNScos - myTempNSsin * myX1Rot
             Z1Rot = Y2
             AddPoint(myPointSNG, myY1Rot, Z1Rot, Scale)
         Next SA

@@ -28,7 +28,7 @@ Partial Module Formulas
         BaseDiameter = S.dblBaseDiameter
         NormalPitch = S.dblNormalPitch
 
-        Dim SP As Spur = CType(S, Spur)
+        Dim SP As Spur = S
 
         Dim dblDivisions As Double = 6
 

@@ -339,7 +339,7 @@ Partial Module Formulas
         ' Snaps the position to a whole tooth. With 61 teeth, 3 positions, Pos 1: 61 / 3 = 20.33
         ' rounds to 20, giving 20 / 61 * 360 = 118.03 degrees. Math.Round sends .5 ties to the
         ' even value.
-        Dim intCloseToPos As Short = Math.Round(dblTotalTeeth / CDbl(Positions / CDbl(Pos)), 0)
+        Dim intCloseToPos As Short = Math.Round(dblTotalTeeth / (Positions / CDbl(Pos)), 0)
         Return (intCloseToPos / dblTotalTeeth) * 360
     End Function
     Function GetChordalNumberOfTeethDIN(ByVal S As Spur) As Integer

@@ -224,7 +224,7 @@ Partial Public Class Sprocket
                             myAP.dblX, dblNegY, myAP.dblZ - A + s.dblSprocketWidth + (s(s.intSeries) - s.dblSprocketWidth) / 2 + t, 0, sngEW, sngNS, Scale / sngInch)
             End If
             ' Tooth profiles are drawn on each strand's mid-plane.
-            s.DrawToothCutDIN(G, s, myPen, sngEW, sngNS, myAP.dblX, dblNegY, myAP.dblZ - A + s.dblSprocketWidth / 2 + t, Rotation, CSng(Scale / sngInch))
+            s.DrawToothCutDIN(G, s, myPen, sngEW, sngNS, myAP.dblX, dblNegY, myAP.dblZ - A + s.dblSprocketWidth / 2 + t, Rotation, Scale / sngInch)
         Next
 
         If s.intNumberOfStrands > 1 Then
@@ -472,7 +472,7 @@ Partial Public Class Sprocket
         ' per-strand loop.
         DrawRingFace3dRev2(G, myTrackPen, dblBore, s.MHD, 0, 0, -A, -A, 1, 0, 0, myAP.dblX, dblNegY, myAP.dblZ, sngEW, sngNS, 60, Scale / sngInch, 0.25, False, objOptions.Shaded_Display_Near_Side.GetHashCode)
         DrawCylinderEdges(G, myTrackPen, "Z", s.MHD, (-A + s.g) / sngInch, s.MHD, (-A + s.dblSprocketWidth - s.g) / sngInch, myAP.dblX, dblNegY, myAP.dblZ, 0, sngEW, sngNS, Scale / sngInch)
-        DrawToothCutASME(s, myAP, G, myPen, sngEW, sngNS, Rotation, CSng(Scale / sngInch))
+        DrawToothCutASME(s, myAP, G, myPen, sngEW, sngNS, Rotation, Scale / sngInch)
 
         DrawPitchLines(G, myTrackPen, s.dblPitchDiameter, myAP.dblZ - A, myAP.dblZ + A, sngEW, sngNS, myAP.dblX, dblNegY, 0, 0, HelixDirection.Left_hand,
                                 s.intNumberofTeeth, Rotation, False, False, Scale / sngInch)

@@ -627,7 +627,7 @@ Partial Public Class Sprocket
             ' dblDistance is the distance from the sketch origin to the centre of arc 1 before
             ' dbl41Adder, the point (dblPitchDiameter / 2 - V, W). For W = 0.3 and
             ' dblPitchDiameter / 2 - V = 0.4 it is 0.5.
-            dblDistance = CSng(Sqrt(CDbl(W ^ 2 + (dblPitchDiameter / 2 - V) ^ 2)))
+            dblDistance = CSng(Sqrt(W ^ 2 + (dblPitchDiameter / 2 - V) ^ 2))
             ' The sides F, dblArcMid and dblDistance belong to the triangle of the origin, the
             ' arc-1 centre and the point where the F-radius flank meets the circle of radius
             ' dblArcMid. That point becomes the start of arc 1.

@@ -216,8 +216,8 @@ System.ComponentModel.Description("Sets the units for the component, select inch
         End Get
         Set(value As Integer)
             ' Counts outside 5 to 21 are ignored.
-            If CInt(value) > 4 And CInt(value) < 22 Then
-                m_intStream(3) = CInt(value)
+            If value > 4 And value < 22 Then
+                m_intStream(3) = value
             End If
         End Set
     End Property
@@ -1187,7 +1187,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
         End Get
         Set(ByVal Value As Double)
             If Not blnLocked Then
-                dblDiametralPitch = CType(Math.PI / Value * Inch, Double)
+                dblDiametralPitch = Math.PI / Value * Inch
             End If
         End Set
     End Property
@@ -1203,7 +1203,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
             If Not blnLocked Then
                 ' Setting the worm lead changes the diametral pitch for the current thread count,
                 ' not the thread count.
-                dblDiametralPitch = CType(Math.PI / (Value / intThreads) * Inch, Double)
+                dblDiametralPitch = Math.PI / (Value / intThreads) * Inch
             End If
         End Set
     End Property
@@ -1222,7 +1222,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
         Set(ByVal value As Double)
             If Not blnLocked Then
                 ' Setting the angle moves the worm pitch diameter and keeps the lead.
-                dblWormPitchDiameter = CType(dblWormLead / (Math.PI * Math.Tan(value * Constantes.DegToRad)), Double)
+                dblWormPitchDiameter = dblWormLead / (Math.PI * Math.Tan(value * Constantes.DegToRad))
             End If
         End Set
     End Property
@@ -1235,7 +1235,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
         End Get
         Set(ByVal Value As Double)
             If Not blnLocked Then
-                dblDiametralPitch = CType(intNumberOfTeeth / Value * Inch, Double)
+                dblDiametralPitch = intNumberOfTeeth / Value * Inch
             End If
         End Set
     End Property
@@ -1248,7 +1248,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
         End Get
         Set(ByVal Value As Double)
             If Not blnLocked Then
-                dblWormPitchDiameter = CType(Value - dblAddendumWorm * 2, Double)
+                dblWormPitchDiameter = Value - dblAddendumWorm * 2
             End If
         End Set
     End Property
@@ -1356,7 +1356,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
                     If Flat > dblRadialDist * 0.707106781 Then
                         dblRecess = dblRadialDist * 0.707106781
                     Else
-                        dblRecess = CType(Flat, Double)
+                        dblRecess = Flat
                     End If
 
 
@@ -1415,13 +1415,13 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
                         ' Coarse ASA has one constant for 2 threads or fewer and another for more.
                         ' For example, DP 10 gives 0.0999 or 0.0898.
                         If intThreads <= 2 Then
-                            Return CDbl(dblCirclePitch * 0.318)
+                            Return dblCirclePitch * 0.318
                         Else
-                            Return CDbl(dblCirclePitch * 0.286)
+                            Return dblCirclePitch * 0.286
                         End If
                     Case Standards.Fine_Pitch_ASA_B6_9_1956
                         'Worm wheel addendum is based on the normal circle pitch (transverse).
-                        Return CDbl(0.3183 * dblCirclePitch * Math.Cos(dblWormHelixAngle * Constantes.DegToRad))
+                        Return 0.3183 * dblCirclePitch * Math.Cos(dblWormHelixAngle * Constantes.DegToRad)
 
                     Case Else
                         Return dblAddendumCoef / dblDiametralPitch * Inch + dblAddendumModificationWheel
@@ -1431,13 +1431,13 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
                 Select Case m_strGearStandard
                     Case Standards.Coarse_Pitch_ASA_B6_9_1956
                         If intThreads <= 2 Then
-                            Return CDbl(dblCirclePitch * 0.318)
+                            Return dblCirclePitch * 0.318
                         Else
-                            Return CDbl(dblCirclePitch * 0.286)
+                            Return dblCirclePitch * 0.286
                         End If
                     Case Standards.Fine_Pitch_ASA_B6_9_1956
                         'Worm wheel addendum is based on the normal circle pitch (transverse).
-                        Return CDbl(0.3183 * dblCirclePitch * Math.Cos(dblWormHelixAngle * Constantes.DegToRad))
+                        Return 0.3183 * dblCirclePitch * Math.Cos(dblWormHelixAngle * Constantes.DegToRad)
 
                     Case Else
                         Return dblAddendumCoef / dblDiametralPitchNormal * Inch + dblAddendumModificationWheel
@@ -1460,13 +1460,13 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
                 Select Case m_strGearStandard
                     Case Standards.Coarse_Pitch_ASA_B6_9_1956
                         If intThreads <= 2 Then
-                            Return CDbl(dblCirclePitch * 0.318)
+                            Return dblCirclePitch * 0.318
                         Else
-                            Return CDbl(dblCirclePitch * 0.286)
+                            Return dblCirclePitch * 0.286
                         End If
                     Case Standards.Fine_Pitch_ASA_B6_9_1956
                         'Worm addendum is based on the normal circle pitch (normal).
-                        Return CDbl(0.3183 * dblCirclePitch * Math.Cos(dblWormHelixAngle * Constantes.DegToRad))
+                        Return 0.3183 * dblCirclePitch * Math.Cos(dblWormHelixAngle * Constantes.DegToRad)
                     Case Else
                         Return dblAddendumCoef / dblDiametralPitch * Inch + dblAddendumModificationWorm
                 End Select
@@ -1475,13 +1475,13 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
                 Select Case m_strGearStandard
                     Case Standards.Coarse_Pitch_ASA_B6_9_1956
                         If intThreads <= 2 Then
-                            Return CDbl(dblCirclePitch * 0.318)
+                            Return dblCirclePitch * 0.318
                         Else
-                            Return CDbl(dblCirclePitch * 0.286)
+                            Return dblCirclePitch * 0.286
                         End If
                     Case Standards.Fine_Pitch_ASA_B6_9_1956
                         'Worm addendum is based on the normal circle pitch (normal).
-                        Return CDbl(0.3183 * dblCirclePitch * Math.Cos(dblWormHelixAngle * Constantes.DegToRad))
+                        Return 0.3183 * dblCirclePitch * Math.Cos(dblWormHelixAngle * Constantes.DegToRad)
                     Case Else
                         Return dblAddendumCoef / dblDiametralPitchNormal * Inch + dblAddendumModificationWorm
                 End Select
@@ -1560,7 +1560,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
     Public ReadOnly Property dblBaseDiameter() As Double
         Get
             ' Uses the transverse pressure angle. For example, PD 6 at 20 degrees gives 5.638.
-            Return CType(dblPitchDiameter * Math.Cos(dblPressureAngle * Constantes.DegToRad), Double)
+            Return dblPitchDiameter * Math.Cos(dblPressureAngle * Constantes.DegToRad)
         End Get
     End Property
 
@@ -1598,7 +1598,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
         Get
             ' Half the circular pitch, plus the thickening from addendum modification, less
             ' backlash. For example, DP 10 with no modification gives 0.15708 in.
-            Return CType((Math.PI / 2 * Inch / dblDiametralPitch + Math.Tan(dblPressureAngle * Constantes.DegToRad) * dblAddendumModificationWheel * 2 - dblBacklashGear), Double)
+            Return Math.PI / 2 * Inch / dblDiametralPitch + Math.Tan(dblPressureAngle * Constantes.DegToRad) * dblAddendumModificationWheel * 2 - dblBacklashGear
         End Get
     End Property
 
@@ -1612,7 +1612,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
     <System.ComponentModel.Browsable(False)>
     Public ReadOnly Property dblToothThicknessWorm() As Double
         Get
-            Return CType((Math.PI / 2 * Inch / dblDiametralPitch + Math.Tan(dblPressureAngle * Constantes.DegToRad) * dblAddendumModificationWorm * 2 - dblBacklashWorm), Double)
+            Return Math.PI / 2 * Inch / dblDiametralPitch + Math.Tan(dblPressureAngle * Constantes.DegToRad) * dblAddendumModificationWorm * 2 - dblBacklashWorm
         End Get
     End Property
 
@@ -1701,10 +1701,10 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
     Public Property dblCirclePitch() As Double
         Get
             ' Setting the circular pitch also rewrites the diametral pitch.
-            Return CType(Math.PI / dblDiametralPitch * Inch, Double)
+            Return Math.PI / dblDiametralPitch * Inch
         End Get
         Set(ByVal Value As Double)
-            dblDiametralPitch = CType(Math.PI / Value * Inch, Double)
+            dblDiametralPitch = Math.PI / Value * Inch
         End Set
     End Property
 #End Region 'Public Functions
@@ -1844,7 +1844,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
             Return (25.4 / dblDiametralPitch)
         End Get
         Set(ByVal Value As Double)
-            dblDiametralPitch = CType(25.4 / Value, Double)
+            dblDiametralPitch = 25.4 / Value
         End Set
     End Property
 
@@ -2626,7 +2626,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
                     Dim myDB() As Double
                     For shtSketchCount = 0 To intNumOfSketches - 1
                         Dim objSketch As New SketchCI
-                        dblDrop = CDbl(dblStart + (shtSketchCount * dblInc))
+                        dblDrop = dblStart + (shtSketchCount * dblInc)
                         ' The crowning drop is defined at 30 degrees, so it scales linearly with
                         ' the section angle. A 0.001 drop gives 0.0005 at 15 degrees and 0 at the
                         ' center section.

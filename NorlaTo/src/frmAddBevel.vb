@@ -102,7 +102,7 @@ Partial Public Class frmAddBevel
         ' Me.myAP is the form's position; the local of the same name is the partner's.
         myAP.Mating_Assembly_Position = Me.myAP.strName
         If MyOtherBVL.Units <> objJustCreated.Units Then
-            MyOtherBVL.Units = CType(objJustCreated.Units, ciUnits)
+            MyOtherBVL.Units = objJustCreated.Units
         End If
         MyOtherBVL.dblDiametralPitch = objJustCreated.dblDiametralPitch
         MyOtherBVL.intNumberOfTeeth = objJustCreated.intNumberOfTeeth

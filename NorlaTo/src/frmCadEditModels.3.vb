@@ -58,7 +58,7 @@ Partial Public Class frmCadEditModels
                             objDim = objSketch.DimensionConstraints(i)
                             Select Case objDim.Parameter.Name
                                 Case "BackSurface"
-                                    objDim.Parameter.Value = CDbl(Math.Abs(.Xs * lngConversion))
+                                    objDim.Parameter.Value = Math.Abs(.Xs * lngConversion)
                             End Select
                         Next i
                     End With
@@ -69,7 +69,7 @@ Partial Public Class frmCadEditModels
                                 Case "BackConeY"
                                     ' Vertical span of the second design line, for example Ys 1.5
                                     ' and Ye 0.5 give 1.0 in, or 2.54 cm.
-                                    objDim.Parameter.Value = CDbl(Math.Abs(.Ys - .Ye) * lngConversion)
+                                    objDim.Parameter.Value = Math.Abs(.Ys - .Ye) * lngConversion
                                 Case "FaceWidth"
                                     objDim.Parameter.Value = Math.Abs(objPartCI.dblFaceWidth) * lngConversion
                                 Case "Web"
@@ -98,7 +98,7 @@ Partial Public Class frmCadEditModels
                             objDim = objSketch.DimensionConstraints(i)
                             Select Case objDim.Parameter.Name
                                 Case "BackSurface"
-                                    objDim.Parameter.Value = CDbl(Math.Abs(.Xs * lngConversion))
+                                    objDim.Parameter.Value = Math.Abs(.Xs * lngConversion)
                             End Select
                         Next i
                     End With
@@ -107,7 +107,7 @@ Partial Public Class frmCadEditModels
                             objDim = objSketch.DimensionConstraints(i)
                             Select Case objDim.Parameter.Name
                                 Case "BackConeY"
-                                    objDim.Parameter.Value = CDbl(Math.Abs(.Ys - .Ye) * lngConversion)
+                                    objDim.Parameter.Value = Math.Abs(.Ys - .Ye) * lngConversion
                                 Case "BackCone"
                                     objDim.Parameter.Value = Math.Abs(objPartCI.dblConeDistance) * lngConversion
                                 Case "BackAngle"
@@ -120,7 +120,7 @@ Partial Public Class frmCadEditModels
                             objDim = objSketch.DimensionConstraints(i)
                             Select Case objDim.Parameter.Name
                                 Case "FaceSurface"
-                                    objDim.Parameter.Value = CDbl(Math.Abs(.Ys) * lngConversion)
+                                    objDim.Parameter.Value = Math.Abs(.Ys) * lngConversion
                             End Select
                         Next i
                     End With
@@ -130,7 +130,7 @@ Partial Public Class frmCadEditModels
                             Select Case objDim.Parameter.Name
                                 Case "FaceToBack"
                                     ' Horizontal span of the fifth design line.
-                                    objDim.Parameter.Value = CDbl(Math.Abs(.Xs - .Xe) * lngConversion)
+                                    objDim.Parameter.Value = Math.Abs(.Xs - .Xe) * lngConversion
                             End Select
                         Next i
                     End With
