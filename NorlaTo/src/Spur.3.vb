@@ -654,19 +654,19 @@ Partial Class Spur
                         ' Rebuilds the master pitch diameter from the whole tooth count. This
                         ' drops any difference below the three decimals the check tolerated.
                         dblTestMasterGearPitchDiameter = .intNumberOfTeeth / Me.dblDiametralPitch * Inch
-                        Dim CenterDistanceTeqai As Double = Formulas.TestCenterDistance(Me, MasterGear, TestCenterDistanceDP)
+                        Dim dblNewAddModCoef As Double = Formulas.TestCenterDistance(Me, MasterGear, TestCenterDistanceDP)
                         ' The result is offered as an addendum modification coefficient, so it is
                         ' held to a ±2 band. The bound is inclusive here, while the coefficient
                         ' setter's is exclusive.
-                        If CenterDistanceTeqai < -2 Or CenterDistanceTeqai > 2 Then
-                            MessageBox.Show("Value is too large or too small for current settings. " & Format(CenterDistanceTeqai, "0.00"), "NorlaTo", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                        If dblNewAddModCoef < -2 Or dblNewAddModCoef > 2 Then
+                            MessageBox.Show("Value is too large or too small for current settings. " & Format(dblNewAddModCoef, "0.00"), "NorlaTo", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Exit Property
                         End If
 
-                        Dim result As DialogResult = MessageBox.Show("Changing the test radius will change the addendum modification coefficient to " & Format(CenterDistanceTeqai, "0.0000") & " Do you want to use this value?", "NorlaTo", MessageBoxButtons.YesNo)
+                        Dim result As DialogResult = MessageBox.Show("Changing the test radius will change the addendum modification coefficient to " & Format(dblNewAddModCoef, "0.0000") & " Do you want to use this value?", "NorlaTo", MessageBoxButtons.YesNo)
                         ' Only the coefficient changes. The entered test radius itself is not
                         ' stored.
-                        If result = DialogResult.Yes Then dblAddModCoef = CenterDistanceTeqai
+                        If result = DialogResult.Yes Then dblAddModCoef = dblNewAddModCoef
 
 
                     End With
