@@ -61,7 +61,7 @@ Imports System.Runtime.Serialization.Formatters
         Dim h As Double
         Dim LoadPA As Double
         Dim junkone As Double
-        Dim junktwo As Double
+        Dim dblFocalLength As Double
         Dim junkthree As Double
         Dim junlFormat As Double
         Dim RadCurv As Double
@@ -69,10 +69,10 @@ Imports System.Runtime.Serialization.Formatters
             ' junlFormat is never assigned, so this extra pass runs with sizing method code 0 and
             ' rebuilds m_DB and the cached statics. The call below then overwrites every output it
             ' uses.
-            GetToothThicknessAtCriticalPoint(True, t, h, LoadPA, junkthree, junktwo, junkone, junlFormat)
+            GetToothThicknessAtCriticalPoint(True, t, h, LoadPA, junkthree, dblFocalLength, junkone, junlFormat)
         End If
         Dim filletradius As Double
-        GetToothThicknessAtCriticalPoint(True, t, h, LoadPA, filletradius, junktwo, junkone, frmSizing.objAPSpurGear.intSpurSizingMethod)
+        GetToothThicknessAtCriticalPoint(True, t, h, LoadPA, filletradius, dblFocalLength, junkone, frmSizing.objAPSpurGear.intSpurSizingMethod)
         ' Simplified Peterson uses the fillet radius measured from the outline. Every other method
         ' uses the radius stored on the Spur.
         If frmSizing.objAPSpurGear.intSpurSizingMethod = AssyPosition.eSpurSizingMethod.SimplifiedPeterson Then
@@ -94,13 +94,13 @@ Imports System.Runtime.Serialization.Formatters
         dblIGeometryFactorPitting = dblI()
 
         If myS.External_Internal_Rack = Spur.ExternalInternalRack.Internal Then
-            ' junktwo holds the focal length returned by GetToothThicknessAtCriticalPoint. The 1.1
-            ' call builds the overshoot curve, and internal gears pass False.
-            Formulas.GetParabolic(dblMyParabolaOvershoot, junktwo, t, 1.1, False)
-            Formulas.GetParabolic(dblMyParabola, junktwo, t, 1, False)
+            ' dblFocalLength comes from GetToothThicknessAtCriticalPoint. The 1.1 call builds the
+            ' overshoot curve, and internal gears pass False.
+            Formulas.GetParabolic(dblMyParabolaOvershoot, dblFocalLength, t, 1.1, False)
+            Formulas.GetParabolic(dblMyParabola, dblFocalLength, t, 1, False)
         Else
-            Formulas.GetParabolic(dblMyParabolaOvershoot, junktwo, t, 1.1, True)
-            Formulas.GetParabolic(dblMyParabola, junktwo, t, 1, True)
+            Formulas.GetParabolic(dblMyParabolaOvershoot, dblFocalLength, t, 1.1, True)
+            Formulas.GetParabolic(dblMyParabola, dblFocalLength, t, 1, True)
         End If
 
     End Sub
@@ -110,13 +110,13 @@ Imports System.Runtime.Serialization.Formatters
     End Sub
     Public Property Torque() As String
         Set(ByVal Value As String)
-            Dim junk As Double
+            Dim dblValue As Double
             Dim lngValid As Boolean
             ' Invalid text leaves the torque unchanged.
-            Default1.ExtractSimpleValue(Value, junk, 4, lngValid)
+            Default1.ExtractSimpleValue(Value, dblValue, 4, lngValid)
             If lngValid Then
                 lngValid = False
-                dblTorque = junk
+                dblTorque = dblValue
             End If
         End Set
         Get
@@ -135,14 +135,14 @@ Imports System.Runtime.Serialization.Formatters
 
     Public Property HorsePower() As String
         Set(ByVal Value As String)
-            Dim junk As Double
+            Dim dblValue As Double
             Dim lngValid As Boolean
-            Default1.ExtractSimpleValue(Value, junk, 4, lngValid)
+            Default1.ExtractSimpleValue(Value, dblValue, 4, lngValid)
             If lngValid Then
                 lngValid = False
                 ' hp = T * rpm / 63025 with torque in lb-in. 10 hp at 1000 rpm gives 630.25.
                 ' Setting this while dblRPM is 0 makes the torque infinite.
-                myS.dblTorque = junk * 63025 / dblRPM
+                myS.dblTorque = dblValue * 63025 / dblRPM
             End If
         End Set
         Get
@@ -161,12 +161,12 @@ Imports System.Runtime.Serialization.Formatters
         Set(ByVal Value As String)
             ' Commas are stripped so the "#,##0.0" text from the getter parses back.
             Value = Replace(Value, ",", "")
-            Dim junk As Double
+            Dim dblValue As Double
             Dim lngValid As Boolean
-            Default1.ExtractSimpleValue(Value, junk, 4, lngValid)
+            Default1.ExtractSimpleValue(Value, dblValue, 4, lngValid)
             If lngValid Then
                 lngValid = False
-                dblToothLoad = junk
+                dblToothLoad = dblValue
             End If
         End Set
         Get
