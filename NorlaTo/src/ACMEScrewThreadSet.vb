@@ -1052,11 +1052,11 @@ Public Class ACMEScrewThreadSet
                 ' routine. The two calls run in opposite axial directions (1 and -1).
                 DrawRoutines.DrawHelixByPitchAndRevolutions(G, pnHelix, ACME.dblPitchDiameter, 0, -myAP.dblZ + 0.4 * ACME.dblScrewLength, ACME.dblLead, dblPitch * 0.2, sngPitch + sngStarting, 1, ACME.blnCCW,
                     myAP.dblX, -myAP.dblY, 0, -myAP.sngMateCompensateAngle,
-                    sngEW, sngNS, Rotation / 0.017453292519943295, 12, Scale / ACME.Inch, 0.25)
+                    sngEW, sngNS, Rotation / DegToRad, 12, Scale / ACME.Inch, 0.25)
 
                 DrawRoutines.DrawHelixByPitchAndRevolutions(G, pnHelix, ACME.dblPitchDiameter, 0, -myAP.dblZ - 0.4 * ACME.dblScrewLength, ACME.dblLead, dblPitch * 0.2, sngPitch + sngStarting, -1, ACME.blnCCW,
                     myAP.dblX, -myAP.dblY, 0, -myAP.sngMateCompensateAngle,
-                    sngEW, sngNS, Rotation / 0.017453292519943295, 20, Scale / ACME.Inch, 0.25)
+                    sngEW, sngNS, Rotation / DegToRad, 20, Scale / ACME.Inch, 0.25)
             Next
             pnHelix.Dispose()
         End If
@@ -1147,11 +1147,11 @@ Public Class ACMEScrewThreadSet
             For sngPitch = 0 To 6.283185307179586 - dblStep + 0.001 Step dblStep
                 DrawRoutines.DrawHelixByPitchAndRevolutions(G, pnHelix, ACME.dblPitchDiameter, 0, -myAP.dblZ, ACME.dblLead, dblPitch, sngPitch + sngStarting, 1, ACME.blnCCW,
                     myAP.dblX, -myAP.dblY, 0, -myAP.sngMateCompensateAngle,
-                    sngEW, sngNS, Rotation / 0.017453292519943295, 20, Scale / ACME.Inch, 0.25)
+                    sngEW, sngNS, Rotation / DegToRad, 20, Scale / ACME.Inch, 0.25)
 
                 DrawRoutines.DrawHelixByPitchAndRevolutions(G, pnHelix, ACME.dblPitchDiameter, 0, -myAP.dblZ, ACME.dblLead, dblPitch, sngPitch + sngStarting, -1, ACME.blnCCW,
                     myAP.dblX, -myAP.dblY, 0, -myAP.sngMateCompensateAngle,
-                    sngEW, sngNS, Rotation / 0.017453292519943295, 20, Scale / ACME.Inch, 0.25)
+                    sngEW, sngNS, Rotation / DegToRad, 20, Scale / ACME.Inch, 0.25)
             Next
             pnHelix.Dispose()
         End If
@@ -1371,7 +1371,7 @@ Public Class ACMEScrewThreadSet
             Dim dblPointsX(6) As Double
             Dim dblPointsY(6) As Double
             Dim dblRootRadius As Double = dblPitchDiameter / 2 + dblDedendum
-            Dim dblTanPressure As Double = Math.Tan(dblPressureAngle * 0.017453292519943295)
+            Dim dblTanPressure As Double = Math.Tan(dblPressureAngle * DegToRad)
             ' Half widths are measured from the pitch line, where the thread is half a pitch
             ' wide, then narrowed at the root or widened at the crest by height × tan 14.5°.
             ' For ACME, pitch 0.2, 5 per inch: root 0.05 - 0.06 × 0.2586 = 0.0345; crest 0.05
@@ -1395,7 +1395,7 @@ Public Class ACMEScrewThreadSet
 
             ' This is the bisector angle between the flank and the root: (90 - 14.5) / 2 =
             ' 37.75°.
-            dblCutAngle = (90 - dblPressureAngle) / 2 * 0.017453292519943295
+            dblCutAngle = (90 - dblPressureAngle) / 2 * DegToRad
             ' Reduce the root fillets until they no longer overlap
             For dblFactor = 1 To 0.1 Step -0.1
                 ' The fillet depth starts at a quarter addendum and shrinks by a tenth of that
@@ -1405,16 +1405,16 @@ Public Class ACMEScrewThreadSet
                 ' are used.
                 dblCutDepth = dblAddendum * dblFactor * 0.25
                 dblPointsY(1) = dblToothY(2) + Math.Tan(dblCutAngle) * dblCutDepth
-                dblPointsY(2) = dblPointsY(1) - Math.Cos(dblPressureAngle * 0.017453292519943295) * dblCutDepth
+                dblPointsY(2) = dblPointsY(1) - Math.Cos(dblPressureAngle * DegToRad) * dblCutDepth
                 dblPointsY(3) = dblPointsY(1)
                 dblPointsX(1) = dblToothX(2) - dblCutDepth
-                dblPointsX(2) = dblPointsX(1) + Math.Sin(dblPressureAngle * 0.017453292519943295) * dblCutDepth
+                dblPointsX(2) = dblPointsX(1) + Math.Sin(dblPressureAngle * DegToRad) * dblCutDepth
                 dblPointsX(3) = dblToothX(2)
                 dblPointsY(4) = dblToothY(3) - Math.Tan(dblCutAngle) * dblCutDepth
-                dblPointsY(6) = dblPointsY(4) + Math.Cos(dblPressureAngle * 0.017453292519943295) * dblCutDepth
+                dblPointsY(6) = dblPointsY(4) + Math.Cos(dblPressureAngle * DegToRad) * dblCutDepth
                 dblPointsY(5) = dblPointsY(4)
                 dblPointsX(4) = dblToothX(3) - dblCutDepth
-                dblPointsX(6) = dblPointsX(4) + Math.Sin(dblPressureAngle * 0.017453292519943295) * dblCutDepth
+                dblPointsX(6) = dblPointsX(4) + Math.Sin(dblPressureAngle * DegToRad) * dblCutDepth
                 dblPointsX(5) = dblToothX(3)
                 If dblPointsY(3) < dblPointsY(4) Then
                     Exit For
@@ -1504,7 +1504,7 @@ Public Class ACMEScrewThreadSet
             Dim dblPointsX(6) As Double
             Dim dblPointsY(6) As Double
             Dim dblRootRadius As Double = dblPitchDiameter / 2 - dblDedendum
-            Dim dblTanPressure As Double = Math.Tan(dblPressureAngle * 0.017453292519943295)
+            Dim dblTanPressure As Double = Math.Tan(dblPressureAngle * DegToRad)
             Dim dblRootHalfWidth As Double = dblPitch / 4 - dblDedendum * dblTanPressure
             Dim dblCrestHalfWidth As Double = dblPitch / 4 + dblAddendum * dblTanPressure * 1.25
             ' This has to match shtOffset in PartCADScrew, or the tooth sketch will sit off
@@ -1522,21 +1522,21 @@ Public Class ACMEScrewThreadSet
             dblToothY(2) = -dblRootHalfWidth + dblAxialOffset
             dblToothY(3) = dblRootHalfWidth + dblAxialOffset
 
-            dblCutAngle = (90 - dblPressureAngle) / 2 * 0.017453292519943295
+            dblCutAngle = (90 - dblPressureAngle) / 2 * DegToRad
             ' Reduce the root fillets until they no longer overlap
             For dblFactor = 1 To 0.1 Step -0.1
                 dblCutDepth = dblAddendum * dblFactor * 0.25
                 dblPointsY(1) = dblToothY(2) + Math.Tan(dblCutAngle) * dblCutDepth
-                dblPointsY(2) = dblPointsY(1) - Math.Cos(dblPressureAngle * 0.017453292519943295) * dblCutDepth
+                dblPointsY(2) = dblPointsY(1) - Math.Cos(dblPressureAngle * DegToRad) * dblCutDepth
                 dblPointsY(3) = dblPointsY(1)
                 dblPointsX(1) = dblToothX(2) + dblCutDepth
-                dblPointsX(2) = dblPointsX(1) - Math.Sin(dblPressureAngle * 0.017453292519943295) * dblCutDepth
+                dblPointsX(2) = dblPointsX(1) - Math.Sin(dblPressureAngle * DegToRad) * dblCutDepth
                 dblPointsX(3) = dblToothX(2)
                 dblPointsY(4) = dblToothY(3) - Math.Tan(dblCutAngle) * dblCutDepth
-                dblPointsY(6) = dblPointsY(4) + Math.Cos(dblPressureAngle * 0.017453292519943295) * dblCutDepth
+                dblPointsY(6) = dblPointsY(4) + Math.Cos(dblPressureAngle * DegToRad) * dblCutDepth
                 dblPointsY(5) = dblPointsY(4)
                 dblPointsX(4) = dblToothX(3) + dblCutDepth
-                dblPointsX(6) = dblPointsX(4) - Math.Sin(dblPressureAngle * 0.017453292519943295) * dblCutDepth
+                dblPointsX(6) = dblPointsX(4) - Math.Sin(dblPressureAngle * DegToRad) * dblCutDepth
                 dblPointsX(5) = dblToothX(3)
                 If dblPointsY(3) < dblPointsY(4) Then
                     Exit For

@@ -40,9 +40,9 @@ Partial Public Class AssyPosition
 
                         If objSpur1.External_Internal_Rack = Spur.ExternalInternalRack.Rack Then
                             sngPitchAngle = Math.PI / objParent.intNumberOfTeeth
-                            ' 0.017453292519943295 is pi/180, so this converts degrees to radians.
+                            ' This converts degrees to radians.
                             ' For example, 90 deg gives 1.5708 rad.
-                            sngMateCompensate = sngMateAngle * 0.017453292519943295
+                            sngMateCompensate = sngMateAngle * DegToRad
                             Dim sngRackWidth As Single
                             If IsEven(objParent.intNumberOfTeeth) Then
                                 sngRackWidth = 0
@@ -54,7 +54,7 @@ Partial Public Class AssyPosition
                             Exit Property
 
                         ElseIf objParent.External_Internal_Rack = Spur.ExternalInternalRack.Rack Then
-                            sngMateCompensate = objAP.sngMateAngle * 0.017453292519943295
+                            sngMateCompensate = objAP.sngMateAngle * DegToRad
                             sngPitchAngle = Math.PI / objSpur1.intNumberOfTeeth
 
                             Dim sngBacklash As Single = 20 / objSpur1.intNumberOfTeeth * objAP.sngMateCompensateAngle
@@ -74,7 +74,7 @@ Partial Public Class AssyPosition
                             sngPitchAngle = sngMateAngle
                             If objParent.External_Internal_Rack = Spur.ExternalInternalRack.Internal Then
                                 sngAddAngle -= sngPitchAngle
-                                sngAddAngle = sngAddAngle * 0.017453292519943295 + Math.PI / objSpur1.intNumberOfTeeth
+                                sngAddAngle = sngAddAngle * DegToRad + Math.PI / objSpur1.intNumberOfTeeth
 
 
 
@@ -89,18 +89,18 @@ Partial Public Class AssyPosition
 
                                 If Not IsEven(objParent.intNumberOfTeeth) Then
                                     If Not IsEven(objSpur1.intNumberOfTeeth) Then
-                                        sngAddAngle = sngAddAngle + Math.PI / objSpur1.intNumberOfTeeth / 0.017453292519943295
+                                        sngAddAngle = sngAddAngle + Math.PI / objSpur1.intNumberOfTeeth / DegToRad
                                     End If
 
                                 ElseIf IsEven(objSpur1.intNumberOfTeeth) Then
 
-                                    sngAddAngle = sngAddAngle + Math.PI / objSpur1.intNumberOfTeeth / 0.017453292519943295
+                                    sngAddAngle = sngAddAngle + Math.PI / objSpur1.intNumberOfTeeth / DegToRad
 
 
 
                                 End If
 
-                                Me.sngMateCompensateAngle = sngAddAngle * 0.017453292519943295 + objAP.sngMateCompensateAngle * (objParent.dblPitchDiameter / objParent.Inch * objSpur1.Inch / objSpur1.dblPitchDiameter)
+                                Me.sngMateCompensateAngle = sngAddAngle * DegToRad + objAP.sngMateCompensateAngle * (objParent.dblPitchDiameter / objParent.Inch * objSpur1.Inch / objSpur1.dblPitchDiameter)
 
 
                             Else
@@ -109,17 +109,17 @@ Partial Public Class AssyPosition
                                 ' For an external pair, half a pitch is added only when this gear
                                 ' has an even tooth count.
                                 If IsEven(objSpur1.intNumberOfTeeth) Then
-                                    sngAddAngle = sngAddAngle + Math.PI / objSpur1.intNumberOfTeeth / 0.017453292519943295
+                                    sngAddAngle = sngAddAngle + Math.PI / objSpur1.intNumberOfTeeth / DegToRad
 
                                 End If
                                 If objSpur1.External_Internal_Rack = Spur.ExternalInternalRack.Internal Then
                                     ' The parent's rotation passes through the pitch diameter
                                     ' ratio with the opposite sign, while an internal parent keeps
                                     ' the sign.
-                                    Me.sngMateCompensateAngle = sngAddAngle * 0.017453292519943295 - objAP.sngMateCompensateAngle * (objParent.dblPitchDiameter / objParent.Inch * objSpur1.Inch / objSpur1.dblPitchDiameter)
+                                    Me.sngMateCompensateAngle = sngAddAngle * DegToRad - objAP.sngMateCompensateAngle * (objParent.dblPitchDiameter / objParent.Inch * objSpur1.Inch / objSpur1.dblPitchDiameter)
 
                                 Else
-                                    Me.sngMateCompensateAngle = sngAddAngle * 0.017453292519943295 - objAP.sngMateCompensateAngle * (objParent.dblPitchDiameter / objParent.Inch * objSpur1.Inch / objSpur1.dblPitchDiameter)
+                                    Me.sngMateCompensateAngle = sngAddAngle * DegToRad - objAP.sngMateCompensateAngle * (objParent.dblPitchDiameter / objParent.Inch * objSpur1.Inch / objSpur1.dblPitchDiameter)
 
                                 End If
 
@@ -481,20 +481,20 @@ Partial Public Class AssyPosition
             If Not objB1.intNumberOfTeeth = 0 And Not objB2.intNumberOfTeeth = 0 Then
                 ' tan(pitch angle of objB1) = sin S / (z2/z1 + cos S). For example, S = 90, z1 =
                 ' 20 and z2 = 40 give atan(0.5) = 26.565 deg, which leaves 63.435 deg for objB2.
-                dblPitchAngle = Math.Sin(m_dblSumofPitchAngles * 0.017453292519943295) / (objB2.intNumberOfTeeth / objB1.intNumberOfTeeth + Math.Cos(m_dblSumofPitchAngles * 0.017453292519943295))
-                dblPitchAngle = Math.Atan(dblPitchAngle) / 0.017453292519943295
+                dblPitchAngle = Math.Sin(m_dblSumofPitchAngles * DegToRad) / (objB2.intNumberOfTeeth / objB1.intNumberOfTeeth + Math.Cos(m_dblSumofPitchAngles * DegToRad))
+                dblPitchAngle = Math.Atan(dblPitchAngle) / DegToRad
             End If
         ElseIf dblSum < 90 Then
-            dblTanPitchAngle = Math.Sin(m_dblSumofPitchAngles * 0.017453292519943295) / (objB2.intNumberOfTeeth / objB1.intNumberOfTeeth + Math.Cos(m_dblSumofPitchAngles * 0.017453292519943295))
-            dblPitchAngle = Math.Atan(dblTanPitchAngle) / 0.017453292519943295
+            dblTanPitchAngle = Math.Sin(m_dblSumofPitchAngles * DegToRad) / (objB2.intNumberOfTeeth / objB1.intNumberOfTeeth + Math.Cos(m_dblSumofPitchAngles * DegToRad))
+            dblPitchAngle = Math.Atan(dblTanPitchAngle) / DegToRad
         ElseIf dblSum > 90 Then
             ' For a sum above 90 the supplement angle is used, and 90 is taken off up to twice to
             ' bring the result below the sum. For example, S = 120 and z1 = z2 = 20 give I3 =
             ' -1.732, so 240, then 150, then 60 deg.
-            Dim dblI1 As Double = Math.Sin(Math.PI - m_dblSumofPitchAngles * 0.017453292519943295)
-            Dim dblI2 As Double = Math.Cos(Math.PI - m_dblSumofPitchAngles * 0.017453292519943295) - objB2.intNumberOfTeeth / objB1.intNumberOfTeeth
+            Dim dblI1 As Double = Math.Sin(Math.PI - m_dblSumofPitchAngles * DegToRad)
+            Dim dblI2 As Double = Math.Cos(Math.PI - m_dblSumofPitchAngles * DegToRad) - objB2.intNumberOfTeeth / objB1.intNumberOfTeeth
             Dim dblI3 As Double = dblI1 / dblI2
-            dblPitchAngle = (Math.PI - Math.Atan(dblI3)) / 0.017453292519943295
+            dblPitchAngle = (Math.PI - Math.Atan(dblI3)) / DegToRad
             If dblPitchAngle >= m_dblSumofPitchAngles Then
                 dblPitchAngle -= 90
             End If
@@ -586,7 +586,7 @@ Partial Public Class AssyPosition
                 ' Half the circular pitch, less the addendum difference times tan(pressure angle /
                 ' cos spiral angle), less K/P. The pinion gets the rest of the circular pitch, and
                 ' each gear subtracts its own backlash.
-                Dim dblThickness = dblNumTeethCovered / 2 - (objBSmall.dblAddendum / objBSmall.Inch - objBLarge.dblAddendum / objBLarge.Inch) * Math.Tan(objBSmall.dblPressureAngle * 0.017453292519943295 / Math.Cos(objBSmall.dblSpiralAngle * 0.017453292519943295)) - objBLarge.dblKFactor / objBSmall.dblDiametralPitch
+                Dim dblThickness = dblNumTeethCovered / 2 - (objBSmall.dblAddendum / objBSmall.Inch - objBLarge.dblAddendum / objBLarge.Inch) * Math.Tan(objBSmall.dblPressureAngle * DegToRad / Math.Cos(objBSmall.dblSpiralAngle * DegToRad)) - objBLarge.dblKFactor / objBSmall.dblDiametralPitch
 
                 objBLarge.dblToothThickness = dblThickness * objBLarge.Inch - objBLarge.dblBacklash
                 objBSmall.dblToothThickness = objBSmall.dblCirclePitch - dblThickness * objBSmall.Inch - objBSmall.dblBacklash
@@ -637,8 +637,8 @@ Partial Public Class AssyPosition
 
             ' Thickness is half the circular pitch plus 2*tan(pressure angle)*modification, less
             ' backlash.
-            objBSmall.dblToothThickness = objBSmall.dblCirclePitch / 2 + Math.Tan(objBSmall.dblPressureAngle * 0.017453292519943295) * objBSmall.dblAddendumModification * 2 - objBSmall.dblBacklash
-            objBLarge.dblToothThickness = objBLarge.dblCirclePitch / 2 + Math.Tan(objBLarge.dblPressureAngle * 0.017453292519943295) * objBLarge.dblAddendumModification * 2 - objBLarge.dblBacklash
+            objBSmall.dblToothThickness = objBSmall.dblCirclePitch / 2 + Math.Tan(objBSmall.dblPressureAngle * DegToRad) * objBSmall.dblAddendumModification * 2 - objBSmall.dblBacklash
+            objBLarge.dblToothThickness = objBLarge.dblCirclePitch / 2 + Math.Tan(objBLarge.dblPressureAngle * DegToRad) * objBLarge.dblAddendumModification * 2 - objBLarge.dblBacklash
 
         ElseIf objBSmall.Manufacturing_Method = Bevel.ManuFacturingMethod.Non_standard Then
 
@@ -647,13 +647,13 @@ Partial Public Class AssyPosition
                 objBLarge.dblAddendum = objBLarge.dblAddendumCoef / objBLarge.dblDiametralPitch * objBLarge.Inch
                 objBSmall.dblAddendum = objBSmall.dblAddendumCoef / objBSmall.dblDiametralPitch * objBSmall.Inch
 
-                objBSmall.dblToothThickness = objBSmall.dblCirclePitch / 2 + Math.Tan(objBSmall.dblPressureAngle * 0.017453292519943295) * objBSmall.dblAddendumModification * 2 - objBSmall.dblBacklash
-                objBLarge.dblToothThickness = objBLarge.dblCirclePitch / 2 + Math.Tan(objBLarge.dblPressureAngle * 0.017453292519943295) * objBLarge.dblAddendumModification * 2 - objBLarge.dblBacklash
+                objBSmall.dblToothThickness = objBSmall.dblCirclePitch / 2 + Math.Tan(objBSmall.dblPressureAngle * DegToRad) * objBSmall.dblAddendumModification * 2 - objBSmall.dblBacklash
+                objBLarge.dblToothThickness = objBLarge.dblCirclePitch / 2 + Math.Tan(objBLarge.dblPressureAngle * DegToRad) * objBLarge.dblAddendumModification * 2 - objBLarge.dblBacklash
 
             Else
                 Dim dblNumTeethCovered As Double = Math.PI / objBSmall.dblDiametralPitch
 
-                Dim dblThickness = dblNumTeethCovered / 2 - (objBSmall.dblAddendum / objBSmall.Inch - objBLarge.dblAddendum / objBLarge.Inch) * Math.Tan(objBSmall.dblPressureAngle * 0.017453292519943295 / Math.Cos(objBSmall.dblSpiralAngle * 0.017453292519943295)) - objBLarge.dblKFactor / objBSmall.dblDiametralPitch
+                Dim dblThickness = dblNumTeethCovered / 2 - (objBSmall.dblAddendum / objBSmall.Inch - objBLarge.dblAddendum / objBLarge.Inch) * Math.Tan(objBSmall.dblPressureAngle * DegToRad / Math.Cos(objBSmall.dblSpiralAngle * DegToRad)) - objBLarge.dblKFactor / objBSmall.dblDiametralPitch
 
                 objBLarge.dblToothThickness = dblThickness * objBLarge.Inch - objBLarge.dblBacklash
                 objBSmall.dblToothThickness = objBSmall.dblCirclePitch - dblThickness * objBSmall.Inch - objBSmall.dblBacklash

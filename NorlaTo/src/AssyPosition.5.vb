@@ -51,11 +51,10 @@ Partial Public Class AssyPosition
                             ' 0.9375, about 20.36 degrees.
                             dblCosAngle = objFirst.dblBaseDiameter / 2.0# / objFirst.Inch / (myAP1.dblCenterDistanceActual / objFirst.Inch * (objFirst.dblBaseDiameter / 2.0# / objFirst.Inch / ((objFirst.dblBaseDiameter / objFirst.Inch + objSecond.dblBaseDiameter / objSecond.Inch) / 2.0#)))
                         End If
-                        ' A cosine of 1 or more has no angle and is reported as 0. Since
-                        ' 0.017453292519943295 is pi/180, the division converts radians to
-                        ' degrees.
+                        ' A cosine of 1 or more has no angle and is reported as 0. The division
+                        ' by DegToRad converts radians to degrees.
                         If dblCosAngle < 1.0# Then
-                            dblCosAngle = Formulas.ArcCos(dblCosAngle) / 0.017453292519943295
+                            dblCosAngle = Formulas.ArcCos(dblCosAngle) / DegToRad
                         Else
                             dblCosAngle = 0.0#
                         End If
@@ -84,7 +83,7 @@ Partial Public Class AssyPosition
                             dblCosAngle = objFirst.dblBaseDiameter / 2.0# / objFirst.Inch / (myAP2.dblCenterDistanceActual / objFirst.Inch * (objFirst.dblBaseDiameter / 2.0# / objFirst.Inch / ((objFirst.dblBaseDiameter / objFirst.Inch + objSecond.dblBaseDiameter / objSecond.Inch) / 2.0#)))
                         End If
                         If dblCosAngle < 1.0# Then
-                            dblCosAngle = Formulas.ArcCos(dblCosAngle) / 0.017453292519943295
+                            dblCosAngle = Formulas.ArcCos(dblCosAngle) / DegToRad
                         Else
                             dblCosAngle = 0.0#
                         End If
@@ -155,7 +154,7 @@ Partial Public Class AssyPosition
                         If objMe.dblMajorDiameter = 0.0# Or objMe.dblPitchDiameter = 0.0# Then Return 0.0!
                         With objParent
 
-                            radPressureAngleWork = dblWorkingPressureAngle(Me, objParentAssyPosition) * 0.017453292519943295
+                            radPressureAngleWork = dblWorkingPressureAngle(Me, objParentAssyPosition) * DegToRad
                             'Code to determine Spur Efficiency
                             dblTemp = Math.Cos(radPressureAngleWork)
                             'Beregn aktivitetsvinkler
@@ -167,8 +166,8 @@ Partial Public Class AssyPosition
                             ' This assignment comes after the internal-mesh one, so a helix angle
                             ' over 0.001 degrees decides dblTemp for internal meshes too.
                             If objMe.dblHelicalAngle > 0.001 Then
-                                dblA = Math.Atan(Math.Tan(radPressureAngleWork) * Math.Cos(objMe.dblHelicalAngle * 0.017453292519943295))
-                                dblTemp = Math.Cos(dblA) / (Math.Cos(objMe.dblHelicalAngle * 0.017453292519943295) ^ 2)
+                                dblA = Math.Atan(Math.Tan(radPressureAngleWork) * Math.Cos(objMe.dblHelicalAngle * DegToRad))
+                                dblTemp = Math.Cos(dblA) / (Math.Cos(objMe.dblHelicalAngle * DegToRad) ^ 2)
                             End If
                             If objMe.External_Internal_Rack = Spur.ExternalInternalRack.Internal Then
                                 ' The square root needs the major-to-pitch diameter ratio to be at
@@ -227,7 +226,7 @@ Partial Public Class AssyPosition
                     ' Example: parent 20 teeth, this gear 40 and planet position 90 degrees. These
                     ' modes give pi/2 x (1 - 0.5), about 0.785 rad, while the default case gives
                     ' pi/2 x 1.5, about 2.356 rad, each plus sngMateCompensateAngle.
-                    Return CType(sngMateCompensateAngle + (objAssemblyDraleLor.dblPlanetPosition(X) * 0.017453292519943295 * (1 - gthParent.intNumberOfTeeth / objMe.intNumberOfTeeth)), Double)
+                    Return CType(sngMateCompensateAngle + (objAssemblyDraleLor.dblPlanetPosition(X) * DegToRad * (1 - gthParent.intNumberOfTeeth / objMe.intNumberOfTeeth)), Double)
                 Case PlanetMode.Figure_8
                     Dim gthParentF As Spur
                     Dim gthMeF As Spur
@@ -236,9 +235,9 @@ Partial Public Class AssyPosition
                     ' apPlanet_2 tooth counts with dblPlanetPositions.
                     gthMeF = CType(objAssemblyDraleLor.apPlanet_2.objComponent, Spur)
 
-                    Return sngMateCompensateAngle + (objAssemblyDraleLor.dblPlanetPositions(X) * 0.017453292519943295 * (1 + gthParentF.intNumberOfTeeth / gthMeF.intNumberOfTeeth))
+                    Return sngMateCompensateAngle + (objAssemblyDraleLor.dblPlanetPositions(X) * DegToRad * (1 + gthParentF.intNumberOfTeeth / gthMeF.intNumberOfTeeth))
                 Case Else
-                    Return CType(sngMateCompensateAngle + (objAssemblyDraleLor.dblPlanetPosition(X) * 0.017453292519943295 * (1 + gthParent.intNumberOfTeeth / objMe.intNumberOfTeeth)), Double)
+                    Return CType(sngMateCompensateAngle + (objAssemblyDraleLor.dblPlanetPosition(X) * DegToRad * (1 + gthParent.intNumberOfTeeth / objMe.intNumberOfTeeth)), Double)
             End Select
         End Get
     End Property
@@ -318,12 +317,12 @@ Partial Public Class AssyPosition
                     If intMateType = MateType.Gear Then
 
                         If Index = 0 Then
-                            dblA = 2.0# * dblCenterDistanceActual * Math.Sin(dblWorkingPressureAngle(Me, apParent) * 0.017453292519943295)
+                            dblA = 2.0# * dblCenterDistanceActual * Math.Sin(dblWorkingPressureAngle(Me, apParent) * DegToRad)
                             dblB = Math.Sqrt((objParent.dblMajorDiameter / objParent.Inch * objMe.Inch) ^ 2.0! - (objParent.dblBaseDiameter / objParent.Inch * objMe.Inch) ^ 2.0)
                             dblInvoluteDiameter = objMe.dblBaseDiameter ^ 2.0
                             dblReturn = Math.Sqrt((dblA - dblB) ^ 2.0 + dblInvoluteDiameter)
                         Else
-                            dblA = 2.0# * dblCenterDistanceActual * Math.Sin(dblWorkingPressureAngle(Me, apParent) * 0.017453292519943295)
+                            dblA = 2.0# * dblCenterDistanceActual * Math.Sin(dblWorkingPressureAngle(Me, apParent) * DegToRad)
                             dblB = Math.Sqrt(objMe.dblMajorDiameter ^ 2.0 - objMe.dblBaseDiameter ^ 2.0)
                             dblInvoluteDiameter = (objParent.dblBaseDiameter / objParent.Inch * objMe.Inch) ^ 2.0
                             dblReturn = Math.Sqrt((dblA - dblB) ^ 2.0 + dblInvoluteDiameter)
@@ -378,13 +377,13 @@ Partial Public Class AssyPosition
                             ' Base radius times the tangent of the working angle is the distance
                             ' along the line of action from the base circle tangent point to the
                             ' pitch point. Approach and recess below are measured from it.
-                            YP = Math.Tan(dblWorkingPressureAngle(Me, objParentAssyPosition) * 0.017453292519943295) * objParentSp.dblBaseDiameter / 2.0#
+                            YP = Math.Tan(dblWorkingPressureAngle(Me, objParentAssyPosition) * DegToRad) * objParentSp.dblBaseDiameter / 2.0#
                         Else
                             'I'm external and my parent is what I rotate inside
                             dblLPSTC_2(objParentAssyPosition, objParentSp, Me, objMeSp, False, dblMe, dblParent, dblMeExteriorChordLength, dblMeExteriorChordHeight, dblParentExteriorChordLength, dblParentExteriorChordHeight, dblContactArc)
                             m_dblSpurContactRatio = dblContactArc / (dblMeExteriorChordHeight - dblMe)
                             'here I'm external rotating and my parent is internal that I'm turning in
-                            YP = Math.Tan(objParentAssyPosition.dblWorkingPressureAngle(objParentAssyPosition, Me) * 0.017453292519943295) * objMeSp.dblBaseDiameter / 2.0#
+                            YP = Math.Tan(objParentAssyPosition.dblWorkingPressureAngle(objParentAssyPosition, Me) * DegToRad) * objMeSp.dblBaseDiameter / 2.0#
                         End If
                         'Just using that Height is enough to get the other heights
                         m_dblApproachLength = YP - dblMe
@@ -393,7 +392,7 @@ Partial Public Class AssyPosition
                         'External vrs External gears
                         'Spur Rotation charactoristics
 
-                        radPressureAngleWork = dblWorkingPressureAngle(Me, objParentAssyPosition) * 0.017453292519943295
+                        radPressureAngleWork = dblWorkingPressureAngle(Me, objParentAssyPosition) * DegToRad
 
                         ' A zero working angle returns before approach and recess are updated, so
                         ' they keep their previous values. That happens for a non-gear mate, a
@@ -420,9 +419,9 @@ Partial Public Class AssyPosition
                             ' radius 2.1 give side 2.0, T 110, U about 63.5, V about 6.5 and an
                             ' approach of about 0.253.
                             dblSide = dblCenterDistanceActual - objMeSp.dblBaseDiameter / 2.0# / Math.Cos(radPressureAngleWork)
-                            dblAngleU = Formulas.ArcSin(Math.Sin(dblAngleT * 0.017453292519943295) / dblRadius * dblSide) / 0.017453292519943295
+                            dblAngleU = Formulas.ArcSin(Math.Sin(dblAngleT * DegToRad) / dblRadius * dblSide) / DegToRad
                             dblAngleV = 180.0# - (dblAngleT + dblAngleU)
-                            m_dblApproachLength = dblRadius / Math.Sin(dblAngleT * 0.017453292519943295) * Math.Sin(dblAngleV * 0.017453292519943295) 'Formula 5,3a
+                            m_dblApproachLength = dblRadius / Math.Sin(dblAngleT * DegToRad) * Math.Sin(dblAngleV * DegToRad) 'Formula 5,3a
 
                         Catch ex As Exception
                             m_dblApproachLength = 0.0#
@@ -434,9 +433,9 @@ Partial Public Class AssyPosition
                         Try
                             dblRadius = de1 / 2.0#
                             dblSide = dblCenterDistanceActual - objParentSp.dblBaseDiameter / objParentSp.Inch * objMeSp.Inch / 2.0# / Math.Cos(radPressureAngleWork)
-                            dblAngleU = Formulas.ArcSin(Math.Sin(dblAngleT * 0.017453292519943295) / dblRadius * dblSide) / 0.017453292519943295
+                            dblAngleU = Formulas.ArcSin(Math.Sin(dblAngleT * DegToRad) / dblRadius * dblSide) / DegToRad
                             dblAngleV = 180.0# - (dblAngleT + dblAngleU)
-                            m_dblRecessLength = dblRadius / Math.Sin(dblAngleT * 0.017453292519943295) * Math.Sin(dblAngleV * 0.017453292519943295) 'Formula 5,3b
+                            m_dblRecessLength = dblRadius / Math.Sin(dblAngleT * DegToRad) * Math.Sin(dblAngleV * DegToRad) 'Formula 5,3b
                         Catch ex As Exception
                             m_dblRecessLength = 0.0#
                         End Try
@@ -452,7 +451,7 @@ Partial Public Class AssyPosition
                         End If
                         ' Example: width 1.0, helix 15 degrees and circular pitch 0.3927 give 1.0
                         ' x 0.268 / 0.3927, about 0.68. A zero helix angle gives 0.
-                        m_dblContactRatioFace = dblW * Math.Tan(objMeSp.dblHelicalAngle * 0.017453292519943295) / objMeSp.dblCirclePitch
+                        m_dblContactRatioFace = dblW * Math.Tan(objMeSp.dblHelicalAngle * DegToRad) / objMeSp.dblCirclePitch
                         Dim sngRecess As Double
                         ' These property reads return the fields assigned just above, so the
                         ' approach and recess blocks must run first.
@@ -461,7 +460,7 @@ Partial Public Class AssyPosition
                         ' units, times the cosine of this gear's design pressure angle. Example:
                         ' approach plus recess 0.5, with pitch 0.3927 and 20 degrees, gives 0.5 /
                         ' 0.369, a ratio of about 1.36.
-                        m_dblSpurContactRatio = sngRecess / (objParentSp.dblCirclePitch / objParentSp.Inch * objMeSp.Inch * Math.Cos(objMeSp.dblPressureAngle * 0.017453292519943295))
+                        m_dblSpurContactRatio = sngRecess / (objParentSp.dblCirclePitch / objParentSp.Inch * objMeSp.Inch * Math.Cos(objMeSp.dblPressureAngle * DegToRad))
                     End If
                 End If
             Else
@@ -570,7 +569,7 @@ Partial Public Class AssyPosition
                         If dblW > objParent.dblFaceWidth / objParent.Inch * objMe.Inch Then
                             dblW = objParent.dblFaceWidth / objParent.Inch * objMe.Inch
                         End If
-                        Return dblW * Math.Tan(objMe.dblHelicalAngle * 0.017453292519943295) / objMe.dblCirclePitch
+                        Return dblW * Math.Tan(objMe.dblHelicalAngle * DegToRad) / objMe.dblCirclePitch
                     End If
                 End If
             End If
@@ -620,10 +619,10 @@ Partial Public Class AssyPosition
             dblB = 0.0#
             dblA = 0.0#
             If Index = 0 Then 'Active Radius = SAP of Ring Profile
-                dblB = Formulas.ArcCos(objMe.intNumberOfTeeth * Math.Cos(objMe.dblPressureAngle * 0.017453292519943295) / (objMe.dblMajorDiameter / objMe.Inch * objMe.dblDiametralPitch))
+                dblB = Formulas.ArcCos(objMe.intNumberOfTeeth * Math.Cos(objMe.dblPressureAngle * DegToRad) / (objMe.dblMajorDiameter / objMe.Inch * objMe.dblDiametralPitch))
                 dblA = Math.Atan(Math.Tan(dblB) - 2 * Math.PI / objMe.intNumberOfTeeth)
             ElseIf Index = 1 Then 'Non Active Radius = SAP of Star Profile
-                dblB = Formulas.ArcCos(objP.intNumberOfTeeth * Math.Cos(objP.dblPressureAngle * 0.017453292519943295) / (objP.dblMajorDiameter / objP.Inch * objP.dblDiametralPitch))
+                dblB = Formulas.ArcCos(objP.intNumberOfTeeth * Math.Cos(objP.dblPressureAngle * DegToRad) / (objP.dblMajorDiameter / objP.Inch * objP.dblDiametralPitch))
                 dblA = Math.Atan(Math.Tan(dblB) - 2 * Math.PI / objP.intNumberOfTeeth)
             End If
             dblTanC = dblA
@@ -647,17 +646,17 @@ Partial Public Class AssyPosition
             End If
             'tan d part 4
             If Index = 0 Then 'Active Radius = SAP of Ring Profile
-                dblTemp2 = objP.intNumberOfTeeth * Math.Cos(objMe.dblPressureAngle * 0.017453292519943295) / (objP.dblMajorDiameter / objP.Inch * objMe.dblDiametralPitch)
+                dblTemp2 = objP.intNumberOfTeeth * Math.Cos(objMe.dblPressureAngle * DegToRad) / (objP.dblMajorDiameter / objP.Inch * objMe.dblDiametralPitch)
                 dblTemp2 = Formulas.ArcCos(dblTemp2)
-                dblC = Math.Tan(objMe.dblPressureAngle * 0.017453292519943295) - objP.intNumberOfTeeth / objMe.intNumberOfTeeth * (Math.Tan(dblTemp2) - Math.Tan(objMe.dblPressureAngle * 0.017453292519943295))
+                dblC = Math.Tan(objMe.dblPressureAngle * DegToRad) - objP.intNumberOfTeeth / objMe.intNumberOfTeeth * (Math.Tan(dblTemp2) - Math.Tan(objMe.dblPressureAngle * DegToRad))
                 dblInvolute = Math.Atan(dblC)
                 ' Rolls back from the mate's tip by the tooth ratio, then adds one angular pitch 2
                 ' pi/N of the gear whose data sets the pressure angle.
                 dblTanD = Math.Tan(dblInvolute) + 2.0# * Math.PI / objMe.intNumberOfTeeth
             ElseIf Index = 1 Then 'Non Active Radius = SAP of Star Profile
-                dblTemp2 = objMe.intNumberOfTeeth * Math.Cos(objP.dblPressureAngle * 0.017453292519943295) / (objMe.dblMajorDiameter / objMe.Inch * objP.dblDiametralPitch)
+                dblTemp2 = objMe.intNumberOfTeeth * Math.Cos(objP.dblPressureAngle * DegToRad) / (objMe.dblMajorDiameter / objMe.Inch * objP.dblDiametralPitch)
                 dblTemp2 = Formulas.ArcCos(dblTemp2)
-                dblC = Math.Tan(objP.dblPressureAngle * 0.017453292519943295) - objMe.intNumberOfTeeth / objP.intNumberOfTeeth * (Math.Tan(dblTemp2) - Math.Tan(objP.dblPressureAngle * 0.017453292519943295))
+                dblC = Math.Tan(objP.dblPressureAngle * DegToRad) - objMe.intNumberOfTeeth / objP.intNumberOfTeeth * (Math.Tan(dblTemp2) - Math.Tan(objP.dblPressureAngle * DegToRad))
                 dblInvolute = Math.Atan(dblC)
                 dblTanD = Math.Tan(dblInvolute) + 2.0# * Math.PI / objP.intNumberOfTeeth
             Else
@@ -696,7 +695,7 @@ Partial Public Class AssyPosition
                         'ce3 = D19
                         Dim dblRob As Double = dblRpb * dblGearRatio 'Why in the hell am I using ratio to calculate with
 
-                        Dim radPressureAngleDesign As Double = objMe.dblPressureAngle * 0.017453292519943295
+                        Dim radPressureAngleDesign As Double = objMe.dblPressureAngle * DegToRad
                         ' ce4 = L24
                         Dim alpha_n As Double = radPressureAngleDesign      'D8?
                         ' ce5 = N21

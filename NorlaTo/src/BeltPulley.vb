@@ -1440,10 +1440,10 @@ Imports System.ComponentModel
         Dim dblDs As Double
         Dim dblYmShaft As Double = -myAP.dblY
         Dim DpulleySngl As Single
-        ' Groove bottom width is the top width less 2·depth·tan(half angle); 0.017453292519943295
-        ' is π/180. Example, A section at 5 in pitch: 0.494 − 2 × 0.49 × tan 17° ≈ 0.494 − 0.300 =
-        ' 0.194 in. It is kept as a Single, so about seven significant digits survive.
-        DpulleySngl = V.Wpulley - V.Dpulley * 2 * Math.Tan(V.sGrooveAngle / 2 * 0.017453292519943295)
+        ' Groove bottom width is the top width less 2·depth·tan(half angle). Example, A
+        ' section at 5 in pitch: 0.494 − 2 × 0.49 × tan 17° ≈ 0.494 − 0.300 = 0.194 in. It is kept
+        ' as a Single, so about seven significant digits survive.
+        DpulleySngl = V.Wpulley - V.Dpulley * 2 * Math.Tan(V.sGrooveAngle / 2 * DegToRad)
 
         Dim PenTransparent = New Pen(Color.FromArgb(120, V.Part_Color), 1 / G.DpiX)
 
@@ -1753,7 +1753,7 @@ Imports System.ComponentModel
             Dim dblDpulleySngl As Single
             ' Groove bottom width uses the same formula as DrawPulleyVBelt. Example, A section at
             ' 5 in pitch: ≈ 0.194 in.
-            dblDpulleySngl = V.Wpulley - V.Dpulley * 2 * Math.Tan(V.sGrooveAngle / 2 * 0.017453292519943295)
+            dblDpulleySngl = V.Wpulley - V.Dpulley * 2 * Math.Tan(V.sGrooveAngle / 2 * DegToRad)
 
             For intGroove = 0 To V.intNumberOfGrooves - 1
 

@@ -56,7 +56,7 @@ Partial Module CadRoutines
         End If
         ' The angle arrives in degrees and is converted with pi/180 into the radians the API
         ' takes. 30 degrees gives about 0.5236.
-        objWorkPlane = objPCD.WorkPlanes.AddByLinePlaneAndAngle(objAxis, objPCD.WorkPlanes.Item(cPlaneAlt), dblAngle * 0.017453292519943295, True)
+        objWorkPlane = objPCD.WorkPlanes.AddByLinePlaneAndAngle(objAxis, objPCD.WorkPlanes.Item(cPlaneAlt), dblAngle * DegToRad, True)
         CreatePlaneAtAngle = objWorkPlane
 
     End Function

@@ -4,8 +4,8 @@ Imports system.texT
 
 Partial Module DrawRoutines
     ''' <summary>
-    ''' 0.017453292519943295 is pi / 180. The result is the rotated offset from (Xc, Yc), and the
-    ''' center is not added back. For example, point (6, 5) turned about (5, 5) by 90 gives (0, -1).
+    ''' The result is the rotated offset from (Xc, Yc), and the center is not added back. For
+    ''' example, point (6, 5) turned about (5, 5) by 90 gives (0, -1).
     ''' </summary>
     Public Sub RotatePointSNG(ByRef X As Single, ByRef Y As Single, ByVal Xc As Single, ByVal Yc As Single, ByVal AngleDEG As Single)
         '************************************************
@@ -16,8 +16,8 @@ Partial Module DrawRoutines
 
         ' Both results use the original X and Y, which is why temporaries hold them before either
         ' is written back.
-        Xs = (Math.Cos(AngleDEG * 0.017453292519943295) * (X - Xc)) + (Math.Sin(AngleDEG * 0.017453292519943295) * (Y - Yc))
-        Ys = (Math.Cos(AngleDEG * 0.017453292519943295) * (Y - Yc)) - (Math.Sin(AngleDEG * 0.017453292519943295) * (X - Xc))
+        Xs = (Math.Cos(AngleDEG * DegToRad) * (X - Xc)) + (Math.Sin(AngleDEG * DegToRad) * (Y - Yc))
+        Ys = (Math.Cos(AngleDEG * DegToRad) * (Y - Yc)) - (Math.Sin(AngleDEG * DegToRad) * (X - Xc))
         X = Xs
         Y = Ys
         Exit Sub
@@ -30,8 +30,8 @@ Partial Module DrawRoutines
         '   ROTATES A POINT CLOCKWISE
         '************************************************
         Dim Xs, Ys As Single
-        Xs = (Math.Cos(AngleDEG * 0.017453292519943295) * (X - Xc)) + (Math.Sin(AngleDEG * 0.017453292519943295) * (Y - Yc))
-        Ys = (Math.Cos(AngleDEG * 0.017453292519943295) * (Y - Yc)) - (Math.Sin(AngleDEG * 0.017453292519943295) * (X - Xc))
+        Xs = (Math.Cos(AngleDEG * DegToRad) * (X - Xc)) + (Math.Sin(AngleDEG * DegToRad) * (Y - Yc))
+        Ys = (Math.Cos(AngleDEG * DegToRad) * (Y - Yc)) - (Math.Sin(AngleDEG * DegToRad) * (X - Xc))
         X = Xs
         Y = Ys
         Exit Sub
@@ -47,8 +47,8 @@ Partial Module DrawRoutines
 
         Dim Xs, Ys As Double
 
-        Xs = (Math.Cos(AngleDEG * 0.017453292519943295) * (X - Xc)) + (Math.Sin(AngleDEG * 0.017453292519943295) * (Y - Yc))
-        Ys = (Math.Cos(AngleDEG * 0.017453292519943295) * (Y - Yc)) - (Math.Sin(AngleDEG * 0.017453292519943295) * (X - Xc))
+        Xs = (Math.Cos(AngleDEG * DegToRad) * (X - Xc)) + (Math.Sin(AngleDEG * DegToRad) * (Y - Yc))
+        Ys = (Math.Cos(AngleDEG * DegToRad) * (Y - Yc)) - (Math.Sin(AngleDEG * DegToRad) * (X - Xc))
         X = Xs
         Y = Ys
         Exit Sub
@@ -63,11 +63,11 @@ Partial Module DrawRoutines
         Dim SintNS, CosNS As Single
 
         ' The sine is stored negated, which reverses the direction of the second turn.
-        SintNS = -Math.Sin(sngNS * 0.017453292519943295)
-        CosNS = Math.Cos(sngNS * 0.017453292519943295)
+        SintNS = -Math.Sin(sngNS * DegToRad)
+        CosNS = Math.Cos(sngNS * DegToRad)
 
-        SintEW = Math.Sin(sngEW * 0.017453292519943295)
-        CosEW = Math.Cos(sngEW * 0.017453292519943295)
+        SintEW = Math.Sin(sngEW * DegToRad)
+        CosEW = Math.Cos(sngEW * DegToRad)
 
         Xs = (X * CosEW) - (Z * -SintEW)
         Zs = (X * SintEW) + (Z * -CosEW)
@@ -97,8 +97,8 @@ Partial Module DrawRoutines
         y = Math.Sin(myRotationRadians) * (x1) + Math.Cos(myRotationRadians) * (y1)
         z = z1
 
-        Sintm = Math.Sin(sngMateAngle * 0.017453292519943295)
-        Cosm = Math.Cos(sngMateAngle * 0.017453292519943295)
+        Sintm = Math.Sin(sngMateAngle * DegToRad)
+        Cosm = Math.Cos(sngMateAngle * DegToRad)
 
         y2 = (y * Cosm) - (z * Sintm)
         z = (y * Sintm) + (z * Cosm)
@@ -108,11 +108,11 @@ Partial Module DrawRoutines
         y1 = y
         z1 = z
 
-        SintNS = -Math.Sin(sngNS * 0.017453292519943295)
-        CosNS = Math.Cos(sngNS * 0.017453292519943295)
+        SintNS = -Math.Sin(sngNS * DegToRad)
+        CosNS = Math.Cos(sngNS * DegToRad)
 
-        SintEW = Math.Sin(sngEW * 0.017453292519943295)
-        CosEW = Math.Cos(sngEW * 0.017453292519943295)
+        SintEW = Math.Sin(sngEW * DegToRad)
+        CosEW = Math.Cos(sngEW * DegToRad)
 
         ' zc shifts z before this turn. At sngEW = 90, a point with z1 = 0 and zc = 10 gives xout
         ' = -10.

@@ -984,7 +984,7 @@ Partial Module DrawRoutines
         ' The limit is atan(worm length / gear pitch diameter), converted to degrees by dividing
         ' by the radians-per-degree constant. For example, a length of 40 and a diameter of 100
         ' give about 21.8 degrees of gear rotation.
-        Dim dblMaxWormTwoAngleRot As Double = Math.Atan(WGS.dblWormLength / WGS.dblPitchDiameter) / 0.017453292519943295 'back out of gearsubs
+        Dim dblMaxWormTwoAngleRot As Double = Math.Atan(WGS.dblWormLength / WGS.dblPitchDiameter) / PI180 'back out of gearsubs
         Dim RevAngle As Double
         Dim Rev2 As Double
         Dim Rev As Double = 10.0

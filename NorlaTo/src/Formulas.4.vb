@@ -254,13 +254,13 @@ Partial Module Formulas
         dblToothThickness = dblToothThickness + (myDrop * 2)
 
         Call GetFilletCenter(S.dblFormativePitchDiameter, dblToothThickness, dblFilletRadius, dblDedendum, dblPressureA, dblIXA, dblIYA)
-        ' 0.017453292519943295 is π/180, degrees to radians. The tooth count passed is the virtual
-        ' count N / cos(pitch angle). Example: 20 teeth at 60° give 40.
-        Call GetTrochoid(dblIXA, dblIYA, S.dblFormativePitchDiameter, dblFilletRadius, intIAPD, S.intNumberOfTeeth / Math.Cos(S.dblPitchAngle * 0.017453292519943295), 0, dblInvolute_TRUE, False)
+        ' The tooth count passed is the virtual count N / cos(pitch angle). Example: 20 teeth at
+        ' 60° give 40.
+        Call GetTrochoid(dblIXA, dblIYA, S.dblFormativePitchDiameter, dblFilletRadius, intIAPD, S.intNumberOfTeeth / Math.Cos(S.dblPitchAngle * DegToRad), 0, dblInvolute_TRUE, False)
 
         ' Diametral pitch is scaled by cos(pitch angle) the same way, so the TIF reference is
         ' taken on the formative gear.
-        dblIREF = GetTIF(dblPressureA, intNumberOfTeeth, (dblDedendum), dblFilletRadius, S.dblDiametralPitch * Math.Cos(S.dblPitchAngle * 0.017453292519943295), S.Inch)
+        dblIREF = GetTIF(dblPressureA, intNumberOfTeeth, (dblDedendum), dblFilletRadius, S.dblDiametralPitch * Math.Cos(S.dblPitchAngle * DegToRad), S.Inch)
 
         intInvolute = GetNearestInvolutePoint(dblIREF, dblMasterInvolute)
         ' The index returned is the trochoid row where the trochoid meets the master point nearest
@@ -308,7 +308,7 @@ Partial Module Formulas
             Dim lpointly As Double
             dblSPD = (S.dblFormativePitchDiameter) - ((S.dblDedendum) * 2)
             lpointly = Math.Sqrt((((S.dblFormativePitchDiameter / 2) - dblDedendum + dblFilletRadius) ^ 2) - (dblSPD / 2))
-            gamma = ArcCos((lpointly) / ((dblSPD / 2) / Math.Cos(S.dblPitchAngle * 0.017453292519943295)))
+            gamma = ArcCos((lpointly) / ((dblSPD / 2) / Math.Cos(S.dblPitchAngle * DegToRad)))
 
             'first, find last involute point:
             Dim dblILX As Double
@@ -455,7 +455,7 @@ Partial Module Formulas
         Dim dblOTIH As Double
         ' Axial distance from the cone apex to the pitch circle, pitch radius / tan(pitch angle).
         ' Example: radius 2 at 45° gives 2. A pitch angle of 0 makes it infinite.
-        dblOTIH = S.dblPitchDiameter / 2 / Math.Tan(S.dblPitchAngle * 0.017453292519943295)
+        dblOTIH = S.dblPitchDiameter / 2 / Math.Tan(S.dblPitchAngle * DegToRad)
         dblLB = myDB.Length - 1
         'these formula have a dependent on the pitch angle, doh!
         Dim cnt As Short
@@ -467,9 +467,9 @@ Partial Module Formulas
             ' Offsets from the formative pitch radius are laid along the back cone. A point at the
             ' formative pitch radius maps to x = pitch radius, z = dblOTIH. An offset d moves x by
             ' d·cos and z by -d·sin of the pitch angle.
-            dx = (myDB(cnt + 0) - ((S.dblFormativePitchDiameter / 2))) * Math.Cos(S.dblPitchAngle * 0.017453292519943295) + ((S.dblPitchDiameter / 2))
+            dx = (myDB(cnt + 0) - ((S.dblFormativePitchDiameter / 2))) * Math.Cos(S.dblPitchAngle * DegToRad) + ((S.dblPitchDiameter / 2))
             dy = myDB(cnt + 1)
-            dz = (myDB(cnt + 0) - (S.dblFormativePitchDiameter / 2)) * -Math.Sin(S.dblPitchAngle * 0.017453292519943295) + dblOTIH
+            dz = (myDB(cnt + 0) - (S.dblFormativePitchDiameter / 2)) * -Math.Sin(S.dblPitchAngle * DegToRad) + dblOTIH
 
             myDB(cnt + 0) = dx
             myDB(cnt + 1) = dy
@@ -504,7 +504,7 @@ Partial Module Formulas
             Dim dblAX As Double, dblAY As Double, dblAZ As Double
             Dim dblAA As Double, dblAB As Double
             Dim twistangle As Double
-            twistangle = S.dblSpiralAngle * 0.017453292519943295
+            twistangle = S.dblSpiralAngle * DegToRad
 
             For i = 0 To myDB.Length - 1 Step 3
                 dblAX = myDB(i)
@@ -822,7 +822,7 @@ Partial Module Formulas
 
         'This puts the points in the true position relative to the main origin
         Dim dblTTDF As Double
-        dblTTDF = S.dblPitchDiameter / 2 / Math.Tan(S.dblPitchAngle * 0.017453292519943295)
+        dblTTDF = S.dblPitchDiameter / 2 / Math.Tan(S.dblPitchAngle * DegToRad)
         Dim intNOTs As Short
         intNOTs = myDB.Length - 1
         For intA_CNT = 0 To intNOTs Step 3
@@ -831,11 +831,11 @@ Partial Module Formulas
             ' Signs are reversed from the external mapping. An offset d above the formative pitch
             ' radius moves x by -d·cos and z by +d·sin of the pitch angle. Pitch angles over 90°
             ' give a negative tan and so a negative dblTTDF.
-            dblXTemp = -(myDB(intA_CNT + 0) - (S.dblFormativePitchDiameter / 2)) * Math.Cos((S.dblPitchAngle - 0) * 0.017453292519943295) + (S.dblPitchDiameter / 2)
+            dblXTemp = -(myDB(intA_CNT + 0) - (S.dblFormativePitchDiameter / 2)) * Math.Cos((S.dblPitchAngle - 0) * DegToRad) + (S.dblPitchDiameter / 2)
 
             dblYTemp = myDB(intA_CNT + 1)
 
-            dblZTemp = -(myDB(intA_CNT + 0) - (S.dblFormativePitchDiameter / 2)) * -Math.Sin((S.dblPitchAngle - 0) * 0.017453292519943295) + dblTTDF
+            dblZTemp = -(myDB(intA_CNT + 0) - (S.dblFormativePitchDiameter / 2)) * -Math.Sin((S.dblPitchAngle - 0) * DegToRad) + dblTTDF
 
             myDB(intA_CNT + 0) = dblXTemp
             myDB(intA_CNT + 1) = dblYTemp

@@ -13,9 +13,9 @@ Partial Module Formulas
         Dim Step_transition As Double
         Dim Step_involute As Double
 Here:
-        dblBaseRadius_Test = Sin(B.dblPressureAngle * 0.017453292519943295) * B.dblFormativePitchDiameter * 0.5
+        dblBaseRadius_Test = Sin(B.dblPressureAngle * DegToRad) * B.dblFormativePitchDiameter * 0.5
         If B.dblFormativeBaseDiameter = 0 Then Exit Sub
-        dblBaseRadius_Test = Sin(B.dblPressureAngle * 0.017453292519943295) * B.dblFormativePitchDiameter * 0.5
+        dblBaseRadius_Test = Sin(B.dblPressureAngle * DegToRad) * B.dblFormativePitchDiameter * 0.5
         If B.dblFormativeBaseDiameter = 0 Then Exit Sub
         dblRollAngle = (dblBaseRadius_Test) / (Math.PI * B.dblFormativeBaseDiameter) * 360.0#
         Dim dblHa As Double
@@ -40,22 +40,22 @@ Here:
         dblTeethAngle = (AngPt_ObliqInv) / 2.0# / (Math.PI * B.dblFormativePitchDiameter) * 360.0#
         dblTransAngle = dblTeethAngle - B.dblPressureAngle + dblRollAngle
 
-        dblAngleOfAddendum = ArcCos(B.dblFormativeBaseDiameter / B.dblFormativeOutsideDiameter) / 0.017453292519943295
+        dblAngleOfAddendum = ArcCos(B.dblFormativeBaseDiameter / B.dblFormativeOutsideDiameter) / DegToRad
         ' Sampling starts at 95 % of the tip angle, not at the tip itself.
         dblAngleOfAddendum = dblAngleOfAddendum * 0.95
 
-        dblAng = Atan(Sqrt(Pow(ObliqInv, 2.0#) - Pow(B.dblFormativeBaseDiameter, 2.0#)) / (B.dblFormativeBaseDiameter)) / 0.017453292519943295
+        dblAng = Atan(Sqrt(Pow(ObliqInv, 2.0#) - Pow(B.dblFormativeBaseDiameter, 2.0#)) / (B.dblFormativeBaseDiameter)) / DegToRad
 
-        dblL = (Sin(dblAng * 0.017453292519943295)) * ObliqInv / 2.0#
+        dblL = (Sin(dblAng * DegToRad)) * ObliqInv / 2.0#
 
         dblXAdjustment = dblL / (Math.PI * B.dblFormativeBaseDiameter) * 360.0#
         dblTransAngleOfAddendum = dblXAdjustment
 
         Try
-            dblAng = Atan(Sqrt(Pow(ObliqInv, 2.0#) - Pow(B.dblFormativeBaseDiameter, 2.0#)) / (B.dblFormativeBaseDiameter)) / 0.017453292519943295
+            dblAng = Atan(Sqrt(Pow(ObliqInv, 2.0#) - Pow(B.dblFormativeBaseDiameter, 2.0#)) / (B.dblFormativeBaseDiameter)) / DegToRad
         Catch ex As Exception
         End Try
-        dblL = (Sin(dblAng * 0.017453292519943295)) * ObliqInv / 2.0#
+        dblL = (Sin(dblAng * DegToRad)) * ObliqInv / 2.0#
 
         dblXAdjustment = dblL / (Math.PI * B.dblFormativeBaseDiameter) * 360.0#
         dblTransAngleOfAddendum = dblXAdjustment
@@ -79,7 +79,7 @@ Here:
             ' Column 1 is the arc rolled off the base circle. Column 2 is the polar angle in
             ' radians, shifted by dblTransAngle to place the flank.
             Involute(intStep, 1) = Math.PI * B.dblFormativeBaseDiameter * dblAngOfPoint / 360.0#
-            Involute(intStep, 2) = (dblAngOfPoint - dblTransAngle) * 0.017453292519943295
+            Involute(intStep, 2) = (dblAngOfPoint - dblTransAngle) * DegToRad
             ' A point with a zero in either column is overwritten by the next one. On exit,
             ' intStep is one past the last stored row, and rows start at 1.
             If Involute(intStep, 1) = 0 Or Involute(intStep, 2) = 0 Then
@@ -220,8 +220,8 @@ ReSearch:
         If B.Inch = 25.4 Then i_diff = 2
         CuttingBladeRadius = B.dblGeneratingDiameter / 2
         YStart = B.dblConeDistance - B.dblFaceWidth / 2
-        XStart = YStart - CuttingBladeRadius * Sin(B.dblSpiralAngle * 0.017453292519943295)
-        X0 = -CuttingBladeRadius * Cos(B.dblSpiralAngle * 0.017453292519943295)
+        XStart = YStart - CuttingBladeRadius * Sin(B.dblSpiralAngle * DegToRad)
+        X0 = -CuttingBladeRadius * Cos(B.dblSpiralAngle * DegToRad)
 
 
         ' Sampling starts at cone distance + FW·(sngFWFactor2 − 1) and ends at cone distance −
@@ -257,7 +257,7 @@ ReSearch:
         OffsetAngle = GetBevelStartPointOffsetRadian(B)
 
         For m = 0 To i - 1
-            Rrr = ArrayCenterCoor(2, m) * Sin(B.dblPitchAngle * 0.017453292519943295)
+            Rrr = ArrayCenterCoor(2, m) * Sin(B.dblPitchAngle * DegToRad)
             StartPoint = ArrayCenterCoor(1, m)
             ' Arc length over radius gives the angle about the gear axis. A lateral offset of 10
             ' on radius 50 gives 0.2 rad.
@@ -265,7 +265,7 @@ ReSearch:
             UntilPoint = UntilPoint + OffsetAngle
             ArrayCoor(1, m) = Rrr * Cos(UntilPoint)
             ArrayCoor(2, m) = Rrr * Sin(UntilPoint) * SpiralDir
-            ArrayCoor(3, m) = ArrayCenterCoor(2, m) * Cos(B.dblPitchAngle * 0.017453292519943295)
+            ArrayCoor(3, m) = ArrayCenterCoor(2, m) * Cos(B.dblPitchAngle * DegToRad)
 
         Next
 
@@ -285,10 +285,10 @@ ReSearch:
         YStart = B.dblConeDistance - B.dblFaceWidth / 2
         XConeDist = B.dblConeDistance
         CuttingBladeRadius = B.dblGeneratingDiameter / 2
-        ZWithOffset = YStart - CuttingBladeRadius * Sin(B.dblSpiralAngle * 0.017453292519943295)
-        XWithOffset = CuttingBladeRadius * Cos(B.dblSpiralAngle * 0.017453292519943295)
+        ZWithOffset = YStart - CuttingBladeRadius * Sin(B.dblSpiralAngle * DegToRad)
+        XWithOffset = CuttingBladeRadius * Cos(B.dblSpiralAngle * DegToRad)
 
-        tanOffsetAngle = GetLineAngle(0, 0, ZWithOffset, XWithOffset) * 0.017453292519943295
+        tanOffsetAngle = GetLineAngle(0, 0, ZWithOffset, XWithOffset) * DegToRad
         RConeDist = Math.Sqrt(Math.Pow(XWithOffset, 2) + Math.Pow(ZWithOffset, 2))
         TrochoidAngle = ObliqueTriangleSolveA(CuttingBladeRadius, XConeDist, RConeDist)
         GetBevelStartPointOffsetRadian = tanOffsetAngle - TrochoidAngle
@@ -348,7 +348,7 @@ ReSearch:
                     ' cos² + sin² = 1. The search steps θ from 0.1, stops at the first radius
                     ' beyond AttackDist, backs off one step and repeats with a tenth of the step
                     ' until it is below 1e-7.
-                    u = Sqrt((Exp(Cotan(SpiralAngle * 0.017453292519943295) * THEta) * Cos(THEta)) ^ 2 + (Exp(Cotan(SpiralAngle * 0.017453292519943295) * THEta) * Sin(THEta)) ^ 2)
+                    u = Sqrt((Exp(Cotan(SpiralAngle * DegToRad) * THEta) * Cos(THEta)) ^ 2 + (Exp(Cotan(SpiralAngle * DegToRad) * THEta) * Sin(THEta)) ^ 2)
                     If u > AttackDist Then
                         m = THEta
                         ' Setting the loop variable past 10000 ends the For at once. m keeps the
@@ -365,7 +365,7 @@ ReSearch:
             ' The inner end lies one face width closer to the apex along the spiral. It is found
             ' the same way but refined to 1e-8.
             AttackDist = AttackDist - dblBevelFaceWidth / 1
-            SpiralRadian = SpiralAngle * 0.017453292519943295
+            SpiralRadian = SpiralAngle * DegToRad
             Do
                 For THEta = EndTheta To 10000 Step Tempr
                     u = Sqrt((Exp(Cotan(SpiralRadian) * THEta) * Cos(THEta)) ^ 2 + (Exp(Cotan(SpiralRadian) * THEta) * Sin(THEta)) ^ 2)
@@ -385,7 +385,7 @@ ReSearch:
                 ' 0.854 and 1 for five points. intEnd must be at least 2.
                 THEta = st * 0.5 * (1 - Cos(Math.PI * (intIndex / (intEnd - 1))))
                 THEta = THEta + r
-                Tempr = Exp(Cotan(SpiralAngle * 0.017453292519943295) * THEta)
+                Tempr = Exp(Cotan(SpiralAngle * DegToRad) * THEta)
                 ArrCoor(1, t) = Tempr * Cos(THEta)
                 ArrCoor(2, t) = Tempr * Sin(THEta)
                 t = t + 1
@@ -393,13 +393,13 @@ ReSearch:
 
             r = CalculateLineAngle(0, 0, Xstart, Ystart) + 0
             Dim x_define As Double
-            x_define = (CalculateLineAngle(0, 0, ArrCoor(1, 0), ArrCoor(2, 0)) + 0) * 0.017453292519943295
+            x_define = (CalculateLineAngle(0, 0, ArrCoor(1, 0), ArrCoor(2, 0)) + 0) * DegToRad
             Dim x_define_PitchAngle As Double
             x_define_PitchAngle = x_define / Cos(AttackAngle)
-            x_define_PitchAngle = x_define_PitchAngle / (0.017453292519943295)
+            x_define_PitchAngle = x_define_PitchAngle / (DegToRad)
             THEta = (r + x_define_PitchAngle)
             THEta = -r + 90 + x_define_PitchAngle
-            THEta = THEta * 0.017453292519943295
+            THEta = THEta * DegToRad
 
 
             ' Index 0 is always the given start point itself.
@@ -412,7 +412,7 @@ ReSearch:
                 ' slant distance times cos(AttackAngle). An angle in the developed cone grows by
                 ' 1/cos(AttackAngle) around the axis, because arc = slant·φ = radius·φaxis.
                 r = Sqrt(ArrCoor(1, t) ^ 2 + ArrCoor(2, t) ^ 2) * Cos(AttackAngle)
-                x_define = (CalculateLineAngle(0, 0, ArrCoor(1, t), ArrCoor(2, t)) - 0) * 0.017453292519943295
+                x_define = (CalculateLineAngle(0, 0, ArrCoor(1, t), ArrCoor(2, t)) - 0) * DegToRad
                 x_define_PitchAngle = x_define / Cos(AttackAngle)
                 ArrCoor_Tru(1, t) = -r * Sin(x_define_PitchAngle - THEta)
                 ArrCoor_Tru(2, t) = r * Cos(x_define_PitchAngle - THEta) * SpiralDir

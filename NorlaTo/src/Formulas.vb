@@ -568,7 +568,7 @@ Partial Module Formulas
         ' The Step value is read once when the loop starts, so j always advances by 0.01 and the
         ' loop runs at most about 158 times. Only angle2 uses the shrinking stepAngle.
         For j = 0 To 1.5707964 Step stepAngle 'radians
-            x1 = Math.Sin(angle2) * Math.Cos(EllipseAngleDeg * 0.017453292519943295) 'in radians
+            x1 = Math.Sin(angle2) * Math.Cos(EllipseAngleDeg * DegToRad) 'in radians
             ' x2 equals sin(angle2)·tan(angle2), so x2 / x1 is tan(angle2) / cos(EllipseAngleDeg),
             ' and the search looks for the angle2 whose arc tangent of that ratio reaches
             ' LineAngleRad. Example: EllipseAngleDeg 0 and LineAngleRad 0.5 give angle2 of about

@@ -1651,7 +1651,7 @@ Imports System.Windows.Forms.Control
                 If objCom.Keyway_Position = KeywayPos.On_Tooth_Center Then
                     ' Half a tooth pitch, π / teeth in radians, is divided by π/180 to turn it
                     ' into degrees. For example, 20 teeth give 9 degrees.
-                    dblKeyAngle = (Math.PI / objCom.intNumberOfTeeth) / 0.017453292519943295
+                    dblKeyAngle = (Math.PI / objCom.intNumberOfTeeth) / DegToRad
                     'rotate the corners of the key
                     DrawRoutines.RotatePointDBL(dblOutSide, dblOutSideY, 0, 0, dblKeyAngle)
                     DrawRoutines.RotatePointDBL(dblInSide1, dblInSide1Y, 0, 0, dblKeyAngle)

@@ -641,7 +641,7 @@ Partial Public Class Sprocket
 
                 Dim dblTHETA As Single
                 ' The dblPA term is multiplied by π/180, so dblPA is read in degrees.
-                dblTHETA = CSng(dblPHI + (System.Math.PI / intNumberofTeeth) + (dblPA * 0.017453292519943295))
+                dblTHETA = CSng(dblPHI + (System.Math.PI / intNumberofTeeth) + (dblPA * DegToRad))
 
                 Dim dblO3XY As PointF
                 dblO3XY.X = CSng((System.Math.Sin(dblPHI) * ((dblPitchDiameter * 0.5) - dblRp)))
@@ -723,9 +723,9 @@ Partial Public Class Sprocket
             If Chain_Number = ChainNumber.ANSI_41__ISO_085_Chain Then
                 ' The angle term is the a() formula written out, so both must change together. For
                 ' a 0.312 Inch roller and 20 teeth: 0.8 × 0.312 × cos 38° ≈ 0.1967 Inch.
-                Return (0.8 * ((0.312 * Inch)) * System.Math.Cos((35 + (60 / intNumberofTeeth)) * 0.017453292519943295))
+                Return (0.8 * ((0.312 * Inch)) * System.Math.Cos((35 + (60 / intNumberofTeeth)) * DegToRad))
             Else
-                Return (0.8 * dblRollerDiameter * System.Math.Cos((35 + (60 / intNumberofTeeth)) * 0.017453292519943295))
+                Return (0.8 * dblRollerDiameter * System.Math.Cos((35 + (60 / intNumberofTeeth)) * DegToRad))
             End If
 
         End Get

@@ -834,9 +834,8 @@ Partial Public Class Spur
          If External_Internal_Rack = ExternalInternalRack.Rack Then
             Return 0
          Else
-            ' 0.017453292519943295 is π/180, which converts degrees to radians. Example: diameter
-            ' 3 at 20° gives 3 × 0.93969 = 2.819.
-            Return dblPitchDiameter * Cos(dblPressureAngle * 0.017453292519943295)
+            ' Example: diameter 3 at 20° gives 3 × 0.93969 = 2.819.
+            Return dblPitchDiameter * Cos(dblPressureAngle * DegToRad)
          End If
       End Get
    End Property
@@ -849,7 +848,7 @@ Partial Public Class Spur
    Public ReadOnly Property dblNormalBaseDiameter() As Double
       Get
          ' For racks, dblNormalPitchDiameter already returns 0, so this returns 0 as well.
-         Return Cos(dblNormalPressureAngle * 0.017453292519943295) * dblNormalPitchDiameter
+         Return Cos(dblNormalPressureAngle * DegToRad) * dblNormalPitchDiameter
       End Get
    End Property
 
@@ -905,13 +904,13 @@ Partial Public Class Spur
       Get
          ' Transverse angle from normal: atan(tan αn / cos β), degrees in and out. Example: αn 20°
          ' and β 30° give atan(0.36397 / 0.86603) = 22.80°. At β 0 both angles are equal.
-         Return Atan(Tan(dblNormalPressureAngle * 0.017453292519943295) / Cos(dblHelicalAngle * 0.017453292519943295)) / 0.017453292519943295
+         Return Atan(Tan(dblNormalPressureAngle * DegToRad) / Cos(dblHelicalAngle * DegToRad)) / DegToRad
       End Get
       Set(ByVal Value As Double)
          ' The stored normal angle is computed with the current helix angle, so set
          ' dblHelicalAngle first. The stored value is returned only for the standards whose case
          ' reads m_dblNormalPressureAngle.
-         m_dblNormalPressureAngle = Atan(Tan(Value * 0.017453292519943295) * Cos(dblHelicalAngle * 0.017453292519943295)) / 0.017453292519943295
+         m_dblNormalPressureAngle = Atan(Tan(Value * DegToRad) * Cos(dblHelicalAngle * DegToRad)) / DegToRad
       End Set
    End Property
 
@@ -1039,11 +1038,11 @@ Partial Public Class Spur
          ElseIf Gear_Standard = Standards.DIN_867 Then
             ' Backlash and the upper allowance (in thousandths, hence /1000) are divided by cos β.
             ' Other standards subtract backlash unchanged.
-            Return dblToothThicknessCoef * Inch / dblDiametralPitch + Tan(dblPressureAngle * 0.017453292519943295) * dblAddendumModification * 2 - dblBacklash / Cos(dblHelicalAngle * 0.017453292519943295) - intDINUpperToothThicknessAllowance / 1000 / Cos(dblHelicalAngle * 0.017453292519943295)
+            Return dblToothThicknessCoef * Inch / dblDiametralPitch + Tan(dblPressureAngle * DegToRad) * dblAddendumModification * 2 - dblBacklash / Cos(dblHelicalAngle * DegToRad) - intDINUpperToothThicknessAllowance / 1000 / Cos(dblHelicalAngle * DegToRad)
          Else
             ' With coefficient π/2 and pitch 10, the base term is 0.15708 scaled by Inch. Each
             ' unit of addendum modification adds 2 tan α, which is 0.728 at 20°.
-            Return dblToothThicknessCoef * Inch / dblDiametralPitch + Tan(dblPressureAngle * 0.017453292519943295) * dblAddendumModification * 2 - dblBacklash
+            Return dblToothThicknessCoef * Inch / dblDiametralPitch + Tan(dblPressureAngle * DegToRad) * dblAddendumModification * 2 - dblBacklash
          End If
       End Get
       Set(ByVal Value As Double)
@@ -1156,7 +1155,7 @@ Partial Public Class Spur
       Get
          ' Protuberance is added on both flanks and divided by cos α, so 0.001 at 20° adds
          ' 0.00213.
-         dblToothThicknessHobbed = dblToothThickness + dblHobProtuberance * 2 / Cos(dblPressureAngle * 0.017453292519943295)
+         dblToothThicknessHobbed = dblToothThickness + dblHobProtuberance * 2 / Cos(dblPressureAngle * DegToRad)
       End Get
    End Property
 
@@ -1195,10 +1194,10 @@ Partial Public Class Spur
          ' gives NaN.
          dblRollLength = Sqrt((dblMajorDiameter / 2) ^ 2 - (dblBaseDiameter / 2) ^ 2)
 
-         dblDeltaX = Sin(dblX21 * 0.017453292519943295) * (dblBaseDiameter / 2) - dblRollLength * Cos(dblX21 * 0.017453292519943295)
+         dblDeltaX = Sin(dblX21 * DegToRad) * (dblBaseDiameter / 2) - dblRollLength * Cos(dblX21 * DegToRad)
 
          Dim dblDeltaY As Double
-         dblDeltaY = dblMajorDiameter / 2 - (Cos(dblX21 * 0.017453292519943295) * (dblBaseDiameter / 2) + dblRollLength * Sin(dblX21 * 0.017453292519943295))
+         dblDeltaY = dblMajorDiameter / 2 - (Cos(dblX21 * DegToRad) * (dblBaseDiameter / 2) + dblRollLength * Sin(dblX21 * DegToRad))
 
          Dim dblAngle As Double
          dblAngle = Atan(dblDeltaY / dblDeltaX) * 2

@@ -229,8 +229,8 @@ Partial Public Class Spur
 #Region " Properties "
     ''' <summary>
     ''' Returns the full width of a tooth space on the mating face gear at the working pressure
-    ''' angle. Angles come in degrees, and every 0.017453292519943295 factor is pi/180 for the
-    ''' conversion to radians. A zero mate tooth count makes the pitch diameter 0, the tooth
+    ''' angle. Angles come in degrees, and every DegToRad factor converts them to
+    ''' radians. A zero mate tooth count makes the pitch diameter 0, the tooth
     ''' angle divides by it, and the result is NaN rather than an exception.
     ''' </summary>
     Public ReadOnly Property dblFaceSpaceWidth(ByVal myFacePlaneOffset As Double, ByVal workingPA As Double, ByVal myMateNumberofTeeth As Short) As Double
@@ -239,12 +239,12 @@ Partial Public Class Spur
             ' Mate pitch diameter is teeth over diametral pitch, scaled by Inch; for example,
             ' 40 teeth at a diametral pitch of 10 gives 4 before scaling.
             Dim dblMatePitchDiameter As Double = myMateNumberofTeeth / dblDiametralPitch * Inch
-            Dim dblInvPA As Double = Formulas.INV(dblPressureAngle * 0.017453292519943295)
-            Dim dblInvWorkingPA As Double = Formulas.INV(workingPA * 0.017453292519943295)
+            Dim dblInvPA As Double = Formulas.INV(dblPressureAngle * DegToRad)
+            Dim dblInvWorkingPA As Double = Formulas.INV(workingPA * DegToRad)
             ' Shift of the space centre caused by the mate's addendum modification. When
             ' workingPA equals the pressure angle, the tangent is 0, so the shift vanishes
             ' whatever the coefficient is.
-            Dim dblAddModShift As Double = Math.Cos((workingPA - dblPressureAngle) * 0.017453292519943295) ^ 2 * dblAddModCoefFaceGearMate * (1 / dblDiametralPitch) * Math.Tan((workingPA - dblPressureAngle) * 0.017453292519943295) * Inch
+            Dim dblAddModShift As Double = Math.Cos((workingPA - dblPressureAngle) * DegToRad) ^ 2 * dblAddModCoefFaceGearMate * (1 / dblDiametralPitch) * Math.Tan((workingPA - dblPressureAngle) * DegToRad) * Inch
             ' Converts an arc length at the mate pitch radius into radians: (arc / (pi * D)) *
             ' 2 * pi reduces to arc * 2 / D. A quarter of the circular pitch is half the
             ' nominal space width. For example, with D = 4 and a circular pitch of 0.31416,
@@ -258,11 +258,11 @@ Partial Public Class Spur
             ' Base radius divided by cos(workingPA): the radius at which the involute reaches
             ' the working pressure angle. It grows past the pitch radius as workingPA rises
             ' above the pressure angle, and it has no finite value at 90 degrees.
-            Dim dblWorkingRadius As Double = dblMatePitchDiameter * Math.Cos(dblPressureAngle * 0.017453292519943295) / 2 / Math.Cos(workingPA * 0.017453292519943295)
+            Dim dblWorkingRadius As Double = dblMatePitchDiameter * Math.Cos(dblPressureAngle * DegToRad) / 2 / Math.Cos(workingPA * DegToRad)
             Dim dblRadiusDiff As Double = dblWorkingRadius - dblMatePitchDiameter / 2
             ' The radial gap between the working and pitch circles, projected along the
             ' working pressure angle, adds to each half of the space.
-            Dim dblOffsetWidth As Double = dblRadiusDiff * Math.Tan(workingPA * 0.017453292519943295)
+            Dim dblOffsetWidth As Double = dblRadiusDiff * Math.Tan(workingPA * DegToRad)
             ' Half-width along the working circle. Continuing the example with equal angles,
             ' tan(0.03927) * 2 is about 0.07858.
             Dim dblArcWidth As Double = Math.Tan(dblSpaceAngle) * dblWorkingRadius

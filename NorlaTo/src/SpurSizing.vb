@@ -914,7 +914,7 @@ Imports System.Runtime.Serialization.Formatters
 
     Public ReadOnly Property dblu As Double
         Get
-            Return myS.dblHelicalAngle * 0.017453292519943295
+            Return myS.dblHelicalAngle * DegToRad
         End Get
     End Property
 
@@ -1058,7 +1058,7 @@ Imports System.Runtime.Serialization.Formatters
     'k = 1 For 20 deg pressure angle gears, k = 0.6 for 14.5 deg
     ReadOnly Property dblAn() As Double
         Get
-            Return myS.dblNormalPressureAngle * 0.017453292519943295
+            Return myS.dblNormalPressureAngle * DegToRad
         End Get
     End Property
 #End Region
@@ -1138,7 +1138,7 @@ Imports System.Runtime.Serialization.Formatters
 
     Public ReadOnly Property dblPx() As Double
         Get
-            Return Math.PI / Math.Sin(myS.dblHelicalAngle * 0.017453292519943295)
+            Return Math.PI / Math.Sin(myS.dblHelicalAngle * DegToRad)
         End Get
     End Property
 
@@ -1195,7 +1195,7 @@ Imports System.Runtime.Serialization.Formatters
 
 
 
-                Dim tempx As Double = myS.dblCirclePitch * Math.Cos(myS.dblNormalPressureAngle * 0.017453292519943295)
+                Dim tempx As Double = myS.dblCirclePitch * Math.Cos(myS.dblNormalPressureAngle * DegToRad)
                 ''For conant load on tooth (P): 
                 If dblmF <= 1 Then Return 1
                 ' Only helical pairs with mF above 1 spread the load. All other pairs return 1.
@@ -1226,7 +1226,7 @@ Imports System.Runtime.Serialization.Formatters
         Dim RpPin As Double = frmSizing.objSpurPinion.dblPitchDiameter / 2
         Dim RpGear As Double = RpPin * myRa
         ''(a)
-        Dim myAng As Double = frmSizing.objSpurGear.dblPressureAngle * 0.017453292519943295
+        Dim myAng As Double = frmSizing.objSpurGear.dblPressureAngle * DegToRad
 
         ''Now switch to the work hyp
         Dim dblH As Double = Math.Atan(Math.Tan(myAng) / myRa)
@@ -1332,7 +1332,7 @@ Imports System.Runtime.Serialization.Formatters
 
         ' The ByRef argument is replaced with the load angle in degrees. The caller's variable
         ' changes.
-        LoadPA = dblAnL / 0.017453292519943295 'convert to degrees for right click tooltip (There is a human factor to think and work in degrees)
+        LoadPA = dblAnL / DegToRad 'convert to degrees for right click tooltip (There is a human factor to think and work in degrees)
 
 #Region "Create the New Tooth Thickness (sF)"
         'The cd rom calls for the measurement of the beam thickness at the center load diameter
@@ -1547,7 +1547,7 @@ Imports System.Runtime.Serialization.Formatters
         Get
             Dim LoadPA As Double
             GetTopOfParabula(LoadPA)
-            Return LoadPA / 0.017453292519943295
+            Return LoadPA / DegToRad
         End Get
     End Property
     Public ReadOnly Property LoadPAdeg() As String
@@ -1566,7 +1566,7 @@ Imports System.Runtime.Serialization.Formatters
     ''Note:  See InvollutePic.bmp in root file
     Public ReadOnly Property Px() As Double
         Get
-            Return Math.PI / Math.Sin(myS.dblHelicalAngle * 0.017453292519943295)
+            Return Math.PI / Math.Sin(myS.dblHelicalAngle * DegToRad)
         End Get
     End Property
 #End Region
@@ -1590,9 +1590,9 @@ Imports System.Runtime.Serialization.Formatters
             ' Zero sF and hF mean "return the last computed value". A real section of zero size
             ' therefore cannot be evaluated.
             If sF = 0 And hF = 0 Then Return m_dblKf
-            Dim My0331 As Double = 0.331 - (0.436 * (myS.dblNormalPressureAngle * 0.017453292519943295))
-            Dim My0324 As Double = 0.324 - (0.492 * (myS.dblNormalPressureAngle * 0.017453292519943295))
-            Dim My0261 As Double = 0.261 + (0.545 * (myS.dblNormalPressureAngle * 0.017453292519943295))
+            Dim My0331 As Double = 0.331 - (0.436 * (myS.dblNormalPressureAngle * DegToRad))
+            Dim My0324 As Double = 0.324 - (0.492 * (myS.dblNormalPressureAngle * DegToRad))
+            Dim My0261 As Double = 0.261 + (0.545 * (myS.dblNormalPressureAngle * DegToRad))
             m_dblKf = My0331 + ((sF / RadiusCurvature) ^ My0324) * ((sF / hF) ^ My0261)
 
             Return m_dblKf
@@ -1692,8 +1692,8 @@ Imports System.Runtime.Serialization.Formatters
                 Dim myCh As Double
                 Dim mT As Double
 
-                mT = Math.Atan(Math.Tan(frmSizing.objSpurGear.dblHelicalAngle * 0.017453292519943295) * Math.Sin(frmSizing.objSpurGear.dblNormalPressureAngle * 0.017453292519943295))
-                mT = mT / 0.017453292519943295
+                mT = Math.Atan(Math.Tan(frmSizing.objSpurGear.dblHelicalAngle * DegToRad) * Math.Sin(frmSizing.objSpurGear.dblNormalPressureAngle * DegToRad))
+                mT = mT / DegToRad
                 ' The formula expects the angle in degrees divided by 100, not in radians.
                 mT = mT / 100
                 myCh = (mT * (1 - mT)) ^ 0.5
@@ -1717,7 +1717,7 @@ Imports System.Runtime.Serialization.Formatters
 
     ReadOnly Property dblAnr() As Double
         Get
-            Return frmSizing.objAPSpurGear.dblWorkingPressureAngle(frmSizing.objAPSpurGear, frmSizing.objAPSpurPinion) * 0.017453292519943295
+            Return frmSizing.objAPSpurGear.dblWorkingPressureAngle(frmSizing.objAPSpurGear, frmSizing.objAPSpurPinion) * DegToRad
         End Get
     End Property
 #End Region
