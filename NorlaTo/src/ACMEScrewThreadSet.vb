@@ -1036,7 +1036,7 @@ Public Class ACMEScrewThreadSet
             ' same table, and the two have to agree for screw and nut helices to line up.
             If Formulas.IsEven(ACME.intStarts) Then
                 If ACME.intStarts = 4 Or ACME.intStarts = 8 Then
-                    sngStarting = 3.141592653589793 / ACME.intStarts
+                    sngStarting = Math.PI / ACME.intStarts
                 Else
                     sngStarting = 0
                 End If
@@ -1135,7 +1135,7 @@ Public Class ACMEScrewThreadSet
             Dim dblPitch As Single = ACME.dblNutLength / 2 / ACME.dblPitch / ACME.intStarts
             If Formulas.IsEven(ACME.intStarts) Then
                 If ACME.intStarts = 4 Or ACME.intStarts = 8 Then
-                    sngStarting = 3.141592653589793 / ACME.intStarts
+                    sngStarting = Math.PI / ACME.intStarts
                 Else
                     sngStarting = 0
                 End If
