@@ -102,16 +102,14 @@ Partial Public Class AssyPosition
                             '#####################################MATE IS EXTERNAL AND SELF IS RACKER (CALCULATING MATE AP)
 
                             With DirectCast(objMate, Spur)
-                                Dim d As Double = .intNumberOfTeeth / (2 * .dblDiametralPitch) + .dblAddendumModification
-                                Return d
+                                Return .intNumberOfTeeth / (2 * .dblDiametralPitch) + .dblAddendumModification
                             End With
 
                         ElseIf objGear.External_Internal_Rack = ExternalInternalRack.External And objMate.External_Internal_Rack = ExternalInternalRack.Rack Then
 
                             '#############EXTERNAL RACK####################
                             With objGear
-                                Dim d As Double = .intNumberOfTeeth / (2 * .dblDiametralPitch) + .dblAddendumModification
-                                Return d
+                                Return .intNumberOfTeeth / (2 * .dblDiametralPitch) + .dblAddendumModification
                             End With
 
                         ElseIf objMate.External_Internal_Rack = ExternalInternalRack.Internal Or _
@@ -194,8 +192,7 @@ Partial Public Class AssyPosition
                             ' The result of Formulas.Involute is used as an angle in radians;
                             ' multiplying by Inch reverses the division applied to the
                             ' thicknesses.
-                            Dim l As Double = Cos(objMate.dblPressureAngle * (PI / 180)) / Cos(s) * k * objGear.Inch
-                            Return l
+                            Return Cos(objMate.dblPressureAngle * (PI / 180)) / Cos(s) * k * objGear.Inch
 
 
 
@@ -234,8 +231,7 @@ Partial Public Class AssyPosition
 
                             Dim resultInvIA As Double = Formulas.Involute(dblInvIA)
 
-                            Dim dblCA As Double = Cos(objGear.dblPressureAngle * (PI / 180)) / Cos(resultInvIA) * fraction * objGear.Inch
-                            Return dblCA
+                            Return Cos(objGear.dblPressureAngle * (PI / 180)) / Cos(resultInvIA) * fraction * objGear.Inch
 
                         End If
 

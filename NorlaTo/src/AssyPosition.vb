@@ -630,8 +630,7 @@ Partial Public Class AssyPosition
                             planetrpm = m_dblRPM / objAssemblyDraleLor.dblPlanetRatio
                             Return planetrpm
                         Case Options.PlanetMode.Figure_8
-                            Dim dblPlanetRPM As Double = m_dblRPM / objAssemblyDraleLor.dblPlanetRatio
-                            Return dblPlanetRPM
+                            Return m_dblRPM / objAssemblyDraleLor.dblPlanetRatio
                         Case Options.PlanetMode.Figure_9
                             Return m_dblRPM
                         Case Options.PlanetMode.Figure_10
@@ -644,8 +643,7 @@ Partial Public Class AssyPosition
                             End Try
                             Return dblPlanetRPM
                         Case Options.PlanetMode.Figure_11
-                            Dim dblPlanetRPM As Double = m_dblRPM / objAssemblyDraleLor.dblPlanetRatio
-                            Return dblPlanetRPM
+                            Return m_dblRPM / objAssemblyDraleLor.dblPlanetRatio
                         Case Options.PlanetMode.Figure_12
                             Return m_dblRPM
                         Case Options.PlanetMode.Figure_30

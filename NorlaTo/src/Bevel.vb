@@ -1268,8 +1268,7 @@ Imports NorlaTo.PartFeaturesALL
                 Return 0
             Else
                 Dim dblAngle As Double = Math.Atan(dblCrowningDrop / (dblCrowningFactor * dblFaceWidth * 0.5))
-                Dim dblRadius As Double = 0.5 * Math.Sqrt((dblCrowningFactor * dblFaceWidth * 0.5) ^ 2 + dblCrowningDrop ^ 2) / Math.Sin(dblAngle)
-                Return dblRadius
+                Return 0.5 * Math.Sqrt((dblCrowningFactor * dblFaceWidth * 0.5) ^ 2 + dblCrowningDrop ^ 2) / Math.Sin(dblAngle)
             End If
         End Get
         Set(ByVal Value As Double)
@@ -2096,8 +2095,7 @@ Imports NorlaTo.PartFeaturesALL
     <Browsable(False)> Public ReadOnly Property dblApexToHubMountMax() As Double
         Get
             ' The axial position where the back cone, starting at the crown, reaches the axis.
-            Dim dblrtn As Double = dblPitchApexToCrown + dblOutsideDiameter / 2 / Math.Tan((90 - dblBackAngle) * (Math.PI / 180))
-            Return dblrtn
+            Return dblPitchApexToCrown + dblOutsideDiameter / 2 / Math.Tan((90 - dblBackAngle) * (Math.PI / 180))
         End Get
     End Property
 

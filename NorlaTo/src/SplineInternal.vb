@@ -2744,14 +2744,12 @@ Public Class SplineInternal
     <Browsable(False)> ReadOnly Property dblDINKe() As Double
         Get
             ' Ke is the minimum effective space width for both DIN standards.
-            Dim Ke As Double = dblDinBasicSpaceWidth + dblDinAei
-            Return Ke
+            Return dblDinBasicSpaceWidth + dblDinAei
         End Get
     End Property
     <Browsable(False)> ReadOnly Property dblDINKeE() As Double
         Get
-            Dim KeE As Double = dblDINKe + (dblDINT - dblDINTE)
-            Return KeE
+            Return dblDINKe + (dblDINT - dblDINTE)
         End Get
     End Property
 #End Region

@@ -30,18 +30,15 @@ Partial Public Class Sprocket
             ' Chain_Number is compared by its numeric enum value. The range tests run in this
             ' order, and the final Else takes everything left: up to 28, 39 to 44, and above 83.
             If Chain_Number >= 45 And Chain_Number <= 66 Then
-                Dim dblOD As Double = dblPitchDiameter + 1.25 * dblChainPitch - dblRollerDiameter
-                Return dblOD
+                Return dblPitchDiameter + 1.25 * dblChainPitch - dblRollerDiameter
             ElseIf Chain_Number >= 29 And Chain_Number <= 38 Then
                 ' For silent chains 29 to 38 the outside diameter equals MHD, which for those
                 ' numbers is E plus twice the tip radius.
-                Dim dblOD As Double = MHD
-                Return dblOD
+                Return MHD
             ElseIf Chain_Number >= 75 And Chain_Number <= 83 Then
                 ' Umax returns 0 for any chain number outside its nine cases, and in that case
                 ' this reduces to P·cot(π/N).
-                Dim dblOD As Double = dblChainPitch * Formulas.Cotan(PI / intNumberofTeeth) + Umax
-                Return dblOD
+                Return dblChainPitch * Formulas.Cotan(PI / intNumberofTeeth) + Umax
             ElseIf Chain_Number >= 67 And Chain_Number <= 74 Then
                 Dim ptA As PointF, ptB As PointF, ptC As PointF, ptD As PointF, ptP As PointF, ptQ As PointF, ptPQ As PointF, dblGamma As Single
                 GetASME_B29_10_15_Points(ptA, ptB, ptC, ptD, ptP, ptQ, ptPQ, dblGamma)

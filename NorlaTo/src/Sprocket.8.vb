@@ -342,8 +342,7 @@ Partial Public Class Sprocket : Inherits HubBore
         Dim dblIntY As Double
         Formulas.GetIntersection(dblX1, dblY1, dblX2, dblY2, dblX3, dblY3, dblX4, dblY4, dblIntX, dblIntY)
         ' The tip radius is the distance from the E/2 point on the half-tooth ray to that foot.
-        Dim dblTipRadius As Double = Math.Sqrt((dblIntX - dblX3) ^ 2 + (dblIntY - dblY3) ^ 2)
-        Return dblTipRadius
+        Return Math.Sqrt((dblIntX - dblX3) ^ 2 + (dblIntY - dblY3) ^ 2)
     End Function
 
     Private Function dblOPD() As Double

@@ -385,8 +385,7 @@ Partial Class Spur
         ' Involute thickness at diameter d is d·(s/D + inv α − inv α_d), where cos α_d = D·cos α /
         ' d and D is the pitch diameter. The pressure angle is held in degrees and converted to
         ' radians before INV.
-        Dim myReturn As Double = (myDia * (((dblToothThickness / dblPitchDiameter) + invol_pressureAngle - INV(dblTA))))
-        Return myReturn
+        Return myDia * (((dblToothThickness / dblPitchDiameter) + invol_pressureAngle - INV(dblTA)))
     End Function
 
     Public Function dblArcToothThicknessMinimumAtGivenDiameter(ByVal myDia As Double) As Double
@@ -399,8 +398,7 @@ Partial Class Spur
         ' The minimum thickness is divided by dblHelicalFactor before it goes through the same
         ' involute formula as the nominal thickness.
         Dim myTempThickness As Double = dblToothThicknessMinimum / dblHelicalFactor
-        Dim myReturn As Double = (myDia * (((myTempThickness / dblPitchDiameter) + invol_pressureAngle - INV(dblTA))))
-        Return myReturn
+        Return myDia * (((myTempThickness / dblPitchDiameter) + invol_pressureAngle - INV(dblTA)))
     End Function
 
 
@@ -417,8 +415,7 @@ Partial Class Spur
             ' d·sin(s/d) is the chord. Cosine of the helix angle turns it to the normal plane.
             ' Example: s = 0.157 and d = 2 give s/d = 0.0785, so the chord is 2 × 0.07842 =
             ' 0.15684 before the helix factor.
-            Dim myReturn As Double = (dblChordalToothReferenceCircle * Math.Sin(invol_dblArcToothThickness3) * Math.Cos(dblHelicalAngle * Math.PI / 180))
-            Return myReturn
+            Return dblChordalToothReferenceCircle * Math.Sin(invol_dblArcToothThickness3) * Math.Cos(dblHelicalAngle * Math.PI / 180)
         End Get
     End Property
 
@@ -434,8 +431,7 @@ Partial Class Spur
             End If
             Dim invol_dblArcToothThickness2 As Double = dblArcToothThicknessMinimumAtGivenDiameter(dblChordalToothReferenceCircle)
             Dim invol_dblArcToothThickness3 As Double = invol_dblArcToothThickness2 / dblChordalToothReferenceCircle
-            Dim myReturn As Double = (dblChordalToothReferenceCircle * Math.Sin(invol_dblArcToothThickness3) * Math.Cos(dblHelicalAngle * Math.PI / 180))
-            Return myReturn
+            Return dblChordalToothReferenceCircle * Math.Sin(invol_dblArcToothThickness3) * Math.Cos(dblHelicalAngle * Math.PI / 180)
         End Get
     End Property
 

@@ -405,9 +405,7 @@ Partial Public Class Spur
             ' so this reduces to R = (L²+h²)/(2h), the radius of an arc of height h over
             ' half-chord L. Example: face width 20, full crowning, drop 0.05 gives L = 10 and R =
             ' 100.0025/0.1 = 1000.025.
-            Dim Radius As Double = ((Math.Sqrt(((Me.dblCrowningFactor * Me.dblFaceWidth / 2) ^ 2) + (Me.dblCrowningDrop ^ 2))) / 2) / Math.Sin(rads)
-
-            Return Radius
+            Return ((Math.Sqrt(((Me.dblCrowningFactor * Me.dblFaceWidth / 2) ^ 2) + (Me.dblCrowningDrop ^ 2))) / 2) / Math.Sin(rads)
         End Get
         Set(ByVal value As Double)
             ' A radius is applied only once a nonzero drop exists. Because dblCrowningDrop reads 0

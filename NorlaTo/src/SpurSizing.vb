@@ -1076,8 +1076,7 @@ Imports System.Runtime.Serialization.Formatters
             If myS.isHelical Then
                 'k = 0.8 For 20 deg pressure angle gears, k = 0.6 for 14.5 deg
                 Dim tempx As Double = (myS.dblFaceWidth) * myS.dblNormalPitch
-                Dim datax As Double = tempx / dblPx
-                Return datax
+                Return tempx / dblPx
             End If
             Return 0
         End Get
@@ -1434,8 +1433,7 @@ Imports System.Runtime.Serialization.Formatters
         End If
 
         ''Diametral Pitch to pitch diameter, 
-        Dim myI As Double = myCosAr / (Mynum * myaF * dblmN)
-        Return myI
+        Return myCosAr / (Mynum * myaF * dblmN)
 
     End Function
 

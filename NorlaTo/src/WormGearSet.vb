@@ -654,8 +654,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
             ' (rack part + sqrt part - pitch radius x sin) / base pitch. For example, DP 10, 60
             ' teeth, 20 degrees and no modification give (7.4265 + 32.752 - 26.062) / 7.498, about
             ' 1.88.
-            Dim dbl10 As Double = ((dbl2) + (dbl7) - (dbl8)) / (dbl9)
-            Return dbl10
+            Return ((dbl2) + (dbl7) - (dbl8)) / (dbl9)
         End Get
     End Property
 
