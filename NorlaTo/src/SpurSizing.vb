@@ -111,11 +111,11 @@ Imports System.Runtime.Serialization.Formatters
     Public Property Torque() As String
         Set(ByVal Value As String)
             Dim dblValue As Double
-            Dim lngValid As Boolean
+            Dim blnValid As Boolean
             ' Invalid text leaves the torque unchanged.
-            Default1.ExtractSimpleValue(Value, dblValue, 4, lngValid)
-            If lngValid Then
-                lngValid = False
+            Default1.ExtractSimpleValue(Value, dblValue, 4, blnValid)
+            If blnValid Then
+                blnValid = False
                 dblTorque = dblValue
             End If
         End Set
@@ -136,10 +136,10 @@ Imports System.Runtime.Serialization.Formatters
     Public Property HorsePower() As String
         Set(ByVal Value As String)
             Dim dblValue As Double
-            Dim lngValid As Boolean
-            Default1.ExtractSimpleValue(Value, dblValue, 4, lngValid)
-            If lngValid Then
-                lngValid = False
+            Dim blnValid As Boolean
+            Default1.ExtractSimpleValue(Value, dblValue, 4, blnValid)
+            If blnValid Then
+                blnValid = False
                 ' hp = T * rpm / 63025 with torque in lb-in. 10 hp at 1000 rpm gives 630.25.
                 ' Setting this while dblRPM is 0 makes the torque infinite.
                 myS.dblTorque = dblValue * 63025 / dblRPM
@@ -162,10 +162,10 @@ Imports System.Runtime.Serialization.Formatters
             ' Commas are stripped so the "#,##0.0" text from the getter parses back.
             Value = Replace(Value, ",", "")
             Dim dblValue As Double
-            Dim lngValid As Boolean
-            Default1.ExtractSimpleValue(Value, dblValue, 4, lngValid)
-            If lngValid Then
-                lngValid = False
+            Dim blnValid As Boolean
+            Default1.ExtractSimpleValue(Value, dblValue, 4, blnValid)
+            If blnValid Then
+                blnValid = False
                 dblToothLoad = dblValue
             End If
         End Set

@@ -2115,9 +2115,9 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
             Dim col3 As New Microsoft.VisualBasic.Collection
             Dim objCircle As New CircleCI
 
-            Dim lngInch As Single
+            Dim sngInch As Single
 
-            lngInch = Inch
+            sngInch = Inch
 
             col3.Add(New CircleCI)
             objCircle = CType(col3.Item(col3.Count), CircleCI)
@@ -2441,7 +2441,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
             Dim dash1 As Single() = {2, 2, 15, 2, 2, 2}
             objCenterPen.DashPattern = dash1
 
-            Dim lngLead As Single
+            Dim sngLead As Single
             Dim dblRotationInterval As Double
             Dim dblPlaneOffset As Double
             Dim dblOrientation As Single
@@ -2450,7 +2450,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
 
             ' Turns of lead in half the worm length. For the double enveloping worm the path
             ' routine receives WGS directly.
-            lngLead = CType((WGS.dblWormLength / 2) / WGS.dblWormLead, Single)
+            sngLead = CType((WGS.dblWormLength / 2) / WGS.dblWormLead, Single)
 
             ' One pitch line per thread, spaced evenly. The double enveloping worm always offsets
             ' them by half that spacing.
@@ -2514,7 +2514,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
             Dim dash1 As Single() = {2, 2, 15, 2, 2, 2}
             objCenterPen.DashPattern = dash1
 
-            Dim lngLead As Single
+            Dim sngLead As Single
             Dim dblRotationInterval As Double
             Dim dblPlaneOffset As Double
             Dim dblOrientation As Single
@@ -2523,7 +2523,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
 
             ' Turns of lead in half the worm length, drawn once in each direction. For example,
             ' 0.75 / 0.62832 gives 1.19 turns.
-            lngLead = CType((WGS.dblWormLength / 2) / WGS.dblWormLead, Single)
+            sngLead = CType((WGS.dblWormLength / 2) / WGS.dblWormLead, Single)
 
             dblRotationInterval = 2 * Math.PI / WGS.intThreads
 
@@ -2544,8 +2544,8 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
             dblMaxOrientation = 2 * Math.PI - dblRotationInterval + 0.001
             For dblOrientation = 0 To dblMaxOrientation Step dblRotationInterval
 
-                DrawRoutines.DrawHelixByPitchAndRevolutions(G, objCenterPen, WGS.dblWormPitchDiameter, 0, -myAP.dblZ, WGS.dblWormLead, lngLead, dblOrientation + MyAddedAngle, 1, WGS.blnCCW, myAP.dblX, -myAP.dblY, 0, -myAP.sngMateCompensateAngle, sngEW, sngNS, Rotation / Constantes.DegToRad, 20, Scale / WGS.Inch, 0.25)
-                DrawRoutines.DrawHelixByPitchAndRevolutions(G, objCenterPen, WGS.dblWormPitchDiameter, 0, -myAP.dblZ, WGS.dblWormLead, lngLead, dblOrientation + MyAddedAngle, -1, WGS.blnCCW, myAP.dblX, -myAP.dblY, 0, -myAP.sngMateCompensateAngle, sngEW, sngNS, Rotation / Constantes.DegToRad, 20, Scale / WGS.Inch, 0.25)
+                DrawRoutines.DrawHelixByPitchAndRevolutions(G, objCenterPen, WGS.dblWormPitchDiameter, 0, -myAP.dblZ, WGS.dblWormLead, sngLead, dblOrientation + MyAddedAngle, 1, WGS.blnCCW, myAP.dblX, -myAP.dblY, 0, -myAP.sngMateCompensateAngle, sngEW, sngNS, Rotation / Constantes.DegToRad, 20, Scale / WGS.Inch, 0.25)
+                DrawRoutines.DrawHelixByPitchAndRevolutions(G, objCenterPen, WGS.dblWormPitchDiameter, 0, -myAP.dblZ, WGS.dblWormLead, sngLead, dblOrientation + MyAddedAngle, -1, WGS.blnCCW, myAP.dblX, -myAP.dblY, 0, -myAP.sngMateCompensateAngle, sngEW, sngNS, Rotation / Constantes.DegToRad, 20, Scale / WGS.Inch, 0.25)
             Next
             objCenterPen.Dispose()
         End If
@@ -2724,12 +2724,12 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
     <System.ComponentModel.Browsable(False)>
     Public ReadOnly Property colRevolveGear() As Microsoft.VisualBasic.Collection
         Get
-            Dim lngInch As Single
+            Dim sngInch As Single
             Dim objLine As New LineCI
             Dim objArc As New ArcByCSECI 'ciArc
             Dim col3 As New Microsoft.VisualBasic.Collection
             Dim strAddendumText As String
-            lngInch = Inch
+            sngInch = Inch
             Dim dblCoords(6, 1) As Double
 
             ' Rows are (axial offset, radius) for the wheel outline. Row 6 is the worm axis, which
@@ -3829,13 +3829,13 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
     <System.ComponentModel.Browsable(False)>
     Public ReadOnly Property colRevolveWormDoubleEnveloping() As Microsoft.VisualBasic.Collection
         Get
-            Dim lngInch As Single
+            Dim sngInch As Single
             Dim objLine As New LineCI
             Dim objArc As New ArcByCSECI 'ciArc
 
             Dim col3 As New Microsoft.VisualBasic.Collection
             Dim strAddendumText As String
-            lngInch = Inch
+            sngInch = Inch
             Dim dblCoords(5, 1) As Double
 
             dblCoords(0, 0) = 0
@@ -3935,13 +3935,13 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
     <System.ComponentModel.Browsable(False)>
     Public ReadOnly Property colRevolveWorm() As Microsoft.VisualBasic.Collection
         Get
-            Dim lngInch As Single
+            Dim sngInch As Single
             Dim objLine As New LineCI
             Dim objArc As New ArcByCSECI 'ciArc
 
             Dim col3 As New Microsoft.VisualBasic.Collection
             Dim strAddendumText As String
-            lngInch = Inch
+            sngInch = Inch
             Dim dblCoords(4, 1) As Double
 
             dblCoords(0, 0) = 0

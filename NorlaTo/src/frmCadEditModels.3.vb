@@ -13,7 +13,7 @@ Partial Public Class frmCadEditModels
         Dim uGear As Bevel = CType(objPartCI, Bevel)
         ' Design values are in the part's units (inches or millimetres) and are scaled to the
         ' centimeters that Inventor parameters take; angles are converted to radians instead.
-        Dim lngConversion As Double = CadScale(objPartCI, CadUnits.ciIN)
+        Dim dblConversion As Double = CadScale(objPartCI, CadUnits.ciIN)
         Dim objSketch As Inventor.Sketch = Nothing
         Dim sngLines As Short
         Dim sngCurves As Short
@@ -58,7 +58,7 @@ Partial Public Class frmCadEditModels
                             objDim = objSketch.DimensionConstraints(i)
                             Select Case objDim.Parameter.Name
                                 Case "BackSurface"
-                                    objDim.Parameter.Value = Math.Abs(.Xs * lngConversion)
+                                    objDim.Parameter.Value = Math.Abs(.Xs * dblConversion)
                             End Select
                         Next i
                     End With
@@ -69,13 +69,13 @@ Partial Public Class frmCadEditModels
                                 Case "BackConeY"
                                     ' Vertical span of the second design line, for example Ys 1.5
                                     ' and Ye 0.5 give 1.0 in, or 2.54 cm.
-                                    objDim.Parameter.Value = Math.Abs(.Ys - .Ye) * lngConversion
+                                    objDim.Parameter.Value = Math.Abs(.Ys - .Ye) * dblConversion
                                 Case "FaceWidth"
-                                    objDim.Parameter.Value = Math.Abs(objPartCI.dblFaceWidth) * lngConversion
+                                    objDim.Parameter.Value = Math.Abs(objPartCI.dblFaceWidth) * dblConversion
                                 Case "Web"
-                                    objDim.Parameter.Value = Math.Abs(objPartCI.dblWeb) * lngConversion
+                                    objDim.Parameter.Value = Math.Abs(objPartCI.dblWeb) * dblConversion
                                 Case "BackCone"
-                                    objDim.Parameter.Value = Math.Abs(objPartCI.dblConeDistance) * lngConversion
+                                    objDim.Parameter.Value = Math.Abs(objPartCI.dblConeDistance) * dblConversion
                                 Case "BackAngle"
                                     ' The dimension takes the complement of the back angle in
                                     ' radians, for example a back angle of 60 degrees gives 30
@@ -98,7 +98,7 @@ Partial Public Class frmCadEditModels
                             objDim = objSketch.DimensionConstraints(i)
                             Select Case objDim.Parameter.Name
                                 Case "BackSurface"
-                                    objDim.Parameter.Value = Math.Abs(.Xs * lngConversion)
+                                    objDim.Parameter.Value = Math.Abs(.Xs * dblConversion)
                             End Select
                         Next i
                     End With
@@ -107,9 +107,9 @@ Partial Public Class frmCadEditModels
                             objDim = objSketch.DimensionConstraints(i)
                             Select Case objDim.Parameter.Name
                                 Case "BackConeY"
-                                    objDim.Parameter.Value = Math.Abs(.Ys - .Ye) * lngConversion
+                                    objDim.Parameter.Value = Math.Abs(.Ys - .Ye) * dblConversion
                                 Case "BackCone"
-                                    objDim.Parameter.Value = Math.Abs(objPartCI.dblConeDistance) * lngConversion
+                                    objDim.Parameter.Value = Math.Abs(objPartCI.dblConeDistance) * dblConversion
                                 Case "BackAngle"
                                     objDim.Parameter.Value = Math.Abs(90 - objPartCI.dblBackAngle) * (Math.PI / 180)
                             End Select
@@ -120,7 +120,7 @@ Partial Public Class frmCadEditModels
                             objDim = objSketch.DimensionConstraints(i)
                             Select Case objDim.Parameter.Name
                                 Case "FaceSurface"
-                                    objDim.Parameter.Value = Math.Abs(.Ys) * lngConversion
+                                    objDim.Parameter.Value = Math.Abs(.Ys) * dblConversion
                             End Select
                         Next i
                     End With
@@ -130,7 +130,7 @@ Partial Public Class frmCadEditModels
                             Select Case objDim.Parameter.Name
                                 Case "FaceToBack"
                                     ' Horizontal span of the fifth design line.
-                                    objDim.Parameter.Value = Math.Abs(.Xs - .Xe) * lngConversion
+                                    objDim.Parameter.Value = Math.Abs(.Xs - .Xe) * dblConversion
                             End Select
                         Next i
                     End With
@@ -152,7 +152,7 @@ Partial Public Class frmCadEditModels
             Dim objNewEntity1 As Object
             Dim typBevelBase As PartFeaturesALL = uGear.PartCAD(myAP, False)
 
-            objNewEntity1 = CadRoutines.DrawSketch(objCadPart, typBevelBase.SketchRevolveBase.SketchCI.Entities, PartFeaturesALL.PlanesCI.kYZPlane, objSketch, Nothing, typBevelBase.SketchRevolveBase.Name, typBevelBase.SketchRevolveBase.Axis, lngConversion, 0, False)
+            objNewEntity1 = CadRoutines.DrawSketch(objCadPart, typBevelBase.SketchRevolveBase.SketchCI.Entities, PartFeaturesALL.PlanesCI.kYZPlane, objSketch, Nothing, typBevelBase.SketchRevolveBase.Name, typBevelBase.SketchRevolveBase.Axis, dblConversion, 0, False)
             UpdateBevelBase = "The profile was recreated for the base sketch.  Please specify the sketch in the revolve base feature."
         Else
             UpdateBevelBase = ""
@@ -184,7 +184,7 @@ Partial Public Class frmCadEditModels
         ' full width. For example, 0.5 in gives 0.25 * 2.54 * 2 = 1.27 cm, spread symmetrically
         ' about the sketch plane; 12.7 mm gives 6.35 * 0.1 * 2 = 1.27 cm.
         Dim dblToothWidth As Double = objPartCI.dblToothWidth / 2
-        Dim lngConversion As Double = CadScale(objPartCI, CadUnits.ciIN)
+        Dim dblConversion As Double = CadScale(objPartCI, CadUnits.ciIN)
         Dim objLine As LineCI = CType(objPartCI.PartCAD(Nothing, False).SketchRevolveBase.SketchCI.Entities(2), LineCI)
         Dim objExtrusion As Inventor.ExtrudeFeature = Nothing
         Dim objDrawing As Inventor.PartDocument = CType(objCadPart, Inventor.PartDocument)
@@ -205,7 +205,7 @@ Partial Public Class frmCadEditModels
         Else
             'Change the extrude distance to the new one (symmetric extent)
             Try
-                objExtrusion.SetDistanceExtent(dblToothWidth * lngConversion * 2, Inventor.PartFeatureExtentDirectionEnum.kSymmetricExtentDirection)
+                objExtrusion.SetDistanceExtent(dblToothWidth * dblConversion * 2, Inventor.PartFeatureExtentDirectionEnum.kSymmetricExtentDirection)
             Catch e As Exception
                 ' The message shows the width in the part's units with four decimals, for example 0.5000.
                 UpdateGearBeltToothExtrusion = "Could not change the tooth extrusion distance to " & Format(dblToothWidth * 2, "0.0000")
@@ -220,7 +220,7 @@ Partial Public Class frmCadEditModels
     Public Function UpdateGearBeltToothSketch(ByVal objCad As Object, ByVal objCadPart As Object, ByVal objPartCI As GearBelt, ByVal myAP As AssyPosition) As String
         Dim typBeltBase As PartFeaturesALL = objPartCI.PartCAD(myAP, False)
         Dim strName As String = typBeltBase.SketchExtrudeTooth.SketchCI.SketchName
-        Dim lngConversion As Double = CadScale(objPartCI, CadUnits.ciIN)
+        Dim dblConversion As Double = CadScale(objPartCI, CadUnits.ciIN)
         Dim objSketch As Inventor.Sketch = Nothing
         Dim blnFailed As Boolean = False
 
@@ -238,7 +238,7 @@ Partial Public Class frmCadEditModels
             ' having its dimensions edited, and it is drawn with no axis.
             DeleteSketchEntities(objCadPart, objSketch, True)
             Dim objNewEntity1 As Object
-            objNewEntity1 = CadRoutines.DrawSketch(objCadPart, typBeltBase.SketchExtrudeTooth.SketchCI.Entities, PartFeaturesALL.PlanesCI.ActiveSketch, objSketch, Nothing, strName, Nothing, lngConversion, 0, False)
+            objNewEntity1 = CadRoutines.DrawSketch(objCadPart, typBeltBase.SketchExtrudeTooth.SketchCI.Entities, PartFeaturesALL.PlanesCI.ActiveSketch, objSketch, Nothing, strName, Nothing, dblConversion, 0, False)
             objSketch = Nothing
             UpdateGearBeltToothSketch = ""
         End If
