@@ -61,7 +61,7 @@ Imports System.Runtime.Serialization.Formatters
         Dim h As Double
         Dim LoadPA As Double
         Dim junkone As Double
-        Dim junktwo As Double
+        Dim dblFocalLength As Double
         Dim junkthree As Double
         Dim junlFormat As Double
         Dim RadCurv As Double
@@ -69,10 +69,10 @@ Imports System.Runtime.Serialization.Formatters
             ' junlFormat is never assigned, so this extra pass runs with sizing method code 0 and
             ' rebuilds m_DB and the cached statics. The call below then overwrites every output it
             ' uses.
-            GetToothThicknessAtCriticalPoint(True, t, h, LoadPA, junkthree, junktwo, junkone, junlFormat)
+            GetToothThicknessAtCriticalPoint(True, t, h, LoadPA, junkthree, dblFocalLength, junkone, junlFormat)
         End If
         Dim filletradius As Double
-        GetToothThicknessAtCriticalPoint(True, t, h, LoadPA, filletradius, junktwo, junkone, frmSizing.objAPSpurGear.intSpurSizingMethod)
+        GetToothThicknessAtCriticalPoint(True, t, h, LoadPA, filletradius, dblFocalLength, junkone, frmSizing.objAPSpurGear.intSpurSizingMethod)
         ' Simplified Peterson uses the fillet radius measured from the outline. Every other method
         ' uses the radius stored on the Spur.
         If frmSizing.objAPSpurGear.intSpurSizingMethod = AssyPosition.eSpurSizingMethod.SimplifiedPeterson Then
@@ -94,13 +94,13 @@ Imports System.Runtime.Serialization.Formatters
         dblIGeometryFactorPitting = dblI()
 
         If myS.External_Internal_Rack = Spur.ExternalInternalRack.Internal Then
-            ' junktwo holds the focal length returned by GetToothThicknessAtCriticalPoint. The 1.1
-            ' call builds the overshoot curve, and internal gears pass False.
-            Formulas.GetParabolic(dblMyParabolaOvershoot, junktwo, t, 1.1, False)
-            Formulas.GetParabolic(dblMyParabola, junktwo, t, 1, False)
+            ' dblFocalLength comes from GetToothThicknessAtCriticalPoint. The 1.1 call builds the
+            ' overshoot curve, and internal gears pass False.
+            Formulas.GetParabolic(dblMyParabolaOvershoot, dblFocalLength, t, 1.1, False)
+            Formulas.GetParabolic(dblMyParabola, dblFocalLength, t, 1, False)
         Else
-            Formulas.GetParabolic(dblMyParabolaOvershoot, junktwo, t, 1.1, True)
-            Formulas.GetParabolic(dblMyParabola, junktwo, t, 1, True)
+            Formulas.GetParabolic(dblMyParabolaOvershoot, dblFocalLength, t, 1.1, True)
+            Formulas.GetParabolic(dblMyParabola, dblFocalLength, t, 1, True)
         End If
 
     End Sub
@@ -110,13 +110,13 @@ Imports System.Runtime.Serialization.Formatters
     End Sub
     Public Property Torque() As String
         Set(ByVal Value As String)
-            Dim junk As Double
-            Dim lngValid As Boolean
+            Dim dblValue As Double
+            Dim blnValid As Boolean
             ' Invalid text leaves the torque unchanged.
-            Default1.ExtractSimpleValue(Value, junk, 4, lngValid)
-            If lngValid Then
-                lngValid = False
-                dblTorque = junk
+            Default1.ExtractSimpleValue(Value, dblValue, 4, blnValid)
+            If blnValid Then
+                blnValid = False
+                dblTorque = dblValue
             End If
         End Set
         Get
@@ -135,14 +135,14 @@ Imports System.Runtime.Serialization.Formatters
 
     Public Property HorsePower() As String
         Set(ByVal Value As String)
-            Dim junk As Double
-            Dim lngValid As Boolean
-            Default1.ExtractSimpleValue(Value, junk, 4, lngValid)
-            If lngValid Then
-                lngValid = False
+            Dim dblValue As Double
+            Dim blnValid As Boolean
+            Default1.ExtractSimpleValue(Value, dblValue, 4, blnValid)
+            If blnValid Then
+                blnValid = False
                 ' hp = T * rpm / 63025 with torque in lb-in. 10 hp at 1000 rpm gives 630.25.
                 ' Setting this while dblRPM is 0 makes the torque infinite.
-                myS.dblTorque = junk * 63025 / dblRPM
+                myS.dblTorque = dblValue * 63025 / dblRPM
             End If
         End Set
         Get
@@ -161,12 +161,12 @@ Imports System.Runtime.Serialization.Formatters
         Set(ByVal Value As String)
             ' Commas are stripped so the "#,##0.0" text from the getter parses back.
             Value = Replace(Value, ",", "")
-            Dim junk As Double
-            Dim lngValid As Boolean
-            Default1.ExtractSimpleValue(Value, junk, 4, lngValid)
-            If lngValid Then
-                lngValid = False
-                dblToothLoad = junk
+            Dim dblValue As Double
+            Dim blnValid As Boolean
+            Default1.ExtractSimpleValue(Value, dblValue, 4, blnValid)
+            If blnValid Then
+                blnValid = False
+                dblToothLoad = dblValue
             End If
         End Set
         Get
@@ -914,7 +914,7 @@ Imports System.Runtime.Serialization.Formatters
 
     Public ReadOnly Property dblu As Double
         Get
-            Return myS.dblHelicalAngle * 0.017453292519943295
+            Return myS.dblHelicalAngle * DegToRad
         End Get
     End Property
 
@@ -1058,7 +1058,7 @@ Imports System.Runtime.Serialization.Formatters
     'k = 1 For 20 deg pressure angle gears, k = 0.6 for 14.5 deg
     ReadOnly Property dblAn() As Double
         Get
-            Return myS.dblNormalPressureAngle * 0.017453292519943295
+            Return myS.dblNormalPressureAngle * DegToRad
         End Get
     End Property
 #End Region
@@ -1076,8 +1076,7 @@ Imports System.Runtime.Serialization.Formatters
             If myS.isHelical Then
                 'k = 0.8 For 20 deg pressure angle gears, k = 0.6 for 14.5 deg
                 Dim tempx As Double = (myS.dblFaceWidth) * myS.dblNormalPitch
-                Dim datax As Double = tempx / dblPx
-                Return datax
+                Return tempx / dblPx
             End If
             Return 0
         End Get
@@ -1138,7 +1137,7 @@ Imports System.Runtime.Serialization.Formatters
 
     Public ReadOnly Property dblPx() As Double
         Get
-            Return Math.PI / Math.Sin(myS.dblHelicalAngle * 0.017453292519943295)
+            Return Math.PI / Math.Sin(myS.dblHelicalAngle * DegToRad)
         End Get
     End Property
 
@@ -1195,7 +1194,7 @@ Imports System.Runtime.Serialization.Formatters
 
 
 
-                Dim tempx As Double = myS.dblCirclePitch * Math.Cos(myS.dblNormalPressureAngle * 0.017453292519943295)
+                Dim tempx As Double = myS.dblCirclePitch * Math.Cos(myS.dblNormalPressureAngle * DegToRad)
                 ''For conant load on tooth (P): 
                 If dblmF <= 1 Then Return 1
                 ' Only helical pairs with mF above 1 spread the load. All other pairs return 1.
@@ -1226,7 +1225,7 @@ Imports System.Runtime.Serialization.Formatters
         Dim RpPin As Double = frmSizing.objSpurPinion.dblPitchDiameter / 2
         Dim RpGear As Double = RpPin * myRa
         ''(a)
-        Dim myAng As Double = frmSizing.objSpurGear.dblPressureAngle * 0.017453292519943295
+        Dim myAng As Double = frmSizing.objSpurGear.dblPressureAngle * DegToRad
 
         ''Now switch to the work hyp
         Dim dblH As Double = Math.Atan(Math.Tan(myAng) / myRa)
@@ -1332,7 +1331,7 @@ Imports System.Runtime.Serialization.Formatters
 
         ' The ByRef argument is replaced with the load angle in degrees. The caller's variable
         ' changes.
-        LoadPA = dblAnL / 0.017453292519943295 'convert to degrees for right click tooltip (There is a human factor to think and work in degrees)
+        LoadPA = dblAnL / DegToRad 'convert to degrees for right click tooltip (There is a human factor to think and work in degrees)
 
 #Region "Create the New Tooth Thickness (sF)"
         'The cd rom calls for the measurement of the beam thickness at the center load diameter
@@ -1434,8 +1433,7 @@ Imports System.Runtime.Serialization.Formatters
         End If
 
         ''Diametral Pitch to pitch diameter, 
-        Dim myI As Double = myCosAr / (Mynum * myaF * dblmN)
-        Return myI
+        Return myCosAr / (Mynum * myaF * dblmN)
 
     End Function
 
@@ -1547,7 +1545,7 @@ Imports System.Runtime.Serialization.Formatters
         Get
             Dim LoadPA As Double
             GetTopOfParabula(LoadPA)
-            Return LoadPA / 0.017453292519943295
+            Return LoadPA / DegToRad
         End Get
     End Property
     Public ReadOnly Property LoadPAdeg() As String
@@ -1566,7 +1564,7 @@ Imports System.Runtime.Serialization.Formatters
     ''Note:  See InvollutePic.bmp in root file
     Public ReadOnly Property Px() As Double
         Get
-            Return Math.PI / Math.Sin(myS.dblHelicalAngle * 0.017453292519943295)
+            Return Math.PI / Math.Sin(myS.dblHelicalAngle * DegToRad)
         End Get
     End Property
 #End Region
@@ -1590,9 +1588,9 @@ Imports System.Runtime.Serialization.Formatters
             ' Zero sF and hF mean "return the last computed value". A real section of zero size
             ' therefore cannot be evaluated.
             If sF = 0 And hF = 0 Then Return m_dblKf
-            Dim My0331 As Double = 0.331 - (0.436 * (myS.dblNormalPressureAngle * 0.017453292519943295))
-            Dim My0324 As Double = 0.324 - (0.492 * (myS.dblNormalPressureAngle * 0.017453292519943295))
-            Dim My0261 As Double = 0.261 + (0.545 * (myS.dblNormalPressureAngle * 0.017453292519943295))
+            Dim My0331 As Double = 0.331 - (0.436 * (myS.dblNormalPressureAngle * DegToRad))
+            Dim My0324 As Double = 0.324 - (0.492 * (myS.dblNormalPressureAngle * DegToRad))
+            Dim My0261 As Double = 0.261 + (0.545 * (myS.dblNormalPressureAngle * DegToRad))
             m_dblKf = My0331 + ((sF / RadiusCurvature) ^ My0324) * ((sF / hF) ^ My0261)
 
             Return m_dblKf
@@ -1692,8 +1690,8 @@ Imports System.Runtime.Serialization.Formatters
                 Dim myCh As Double
                 Dim mT As Double
 
-                mT = Math.Atan(Math.Tan(frmSizing.objSpurGear.dblHelicalAngle * 0.017453292519943295) * Math.Sin(frmSizing.objSpurGear.dblNormalPressureAngle * 0.017453292519943295))
-                mT = mT / 0.017453292519943295
+                mT = Math.Atan(Math.Tan(frmSizing.objSpurGear.dblHelicalAngle * DegToRad) * Math.Sin(frmSizing.objSpurGear.dblNormalPressureAngle * DegToRad))
+                mT = mT / DegToRad
                 ' The formula expects the angle in degrees divided by 100, not in radians.
                 mT = mT / 100
                 myCh = (mT * (1 - mT)) ^ 0.5
@@ -1717,7 +1715,7 @@ Imports System.Runtime.Serialization.Formatters
 
     ReadOnly Property dblAnr() As Double
         Get
-            Return frmSizing.objAPSpurGear.dblWorkingPressureAngle(frmSizing.objAPSpurGear, frmSizing.objAPSpurPinion) * 0.017453292519943295
+            Return frmSizing.objAPSpurGear.dblWorkingPressureAngle(frmSizing.objAPSpurGear, frmSizing.objAPSpurPinion) * DegToRad
         End Get
     End Property
 #End Region
