@@ -364,7 +364,7 @@ Public Class SplineExternal
             If blnLocked Then Exit Property
             Dim dblValue As Double
             Dim blnIsNotNull As Boolean
-            Default1.ExtractDegreeValue(strValue, dblValue, 4, blnIsNotNull)
+            Default1.ExtractLinearValue(strValue, dblValue, 4, LengthUnits, blnIsNotNull)
             If blnIsNotNull = True Then dblPitchDiameter = dblValue
         End Set
     End Property

@@ -838,7 +838,7 @@ Public Class SplineInternal
 
             ' Setting the pitch diameter goes through dblPitchDiameter, which solves for the
             ' diametral pitch with the tooth count fixed.
-            Default1.ExtractDegreeValue(strValue, dblValue, 4, blnIsNotNull)
+            Default1.ExtractLinearValue(strValue, dblValue, 4, LengthUnits, blnIsNotNull)
             If blnIsNotNull = True Then
                 dblPitchDiameter = dblValue
             End If

@@ -59,6 +59,29 @@ Public Class SplineTests
     End Sub
 
     <Fact>
+    Public Sub AnsiB921PitchDiameterTakesALengthWithItsUnits()
+        Dim hub As SplineInternal = Nothing
+        Dim shaft As SplineExternal = Pair16DP(hub)
+        For Each s As Object In New Object() {hub, shaft}
+            s.Diameter_Pitch = "25.4mm"
+            Assert.Equal(1.0, s.dblPitchDiameter, 4)
+            s.Diameter_Pitch = "1.5000in"
+            Assert.Equal(1.5, s.dblPitchDiameter, 4)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub AnsiB921HubFormDiameterFollowsMetricUnitsAt25Degrees()
+        Dim hub As SplineInternal = Nothing
+        Pair16DP(hub)
+        hub.dblPressureAngle = 25
+        ' (20 + 1) / 16 + 2 x 0.002 = 1.3165 in.
+        Assert.Equal(1.3165, hub.dblFormDiameter, 4)
+        hub.Units = ciUnits.Metric
+        Assert.Equal(1.3165 * 25.4, hub.dblFormDiameter, 3)
+    End Sub
+
+    <Fact>
     Public Sub Din5480ShaftGivesReferenceDiameterAndTheChartDrawsItsDeviations()
         Dim hub As New SplineInternal("Hub")
         Dim shaft As SplineExternal = AddPair(hub)
