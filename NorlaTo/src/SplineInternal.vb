@@ -3336,6 +3336,8 @@ Public Class SplineInternal
                         dblFormDiameter *= Inch
                     End If
 
+                Else
+                    dblFormDiameter *= Inch
                 End If
 
             ElseIf Standard = InternationalStandard.ANSI_Module_B92_2M_1980_R1989 Then
