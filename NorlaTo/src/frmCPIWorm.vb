@@ -325,8 +325,9 @@ Public Class frmCPIWorm
                 ' A new document is created for each print and disposed afterwards. It is assigned
                 ' to the WithEvents field so that pd_PrintPage handles its PrintPage event.
                 pd = New Printing.PrintDocument
-                ' Only the printer settings chosen in the dialog are handed to pd.
+                ' The printer and page settings chosen in the dialog are handed to pd.
                 pd.PrinterSettings = dlgsetup.PrinterSettings
+                pd.DefaultPageSettings = dlgsetup.PageSettings
                 'Sets the printer to print the document 
                 pd.Print()
                 'Starts the print job 
