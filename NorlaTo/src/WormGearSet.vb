@@ -3067,10 +3067,10 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
                 With .WormHelix
                     .StartPlane = PartFeaturesALL.PlanesCI.Front
                     .dblHelixDiameter = dblWormPitchDiameter
-                    .dblPlaneOffset = dblWormLead / 4
+                    .dblPlaneOffset = dblWormLead / 4 / Inch
                     .HelixPlane = PartFeaturesALL.PlanesCI.WormHelixPlane
                     .HelixName = "GearHelix" & strName
-                    .dblWormLead = dblWormLead
+                    .dblWormLead = dblWormLead / Inch
                     If Direction_Gear = Direction.Right_Hand Then
                         .Reversed = True
                         .FlipPlaneDirection = True

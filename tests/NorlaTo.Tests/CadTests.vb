@@ -419,5 +419,14 @@ Public Class CadTests
         Assert.Equal({"WormWheel:1", "Cutter:1"}, asm.ComponentDefinition.Occurrences.Cast(Of ComponentOccurrence).Select(Function(o) o.Name))
         ' The wheel's gear data: its pitch diameter and addendum modification are lengths.
         Assert.Equal({w.Diameter_Pitch_Gear, w.Addendum_Modification_Wheel}, {Prop(wheel, "Pitch Diameter Gear"), Prop(wheel, "Addendum Modification Wheel")})
+        ' The cutter's thread has the worm's lead (cm), and the cutter of the set in mm is the same.
+        Dim Coil = Function(doc As PartDocument) doc.ComponentDefinition.Features.CoilFeatures(1).Parameters.Cast(Of Parameter).Select(Function(p) Math.Round(CDbl(p.Value), 6)).ToList()
+        Assert.Equal(Math.Round(w.dblWormLead * 2.54, 6), Coil(cutter)(0))
+        w.Units = ciUnits.Metric
+        Using answerer As New DialogAnswerer
+            Assert.True(CreatePartInCad(w, objActivePosition, "", enumPartType.let_Parttype_Hobbing_Cutter))
+            Assert.Empty(answerer.Texts)
+        End Using
+        Assert.Equal(Coil(cutter), Coil(cad.ActiveDocument))
     End Sub
 End Class
