@@ -788,9 +788,9 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
                 If blnPass Then
                     If dblDiametralPitch = 0 Then
                     Else
-                        ' The coefficient is the entered length divided by Inch/DP. For example,
-                        ' 0.05 in at DP 10 gives 0.5. A DP of 0 leaves it unchanged.
-                        dblAddModCoef_Wheel = dblValue / (1 / dblDiametralPitch * Inch)
+                        ' The coefficient is the entered length divided by the normal addendum, as the
+                        ' getter multiplies it. A DP of 0 leaves it unchanged.
+                        dblAddendumModificationWheel = dblValue
                     End If
                 End If
             End If
@@ -831,7 +831,7 @@ System.ComponentModel.Description("Module is used in metric system gears.  Modul
                 If blnPass Then
                     If dblDiametralPitch = 0 Then
                     Else
-                        dblAddModCoef_Worm = dblValue / (1 / dblDiametralPitch * Inch)
+                        dblAddendumModificationWorm = dblValue
                     End If
                 End If
             End If

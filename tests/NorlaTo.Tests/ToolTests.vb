@@ -89,6 +89,12 @@ Public Class ToolTests
             Enter(frm, "txtAddModCoef_wheel", "3")
             Assert.Equal(dblBefore, Values())
             Assert.StartsWith("0.5", CType(Ctl(frm, "txtAddModCoef_wheel"), Control).Text)
+            ' The same with the stub standard, whose addendum coefficient is 0.8.
+            wgs.Gear_Standard = WormGearSet.Standards.Stub_Involute_20deg
+            TabThrough()
+            dblBefore = Values().ToList()
+            TabThrough()
+            Assert.Equal(dblBefore, Values())
             ' The same with an ASA standard, whose pressure angle is editable.
             wgs.Gear_Standard = WormGearSet.Standards.Fine_Pitch_ASA_B6_9_1956
             Enter(frm, "txtPA", "25")
