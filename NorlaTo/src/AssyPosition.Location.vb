@@ -118,6 +118,7 @@ Partial Public Class AssyPosition
                 ElseIf TypeOf objParantCompoent Is WormGearSet Then
                     Return Me.objParentAssyPosition.dblX
                 Else
+                    Return m_dblX
                 End If
             Else
                 Return m_dblX
@@ -290,6 +291,7 @@ Partial Public Class AssyPosition
                         Return Me.objParentAssyPosition.dblY
                     End If
                 Else
+                    Return m_dblY
                 End If
             Else
                 If TypeOf objChildComponent Is Spur Then

@@ -262,6 +262,11 @@ Public Class GearFamilyTests
         Dim ap3 As AssyPosition = AddPosition(New Sprocket("Axis20"), ap1.strName)
         ap3.X_Delta = "3"
         Assert.Equal(3.0, ap3.dblXdelta, 4)
+        ' A gear on a spline shaft keeps the offsets it is given.
+        Dim ap4 As AssyPosition = AddPosition(New Spur("OnShaft"), AddPosition(New SplineExternal("Shaft12")).strName)
+        ap4.X_Delta = "3"
+        ap4.Y_Delta = "1"
+        Assert.Equal({3.0, 1.0}, {ap4.dblXdelta, ap4.dblYdelta})
     End Sub
 
     <Fact>
