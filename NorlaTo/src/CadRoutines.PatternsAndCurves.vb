@@ -165,8 +165,10 @@ Partial Module CadRoutines
         ' An even last index splits into arcs over points 0-2, 2-4 and so on in the first loop
         ' alone; with 7 points (intXY = 6) that is three arcs and the later blocks do nothing.
         ' An odd last index, e.g. 8 points, gives intP = 3 and intN = 6, with a middle arc and
-        ' the second loop covering the rest.
-        If Not Formulas.IsEven(intXY) Then
+        ' the second loop covering the rest. Four points (intXY = 3) take the first loop alone,
+        ' whose one arc over points 0-2 is the middle arc they would get; split, no arc would
+        ' come before the middle one to set A and B.
+        If Not Formulas.IsEven(intXY) And intXY > 3 Then
             intP = (intXY - 1) / 2
             intN = intXY - 1
         Else
