@@ -167,9 +167,10 @@ Partial Module CadRoutines
         ' An odd last index, e.g. 8 points, gives intP = 3 and intN = 6, with a middle arc and
         ' the second loop covering the rest. Four points (intXY = 3) take the first loop alone,
         ' whose one arc over points 0-2 is the middle arc they would get; split, no arc would
-        ' come before the middle one to set A and B.
+        ' come before the middle one to set A and B. intP is kept odd, so the middle arc ends on
+        ' intP + 1, where the second loop starts; 6 points give intP = 3.
         If Not Formulas.IsEven(intXY) And intXY > 3 Then
-            intP = (intXY - 1) / 2
+            intP = (intXY - 1) / 2 Or 1
             intN = intXY - 1
         Else
             intP = intXY

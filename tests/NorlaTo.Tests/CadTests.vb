@@ -264,10 +264,10 @@ Public Class CadTests
             Run(frm, "OK_Button_Click", frm, EventArgs.Empty)
             frm.cboLineType.SelectedIndex = 2
             Run(frm, "OK_Button_Click", frm, EventArgs.Empty)
-            ' Series of Arcs in mm: five rows turning left, then the same rows mirrored, turning right.
+            ' Series of Arcs in mm: five rows turning left, the same rows mirrored, turning right, then four and six rows.
             frm.cboUnits.SelectedIndex = 1
             frm.cboLineType.SelectedIndex = 1
-            For Each strRows As String In {"10 2|20 5|30 9|40 10|50 9.5", "10 -2|20 -5|30 -9|40 -10|50 -9.5", "10 2|20 5|30 9|40 10"}
+            For Each strRows As String In {"10 2|20 5|30 9|40 10|50 9.5", "10 -2|20 -5|30 -9|40 -10|50 -9.5", "10 2|20 5|30 9|40 10", "10 2|20 5|30 9|40 10|50 9.5|60 8"}
                 frm.txtUserPoints.Text = strRows.Replace("|", vbCrLf)
                 Run(frm, "OK_Button_Click", frm, EventArgs.Empty)
             Next
@@ -283,13 +283,13 @@ Public Class CadTests
         Next
         Assert.Equal({0.5 * 2.54, 0}, {sk.SketchLines(1).StartSketchPoint.Geometry.X, sk.SketchLines(1).StartSketchPoint.Geometry.Y})
         Assert.Equal({2.5 * 2.54, 1 * 2.54}, {sk.SketchLines(4).EndSketchPoint.Geometry.X, sk.SketchLines(4).EndSketchPoint.Geometry.Y})
-        ' Each five-row Series of Arcs is two arcs through the rows and one closing them; the second arc starts on the first
-        ' one's end, at row 3 (cm).
-        Assert.Equal(8, sk.SketchArcs.Count)
-        For Each i As Integer In {1, 4}
+        ' Each five- or six-row Series of Arcs is two arcs through the rows and one closing them; the second arc starts on
+        ' the first one's end, at row 3 (cm).
+        Assert.Equal(11, sk.SketchArcs.Count)
+        For Each i As Integer In {1, 4, 9}
             Dim a1 As SketchArc = sk.SketchArcs(i), a2 As SketchArc = sk.SketchArcs(i + 1)
             Dim joint As SketchPoint = {a1.StartSketchPoint, a1.EndSketchPoint}.Intersect({a2.StartSketchPoint, a2.EndSketchPoint}).Single()
-            Assert.Equal({3, If(i = 1, 0.9, -0.9)}, {Math.Round(joint.Geometry.X, 6), Math.Round(joint.Geometry.Y, 6)})
+            Assert.Equal({3, If(i = 4, -0.9, 0.9)}, {Math.Round(joint.Geometry.X, 6), Math.Round(joint.Geometry.Y, 6)})
         Next
         ' Four rows give one arc over rows 1 to 3 and the arc closing it.
         Dim e As SketchPoint() = {sk.SketchArcs(7).StartSketchPoint, sk.SketchArcs(7).EndSketchPoint}.OrderBy(Function(p) p.Geometry.X).ToArray()
