@@ -397,25 +397,25 @@ Public Class frmSilentChain
             End If
         ElseIf Strings.Left(cboChainPitch.Text, 4) = "50.8" Then
             If intTeeth < 16 Then
-                Return 0.01
+                Return 0.25
             ElseIf intTeeth < 25 Then
-                Return 0.012
+                Return 0.3
             ElseIf intTeeth < 36 Then
-                Return 0.014
+                Return 0.36
             ElseIf intTeeth < 49 Then
-                Return 0.016
+                Return 0.4
             ElseIf intTeeth < 64 Then
-                Return 0.018
+                Return 0.46
             ElseIf intTeeth < 81 Then
-                Return 0.02
+                Return 0.51
             ElseIf intTeeth < 100 Then
-                Return 0.022
+                Return 0.56
             ElseIf intTeeth < 121 Then
-                Return 0.024
+                Return 0.61
             ElseIf intTeeth < 144 Then
-                Return 0.026
+                Return 0.66
             Else
-                Return 0.028
+                Return 0.71
             End If
         End If
         Return 0

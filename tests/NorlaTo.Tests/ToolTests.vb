@@ -107,10 +107,12 @@ Public Class ToolTests
         Add("frmAddSpur", "btnAccept_Click")
         Dim s As Spur = colGears(1)
         s.Gear_Standard = Spur.Standards.Free_Form
-        Dim strMetricPD As String = ""
+        Dim strMetricPD As String = "", dblMetricTol As Double
         OnModal(Of frmSilentChain)(Sub() f.mnuToolsSilentChain.PerformClick(),
                                    Sub(frm)
                                        CType(Ctl(frm, "nupTeeth"), NumericUpDown).Value = 20
+                                       CType(Ctl(frm, "cboChainPitch"), ComboBox).SelectedItem = "50.80mm Pitch"
+                                       dblMetricTol = Run(frm, "dblOPD_tol")
                                        CType(Ctl(frm, "cboChainPitch"), ComboBox).SelectedItem = "4.76mm Pitch"
                                        strMetricPD = CType(Ctl(frm, "txtPitchDiameter"), Control).Text
                                        CType(Ctl(frm, "cboChainPitch"), ComboBox).SelectedItem = "0.375 Pitch"
@@ -125,6 +127,8 @@ Public Class ToolTests
         Assert.Equal(20 / 2.39718, s.dblDiametralPitch, 3)
         Assert.Equal(0.2323, s.dblDedendum, 4)
         Assert.True(s.dblToothThicknessMinimum < s.dblToothThickness)
+        ' The 50.80 mm pitch takes the 2.000 in pitch's over-pin tolerance in mm (20 teeth: 0.012 in, 0.30 mm).
+        Assert.Equal(0.3, dblMetricTol, 6)
     End Sub
 
     <Theory>
