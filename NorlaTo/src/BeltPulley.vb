@@ -236,7 +236,7 @@ Imports System.ComponentModel
                             End Select
                         Case BeltType.AB_Combo_Pulley
                             Select Case dblPitchDiameter
-                                Case Is <= 6.8 * Inch
+                                Case Is <= 7 * Inch
                                     Wpulley = 0.612 * Inch
                                 Case Is > 7 * Inch
                                     Wpulley = 0.625 * Inch
@@ -354,7 +354,7 @@ Imports System.ComponentModel
                             End Select
                         Case BeltType.AB_Combo_Pulley
                             Select Case dblPitchDiameter
-                                Case Is <= 6.8 * Inch
+                                Case Is <= 7 * Inch
                                     sGrooveAngle = 34
                                 Case Is > 7 * Inch
                                     sGrooveAngle = 38

@@ -136,6 +136,14 @@ Public Class GearFamilyTests
     End Sub
 
     <Fact>
+    Public Sub AbComboPulleyHasItsGrooveBetween68And7Inches()
+        Dim p As New BeltPulley("Combo") With {.Belt_Section = BeltPulley.BeltType.AB_Combo_Pulley}
+        p.Diameter_Pitch = "6.9"
+        Assert.Equal(0.612, p.Wpulley, 6)
+        Assert.Equal(34, p.sGrooveAngle, 6)
+    End Sub
+
+    <Fact>
     Public Sub AcmeScrewPitchDiameterAndLeadStayInInches()
         Dim a As New ACMEScrewThreadSet("Acme")
         a.Pitch = "0.2"
