@@ -591,10 +591,9 @@ Partial Public Class frmSizing
                 If arrData((I * 4) + 3) IsNot Nothing Then If ColArray(3) < arrData((I * 4) + 3).ToString.Length Then ColArray(3) = arrData((I * 4) + 3).ToString.Length
             Next
 
-            ' The pinion and gear columns share one width, the rounded mean of their widest
-            ' entries plus one. A widest pinion entry of 9 and gear entry of 6 give (9 + 6 + 1) /
-            ' 2 = 8 for both.
-            ColArray(2) = (ColArray(2) + ColArray(3) + 1) / 2
+            ' The pinion and gear columns share one width, the wider of their widest entries. A
+            ' widest pinion entry of 9 and gear entry of 6 give 9 for both.
+            ColArray(2) = Math.Max(ColArray(2), ColArray(3))
             ColArray(3) = ColArray(2)
 
             ' Two spaces of padding per column, so the widest entry is never flush against the

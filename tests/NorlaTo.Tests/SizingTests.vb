@@ -86,6 +86,20 @@ Public Class SizingTests
     End Sub
 
     <Fact>
+    Public Sub TextSheetFitsAPinionEntryFarLongerThanTheGears()
+        Dim f = OpenSizing()
+        Try
+            f.objSpurPinion.Safe_Bending_Strength_PSI = "100000000000000"
+            Click(f, "ToolsToolStripMenuItem", "mnuToolsCreateDataSheet", "mnuToolsDataTextFile")
+            Dim strRows = IO.File.ReadAllLines(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "temp01.txt")).Where(Function(s) s.StartsWith("|")).ToList()
+            Assert.Contains(strRows, Function(s) s.Contains("|" & f.objSpurPinion.Safe_Bending_Strength_PSI & " "))
+            Assert.All(strRows, Sub(s) Assert.Equal(strRows(0).Length, s.Length))
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub HpstcLoadingGivesPositiveStrengthForBothGears()
         Dim f = OpenSizing(22)
         Try
