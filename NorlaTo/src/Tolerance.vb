@@ -1497,12 +1497,12 @@ ByVal mRackDepth As Double) As Double
 
         Dim strV As String
         strV = ""
-        If 0 < V And V <= 0.4 Then strV = "0.00004"
 
-        ' Values of 0.4 or less, including zero and negatives, are returned as this plain text.
+        ' Zero and negatives are returned as this plain text.
         ' The digit checks below rely on V.ToString writing "." as the decimal separator.
         ' Otherwise InStr finds no point and V passes through unrounded.
         strV = V.ToString
+        If 0 < V And V <= 0.4 Then strV = "0.00004"
 
         If 0.4 < V And V <= 10 Then
             Dim int1 As Int16

@@ -188,6 +188,12 @@ Public Class GearFamilyTests
     End Sub
 
     <Fact>
+    Public Sub AgmaToleranceRoundingGivesTheBandValue()
+        Assert.Equal("0.00024", Tolerance.gtRound(2.34))
+        Assert.Equal("0.00004", Tolerance.gtRound(0.3))
+    End Sub
+
+    <Fact>
     Public Sub DrawRoutinesDrawEachFamilyOntoABitmap()
         Dim gb As New GearBelt("DrawBelt") With {.Hub_1st_Side_Diameter = "1", .Hub_1st_Side_Projection = "0.5"}
         Dim w As New WormGearSet("DrawWorm") With {.Hub_1st_Side_Diameter = "2", .Hub_1st_Side_Projection = "0.5"}
