@@ -136,6 +136,14 @@ Public Class GearFamilyTests
     End Sub
 
     <Fact>
+    Public Sub AbComboPulleyHasItsGrooveBetween68And7Inches()
+        Dim p As New BeltPulley("Combo") With {.Belt_Section = BeltPulley.BeltType.AB_Combo_Pulley}
+        p.Diameter_Pitch = "6.9"
+        Assert.Equal(0.612, p.Wpulley, 6)
+        Assert.Equal(34, p.sGrooveAngle, 6)
+    End Sub
+
+    <Fact>
     Public Sub AcmeScrewPitchDiameterAndLeadStayInInches()
         Dim a As New ACMEScrewThreadSet("Acme")
         a.Pitch = "0.2"
@@ -177,6 +185,12 @@ Public Class GearFamilyTests
         Dim s As New Spur("Agma") With {.AGMA_Class = Spur.AGMA.AGMA_2015_A5}
         s.Units = ciUnits.Metric
         Assert.InRange(s.dblToothThicknessMinimum, s.dblNormalToothThickness - 0.1, s.dblNormalToothThickness - 0.001)
+    End Sub
+
+    <Fact>
+    Public Sub AgmaToleranceRoundingGivesTheBandValue()
+        Assert.Equal("0.00024", Tolerance.gtRound(2.34))
+        Assert.Equal("0.00004", Tolerance.gtRound(0.3))
     End Sub
 
     <Fact>
